@@ -1,0 +1,129 @@
+Imports System.IO
+Imports System.Security.Cryptography
+''' <summary>
+''' State shared by the main window, the schedule window and the dialogs. Arrays that are written
+''' before any ReDim start at the sizes their first writers need.
+''' </summary>
+Module ScheduleState
+
+    ''' <summary>
+    ''' One employee as ParseEmployeeRecords splits it: Name is the last name, Department the first
+    ''' name, Email the employee key, Phone the department, Address the pay, City the availability
+    ''' and Status the name as listed.
+    ''' </summary>
+    Public Structure EmployeeRecord
+        Public Name As String
+        Public Department As String
+        Public Title As String
+        Public Email As String
+        Public Phone As String
+        Public Address As String
+        Public City As String
+        Public ZipCode As String
+        Public Notes As String
+        Public Status As String
+    End Structure
+
+#Region "Files"
+    Public BackupPath As String
+    Public SavePath As String
+    Public ExportPath As String
+    Public SchedulesFileName As String = "Schedules.dat"
+    Public EmployeesFile As New FileInfo("Employees.dat")
+    Public OldSchedulesFile As New FileInfo("OldSchedules.dat")
+    ' The employee file is encrypted with this fixed key and IV.
+    Public Cipher As SymmetricAlgorithm = New RijndaelManaged
+    Public KeyBytes() As Byte = {83, 99, 104, 101, 100, 117, 108, 101, 69, 109, 112, 108, 111, 121, 101, 101}
+    Public InitVector() As Byte = {49, 53, 51, 57, 50, 48, 48, 52, 83, 104, 105, 102, 116, 115, 48, 49}
+#End Region
+
+#Region "Employees and departments"
+    Public PendingCode As String
+    Public PendingNote As String
+    Public EmployeeNames() As String
+    Public EmployeeRecords() As EmployeeRecord
+    Public ShiftNames() As String
+    Public PrintWidth As Short
+    Public PrintHeight As Short
+    Public ShiftStart As Short
+    Public ShiftLimit As Short
+    Public DayCounts() As Short
+    Public SelectedEmployee As String
+    Public ReportText As String
+    Public ScheduleLabels(1) As String
+    Public TimeLabels(9) As String
+    Public TimeValues(9) As Single
+    Public ShiftData(2, 9) As String
+#End Region
+
+#Region "Settings"
+    Public ShiftHours() As Short
+    Public FirstDayOfWeek As FirstDayOfWeek
+    Public HasChanges As Boolean
+    Public EndHour As Short
+    Public SumHours As Single
+    Public StartHour As Short
+#End Region
+
+#Region "Schedules"
+    Public DayHourCounts(40, 5, 4) As Integer
+    Public TotalShifts As Integer
+    Public DayTotal As Integer
+    Public WeekTotal As Integer
+    Public MonthIndex As Integer
+    Public YearIndex As Integer
+    Public DayIndex As Integer
+    Public SelectedRow As Integer
+    Public ActiveYear As Integer
+    Public ScheduleDate As Date
+    Public ScheduleTitle As String
+    Public WeekNumber As Short
+    Public HourGrid(10, 60) As Single
+    Public MinuteCounts(60) As Integer
+    Public HourTotals() As Single
+    Public ShiftTable(,) As String
+    Public CountTable(,) As Integer
+    Public RowCount As Short
+    Public RowNumber As Short
+    Public RowLimit As Integer
+    Public StartTicks As Short
+    Public EndTicks As Short
+    Public OvertimeHours As Single
+    Public AverageHours As Single
+    Public Tolerance As Single
+    Public SelectedName As String
+    Public PageNumber As Short
+#End Region
+
+#Region "Windows"
+    Public MainForm As Form
+    Public ParentForm As Form
+    Public ShiftsDialog As Form
+    Public ScheduleGrid As AxMSFlexGridLib.AxMSFlexGrid
+    Public PreviousControl As Control
+    Public FocusedControl As Control
+    Public TitleLabel As Label
+    Public StatusLabel As Label
+    Public MainToolBar As ToolBar
+    Public ToolBarButtons() As ToolBarButton
+    Public ButtonImages(12) As Bitmap
+    Public MenuItems(6) As MenuItem
+    Public GridSize As Size
+    Public ToolBarLocation As Point
+    Public ToolBarSize As Size
+    Public ButtonLocation As Point
+#End Region
+
+#Region "Flags"
+    Public IsFirstRun As Boolean = True
+    Public IsSaved As Boolean
+    Public IsModified As Boolean
+    Public IsLocked As Boolean
+    Public IsBusy As Boolean
+    Public IsLoaded As Boolean
+    Public IsReadOnly As Boolean
+    Public ShowSplash As Boolean
+    Public ShiftsChanged As Boolean
+#End Region
+
+End Module
