@@ -54,8 +54,8 @@ Public Class HoursPieChart
         Do
             'get name and number of SDWs
             '---------------------------
-            dayNames(dayIndex) = ScheduleState.ScheduleGrid.TextArray(dayIndex + 2) & " (" & _
-                ScheduleState.ScheduleGrid.TextArray(dayIndex + 12) & ")"
+            dayNames(dayIndex) = ScheduleState.ScheduleGrid.get_TextArray(dayIndex + 2) & " (" & _
+                ScheduleState.ScheduleGrid.get_TextArray(dayIndex + 12) & ")"
             ' Day d reads rows 12+d, 22+d, 32+d and so on, up to lastRow. Day 3, for example,
             ' reads rows 15, 25, 35.
             rowIndex = CShort(12 + dayIndex)
@@ -113,7 +113,7 @@ Public Class HoursPieChart
         If dayHours(7) > 0 Then
             'record name of next day
             '-----------------------
-            nextDayName = ScheduleState.ScheduleGrid.TextArray(2)
+            nextDayName = ScheduleState.ScheduleGrid.get_TextArray(2)
         Else
             nextDayName = ""
         End If

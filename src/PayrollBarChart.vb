@@ -53,12 +53,12 @@ Public Class PayrollBarChart
                 Me.payAmounts(employeeCount) = ScheduleState.HourTotals(ctr)
                 ' The label is the column 0 text, a comma, then the first character of the column
                 ' 1 text.
-                Me.nameTitle(employeeCount) = ScheduleState.ScheduleGrid.TextMatrix(ctr, 0) & "," & Mid(ScheduleState.ScheduleGrid.TextMatrix(ctr, 1), 1, 1)
+                Me.nameTitle(employeeCount) = ScheduleState.ScheduleGrid.get_TextMatrix(ctr, 0) & "," & Mid(ScheduleState.ScheduleGrid.get_TextMatrix(ctr, 1), 1, 1)
                 If Me.payAmounts(employeeCount) > maxPayroll Then maxPayroll = Me.payAmounts(employeeCount)
                 employeeCount = CShort(employeeCount + 1)
             ElseIf ScheduleState.HourGrid(9, ctr) <> 0 Then
                 Me.payAmounts(employeeCount) = ScheduleState.HourGrid(9, ctr)
-                Me.nameTitle(employeeCount) = ScheduleState.ScheduleGrid.TextMatrix(ctr, 0) & "," & Mid(ScheduleState.ScheduleGrid.TextMatrix(ctr, 1), 1, 1)
+                Me.nameTitle(employeeCount) = ScheduleState.ScheduleGrid.get_TextMatrix(ctr, 0) & "," & Mid(ScheduleState.ScheduleGrid.get_TextMatrix(ctr, 1), 1, 1)
                 If Me.payAmounts(employeeCount) > maxPayroll Then maxPayroll = Me.payAmounts(employeeCount)
                 employeeCount = CShort(employeeCount + 1)
             End If

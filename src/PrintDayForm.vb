@@ -111,9 +111,9 @@ Public Class PrintDayForm
                         cCount = 1
                         Ansb = False
                         Do Until Ansb Or cCount = SCells
-                            If DayHourCounts(CountRaw, CountDepart, 0) = CDbl(EmployeeRecords(cCount).e423f530b92aa05c) Then
+                            If DayHourCounts(CountRaw, CountDepart, 0) = CDbl(EmployeeRecords(cCount).Email) Then
                                 Ansb = True
-                                workstation = EmployeeRecords(cCount).d87e53705373786b & "," & Mid(EmployeeRecords(cCount).uw, 1, 1)
+                                workstation = EmployeeRecords(cCount).Name & "," & Mid(EmployeeRecords(cCount).Department, 1, 1)
 
                                 ' Times are kept in 15-minute units. Start 32 gives 480 minutes,
                                 ' 8:00 with a one-letter AM/PM mark, and fields 2 + 4 of 32 + 2

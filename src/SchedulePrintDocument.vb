@@ -3,7 +3,7 @@ Imports System.Drawing.Printing
 
 
 ''' <summary>
-''' A print document that holds the lines to print in document1. rowcount and bit are plain stored
+''' A print document that holds the lines to print in Lines. LineIndex and PageCount are plain stored
 ''' values.
 ''' </summary>
 Public Class SchedulePrintDocument
@@ -16,7 +16,7 @@ Public Class SchedulePrintDocument
     Private m_bitnum As Integer
 
 #End Region
-    Property document1() As String()
+    Property Lines() As String()
         Get
 
 
@@ -32,7 +32,7 @@ Public Class SchedulePrintDocument
     End Property
 
 
-    Property rowcount() As Integer
+    Property LineIndex() As Integer
         Get
 
             Return Textcount
@@ -44,7 +44,7 @@ Public Class SchedulePrintDocument
         End Set
     End Property
 
-    Property bit() As Integer
+    Property PageCount() As Integer
         Get
 
             Return m_bitnum
@@ -57,11 +57,11 @@ Public Class SchedulePrintDocument
     End Property
 
     ''' <summary>
-    ''' The constructor stores the given array through document1.
+    ''' The constructor stores the given array through Lines.
     ''' </summary>
     Sub New(ByVal text() As String)
         'Set the text to the internal variable.
-        document1 = text
+        Lines = text
 
     End Sub
 
