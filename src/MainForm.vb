@@ -584,11 +584,11 @@ Public Class MainForm
     ''' </summary>
     Private Sub SaveSettings()
         Dim ffl As FileStream
-        If File.Exists(CurDir.ToString() & "\Belsarel.ini") = False Then
-            ffl = File.Create(CurDir.ToString() & "\Belsarel.ini")
+        If File.Exists(CurDir.ToString() & "\Rbyte.ini") = False Then
+            ffl = File.Create(CurDir.ToString() & "\Rbyte.ini")
             ffl.Close()
         End If
-        FileOpen(3, "Belsarel.ini", OpenMode.Output)
+        FileOpen(3, "Rbyte.ini", OpenMode.Output)
         PrintLine(3, "[Settings]")
         PrintLine(3, "FirstDayWeek = " & ScheduleState.ShiftHours(1))
         PrintLine(3, "ScheduleLandscapeOrientation = " & ScheduleState.ShiftHours(2))

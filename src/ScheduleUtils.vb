@@ -287,7 +287,7 @@ Module ScheduleUtils
         Dim delEveSW As IO.StreamWriter
         Dim dT As String
 
-        delEveSW = IO.File.AppendText("BelsarelDelLog.txt")
+        delEveSW = IO.File.AppendText("RbyteDelLog.txt")
 
         dT = Format(Date.Now, "Short Date")
         delEveSW.WriteLine(" ")
