@@ -16,12 +16,12 @@ Public Class ProgramRun
     Private deadline As DateTime
     Private Shared ReadOnly BoxType As Type = GetType(MessageBox).GetNestedType("MessageBoxForm", BindingFlags.NonPublic)
 
-    ''' <summary>A fresh folder, or the folder of an earlier run to start the program again there.</summary>
-    Public Sub New(Optional ByVal folder As String = Nothing)
-        If folder Is Nothing Then folder = Path.Combine(Path.GetTempPath(), "empsched-" & Guid.NewGuid().ToString("N"))
-        Me.Folder = folder
-        Directory.CreateDirectory(folder)
-        Directory.SetCurrentDirectory(folder)
+    ''' <summary>
+    ''' Runs in the current folder, which tests/run makes fresh for each test: the program takes
+    ''' its file paths from the folder it starts in. A second run there is a restart.
+    ''' </summary>
+    Public Sub New()
+        Folder = Directory.GetCurrentDirectory()
     End Sub
 
     ''' <summary>Waits for an open window of type T, then acts on it.</summary>
