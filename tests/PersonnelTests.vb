@@ -1,4 +1,5 @@
 Public Class PersonnelTests
+    Inherits ProgramTest
 
     <Fact>
     Public Sub EmployeesAreAddedEditedDeletedFilteredAndSurviveARestart()

@@ -17,7 +17,7 @@ Public Class ProgramRun
     Private Shared ReadOnly BoxType As Type = GetType(MessageBox).GetNestedType("MessageBoxForm", BindingFlags.NonPublic)
 
     ''' <summary>
-    ''' Runs in the current folder, which tests/run makes fresh for each test: the program takes
+    ''' Runs in the current folder, which ProgramTest makes fresh for each test: the program takes
     ''' its file paths from the folder it starts in. A second run there is a restart.
     ''' </summary>
     Public Sub New()
@@ -76,7 +76,7 @@ Public Class ProgramRun
         If DateTime.Now > deadline Then
             Dim open As New List(Of String)
             For Each f As Form In Application.OpenForms
-                open.Add(f.GetType().Name & " " & f.Text)
+                open.Add(f.GetType().Name & " " & f.Text & If(f.Visible, "", " (hidden)") & If(f.Enabled, "", " (disabled)"))
             Next
             Fail(New TimeoutException("Timed out with " & steps.Count & " steps left; open: " & String.Join(", ", open)))
             Return
@@ -130,5 +130,17 @@ Public Class ProgramRun
     Public Shared Sub PressButton(ByVal main As MainForm, ByVal index As Integer)
         Dim bar As ToolBar = main.ToolBar1
         GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(bar.Buttons(index))})
+    End Sub
+End Class
+
+''' <summary>
+''' Base of the test classes: each test starts in a fresh folder. The move comes before the test
+''' method first touches the program, whose file names resolve against the folder it starts in.
+''' </summary>
+Public MustInherit Class ProgramTest
+    Protected Sub New()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "empsched-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Directory.SetCurrentDirectory(folder)
     End Sub
 End Class
