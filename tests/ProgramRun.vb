@@ -13,6 +13,7 @@ Public Class ProgramRun
     Private WithEvents pump As Timer
     Private failure As Exception
     Private acting As Boolean
+    Private settling As Form
     Private deadline As DateTime
     Private Shared ReadOnly BoxType As Type = GetType(MessageBox).GetNestedType("MessageBoxForm", BindingFlags.NonPublic)
 
@@ -83,7 +84,12 @@ Public Class ProgramRun
         End If
         If steps.Count = 0 Then Return
         Dim target As Form = steps.Peek().Key.Invoke()
-        If target Is Nothing Then Return
+        ' A window is acted on once it has stayed open for a tick, when its Load has run.
+        If target Is Nothing Or target IsNot settling Then
+            settling = target
+            Return
+        End If
+        settling = Nothing
         Dim act As Action(Of Form) = steps.Dequeue().Value
         acting = True
         ' Posted, so that a step that opens a modal window returns this tick and the next step

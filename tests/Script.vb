@@ -48,3 +48,46 @@ Public Module Script
     End Sub
 
 End Module
+
+''' <summary>
+''' What a user does in the schedule window's grid.
+''' </summary>
+Public Module GridScript
+
+    Private Function Invoke(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Return target.GetType().GetMethod(name, flags).Invoke(target, args)
+    End Function
+
+    ''' <summary>File > New Schedule...: the department and the week (list position), then OK.</summary>
+    Public Sub OpenSchedule(ByVal run As ProgramRun, ByVal department As String, ByVal week As Integer)
+        run.OnForm(Of MainForm)(Sub(m) m.MenuItem2.PerformClick())
+        run.OnForm(Of ScheduleForm)(Sub(s)
+                                        s.ComboBox1.SelectedIndex = s.ComboBox1.Items.IndexOf(department)
+                                        s.ListBox1.SelectedIndex = week
+                                        s.Button1.PerformClick()
+                                    End Sub)
+    End Sub
+
+    ''' <summary>A left click in the middle of a cell.</summary>
+    Public Sub ClickCell(ByVal s As SchedulerForm, ByVal row As Integer, ByVal col As Integer)
+        Dim grid As AxMSFlexGridLib.AxMSFlexGrid = s.mfgEmpSched
+        Dim x As Integer = CInt(Invoke(grid, "ColumnLeft", col)) + 5
+        Dim y As Integer = CInt(Invoke(grid, "RowTop", row)) + 5
+        Invoke(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        Invoke(grid, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+    End Sub
+
+    ''' <summary>Clicks a cell, types the text into the edit box over it, then clicks the next cell.</summary>
+    Public Sub EnterShift(ByVal s As SchedulerForm, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
+        ClickCell(s, row, col)
+        s.rtb1.Focus()
+        s.rtb1.Text = text
+        ClickCell(s, row, If(col < 8, col + 1, 2))
+    End Sub
+
+    Public Function Cell(ByVal s As SchedulerForm, ByVal row As Integer, ByVal col As Integer) As String
+        Return s.mfgEmpSched.get_TextMatrix(row, col)
+    End Function
+
+End Module

@@ -1,0 +1,83 @@
+Public Class ScheduleTests
+    Inherits ProgramTest
+
+    <Fact>
+    Public Sub NewScheduleShowsTheDepartmentsEmployeesForTheWeek()
+        Dim run As New ProgramRun()
+        Dim s As SchedulerForm = Nothing
+        Dim offColor As Color, offText As String = ""
+        run.PassTrialMessage()
+        run.OnForm(Of MainForm)(Sub(m) m.MenuItem2.PerformClick())
+        run.OnMessage("You must add employees before you can start scheduling")
+        AddDepartments(run, {"Bar", "Kitchen"}, {"500", "800"})
+        AddEmployees(run, "Adams,Ann,Bar,12.50", "Brown,Bob,Kitchen,10.00")
+        run.OnForm(Of MainForm)(Sub(m) m.MenuItem17.PerformClick())
+        run.OnForm(Of EmployeeListForm)(Sub(l) l.AddEmp.PerformClick())
+        run.OnForm(Of EmployeeDetailsForm)(Sub(d)
+                                               d.LNametxt.Text = "Cole"
+                                               d.FirstNameTextBox.Text = "Cid"
+                                               d.ComboBox1.Text = "Bar"
+                                               d.bAvail.PerformClick()
+                                           End Sub)
+        run.OnForm(Of AvailabilityForm)(Sub(a)
+                                            a.MondayRadio.Checked = True
+                                            a.DayOffButton.PerformClick()
+                                            a.OkButton.PerformClick()
+                                        End Sub)
+        run.OnForm(Of EmployeeDetailsForm)(Sub(d)
+                                               d.LeftButton.PerformClick()
+                                               d.btnMiddle.PerformClick()
+                                           End Sub)
+        run.OnForm(Of EmployeeListForm)(Sub(l) l.btnOK.PerformClick())
+        OpenSchedule(run, "Bar", 1)
+        run.OnForm(Of SchedulerForm)(Sub(f)
+                                         s = f
+                                         ClickCell(f, 3, 2)
+                                         offColor = f.mfgEmpSched.CellBackColor
+                                         offText = f.ShiftValue.Text
+                                         f.Close()
+                                     End Sub)
+        run.ExitProgram()
+        run.Run()
+        Dim monday As Date = DateAdd("d", 8 - Weekday(Now, FirstDayOfWeek.Monday), Now).Date.AddDays(14)
+        Assert.Equal(4, s.mfgEmpSched.Rows)
+        Assert.Equal({"Adams", "Ann", "Cole", "Cid"}, {Cell(s, 2, 0), Cell(s, 2, 1), Cell(s, 3, 0), Cell(s, 3, 1)})
+        Assert.Equal({"Monday", monday.ToString("M/d/yy"), "Sunday", monday.AddDays(6).ToString("M/d/yy")}, {Cell(s, 0, 2), Cell(s, 1, 2), Cell(s, 0, 8), Cell(s, 1, 8)})
+        Assert.Equal("$500.00", s.BudgetValue.Text)
+        Assert.Equal(Color.Salmon, offColor)
+        Assert.Equal("Day Off", offText)
+    End Sub
+
+    <Fact>
+    Public Sub TypedShiftsShowTimesHoursPayrollOvertimeAndTheirErrors()
+        Dim run As New ProgramRun()
+        Dim cells As New List(Of String)
+        Dim total, payroll As String
+        run.PassTrialMessage()
+        AddEmployees(run, "Adams,Ann,,12.50")
+        OpenSchedule(run, "All", 1)
+        run.OnForm(Of SchedulerForm)(Sub(s)
+                                         For col As Integer = 2 To 6
+                                             EnterShift(s, 2, col, "9+9")
+                                         Next
+                                         cells.Add(Cell(s, 2, 2))
+                                         total = Cell(s, 2, 9)
+                                         payroll = s.PayValue.Text
+                                         EnterShift(s, 2, 7, "9p+8")
+                                         EnterShift(s, 2, 8, "1a+8")
+                                         cells.Add(Cell(s, 2, 7))
+                                         cells.Add(Cell(s, 2, 8))
+                                         EnterShift(s, 2, 8, "9p+30")
+                                         cells.Add(Cell(s, 2, 8))
+                                         s.Close()
+                                     End Sub)
+        run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
+        run.ExitProgram()
+        run.Run()
+        Assert.Equal("9:00 A-6:00 P", cells(0))
+        Assert.Equal("45", total)
+        Assert.Equal("$593.75", payroll)
+        Assert.Equal({"9:00 P-5:00 A", "<<(overlap)", "<error>"}, cells.Skip(1).ToArray())
+    End Sub
+
+End Class
