@@ -185,7 +185,8 @@ Public Class MainForm
         ' Focus is moved to the grid first. If the grid did not take it, nothing happens.
         If ScheduleState.ParentForm.ActiveControl.GetType.ToString = "AxMSFlexGridLib.AxMSFlexGrid" Then
 
-            Dim clip As IDataObject = Clipboard.GetDataObject()
+            ' Mono gives Nothing for an empty clipboard where Windows gives an empty data object.
+            Dim clip As IDataObject = If(Clipboard.GetDataObject(), New DataObject)
             clip.SetData(DataFormats.Text, False, ScheduleState.ShiftTable(1, ScheduleState.RowNumber))
             PasteStr = ScheduleState.ShiftTable(1, ScheduleState.RowNumber)
 
@@ -754,10 +755,11 @@ Public Class MainForm
 
     Private Sub MenuItem21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem21.Click
         ' Runs only while IsBusy is set. The grid is refilled for the week date in cell 12 and the
-        ' flag cleared.
+        ' flag cleared. IsLocked has the schedules written at exit.
         If ScheduleState.IsBusy Then
             ScheduleUtils.FillScheduleGrid(CDate(ScheduleState.ScheduleGrid.get_TextArray(12)), ScheduleState.ScheduleGrid.Rows)
             ScheduleState.IsBusy = False
+            ScheduleState.IsLocked = True
         End If
     End Sub
 

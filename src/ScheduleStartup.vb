@@ -461,6 +461,7 @@ Module ScheduleStartup
                 objBr.Close()
                 fsOld.Close()
                 objBw.Close()
+                File.Delete(CurDir().ToString & "\OldSchedules.dat")
                 ScheduleState.SelectedRow = CInt(Int(Now.ToOADate))
                 Exit Sub
             End If

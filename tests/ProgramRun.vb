@@ -14,7 +14,9 @@ Public Class ProgramRun
     Private failure As Exception
     Private acting As Boolean
     Private settling As Form
+    Private closing As Boolean
     Private deadline As DateTime
+    Private Shared runs As Integer
     Private Shared ReadOnly BoxType As Type = GetType(MessageBox).GetNestedType("MessageBoxForm", BindingFlags.NonPublic)
 
     ''' <summary>
@@ -51,6 +53,8 @@ Public Class ProgramRun
 
     ''' <summary>Runs Sub Main with the script and returns when the program has ended.</summary>
     Public Sub Run(Optional ByVal seconds As Integer = 60)
+        If runs > 0 Then ResetModules()
+        runs += 1
         deadline = DateTime.Now.AddSeconds(seconds)
         AddHandler Application.ThreadException, AddressOf ProgramFailed
         pump = New Timer()
@@ -66,6 +70,21 @@ Public Class ProgramRun
         Assert.True(steps.Count = 0, steps.Count & " steps were not reached; messages: " & String.Join(" | ", Messages))
     End Sub
 
+    ''' <summary>
+    ''' Puts the program's modules back as they are when the process starts, so that a second run
+    ''' is a restart.
+    ''' </summary>
+    Private Shared Sub ResetModules()
+        For Each t As Type In GetType(MainForm).Assembly.GetTypes()
+            If t.IsDefined(GetType(CompilerServices.StandardModuleAttribute), False) Then
+                For Each f As FieldInfo In t.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
+                    If Not f.IsLiteral And Not f.IsInitOnly Then f.SetValue(Nothing, If(f.FieldType.IsValueType, Activator.CreateInstance(f.FieldType), Nothing))
+                Next
+                If t.TypeInitializer IsNot Nothing Then t.TypeInitializer.Invoke(Nothing, Nothing)
+            End If
+        Next
+    End Sub
+
     Private Sub pump_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles pump.Tick
         For Each f As Form In Application.OpenForms
             If f.GetType() Is BoxType AndAlso f.Tag Is Nothing Then
@@ -73,7 +92,11 @@ Public Class ProgramRun
                 Messages.Add(BoxText(f))
             End If
         Next
-        If failure IsNot Nothing Or acting Then Return
+        If failure IsNot Nothing Then
+            EndAfterFailure()
+            Return
+        End If
+        If acting Then Return
         If DateTime.Now > deadline Then
             Dim open As New List(Of String)
             For Each f As Form In Application.OpenForms
@@ -108,15 +131,26 @@ Public Class ProgramRun
         Fail(e.Exception)
     End Sub
 
-    ''' <summary>Ends the program after a failure, closing every window it has open.</summary>
+    ''' <summary>Keeps the first failure; the next ticks end the program.</summary>
     Private Sub Fail(ByVal ex As Exception)
         If failure Is Nothing Then failure = ex
+    End Sub
+
+    ''' <summary>
+    ''' Ends the program after a failure: message boxes are answered No, dialogs cancelled and the
+    ''' main window closed.
+    ''' </summary>
+    Private Sub EndAfterFailure()
         ScheduleState.IsFirstRun = True
         For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
-            If f.Modal Then f.DialogResult = DialogResult.Cancel
-        Next
-        For Each f As Form In Application.OpenForms
-            If TypeOf f Is MainForm Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+            If f.GetType() Is BoxType Then
+                f.DialogResult = DialogResult.No
+            ElseIf TypeOf f Is MainForm Then
+                If Not closing Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                closing = True
+            ElseIf f.Modal Then
+                f.DialogResult = DialogResult.Cancel
+            End If
         Next
     End Sub
 

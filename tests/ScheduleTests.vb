@@ -80,4 +80,97 @@ Public Class ScheduleTests
         Assert.Equal({"9:00 P-5:00 A", "<<(overlap)", "<error>"}, cells.Skip(1).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub CutCopyAndPasteMoveAShiftAndTheTotalsFollowACut()
+        Dim run As New ProgramRun()
+        Dim cells() As String = Nothing
+        Dim total, payroll As String
+        run.PassTrialMessage()
+        AddEmployees(run, "Adams,Ann,,12.50")
+        OpenSchedule(run, "All", 1)
+        run.OnForm(Of MainForm)(Sub(m)
+                                    Dim s As SchedulerForm = CType(m.ActiveMdiChild, SchedulerForm)
+                                    EnterShift(s, 2, 2, "9+8")
+                                    ClickCell(s, 2, 2)
+                                    m.CopyItem.PerformClick()
+                                    ClickCell(s, 2, 3)
+                                    m.MenuItem16.PerformClick()
+                                    ClickCell(s, 2, 4)
+                                    ClickCell(s, 2, 2)
+                                    m.MenuItem14.PerformClick()
+                                    ClickCell(s, 2, 5)
+                                    ProgramRun.PressButton(m, 5)
+                                    ClickCell(s, 2, 6)
+                                    cells = {Cell(s, 2, 2), Cell(s, 2, 3), Cell(s, 2, 5)}
+                                    total = Cell(s, 2, 9)
+                                    payroll = s.PayValue.Text
+                                    s.Close()
+                                End Sub)
+        run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
+        run.ExitProgram()
+        run.Run()
+        Assert.Equal({"", "9:00 A-5:00 P", "9:00 A-5:00 P"}, cells)
+        Assert.Equal("16", total)
+        Assert.Equal("$200.00", payroll)
+    End Sub
+
+    <Fact>
+    Public Sub CellHeightButtonSwitchesRowsBetween30And15Pixels()
+        Dim run As New ProgramRun()
+        Dim heights As New List(Of Integer)
+        run.PassTrialMessage()
+        AddEmployees(run, "Adams,Ann,,12.50", "Brown,Bob,,10.00")
+        OpenSchedule(run, "All", 1)
+        run.OnForm(Of MainForm)(Sub(m)
+                                    Dim s As SchedulerForm = CType(m.ActiveMdiChild, SchedulerForm)
+                                    heights.Add(RowHeight(s, 2))
+                                    ProgramRun.PressButton(m, 7)
+                                    heights.Add(RowHeight(s, 2))
+                                    heights.Add(s.rtb1.Height)
+                                    ProgramRun.PressButton(m, 7)
+                                    heights.Add(RowHeight(s, 2))
+                                    s.Close()
+                                End Sub)
+        run.ExitProgram()
+        run.Run()
+        Assert.Equal({30, 15, 15, 30}, heights.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub SavedShiftsComeBackAfterARestartAndAClosedScheduleAsksToSave()
+        Dim first As New ProgramRun()
+        first.PassTrialMessage()
+        AddEmployees(first, "Adams,Ann,,12.50", "Brown,Bob,,10.00")
+        first.ExitProgram()
+        first.Run()
+
+        Dim second As New ProgramRun()
+        second.PassTrialMessage()
+        OpenSchedule(second, "All", 1)
+        second.OnForm(Of MainForm)(Sub(m)
+                                       Dim s As SchedulerForm = CType(m.ActiveMdiChild, SchedulerForm)
+                                       EnterShift(s, 2, 2, "9+8")
+                                       m.MenuItem21.PerformClick()
+                                       EnterShift(s, 3, 3, "10+6")
+                                       s.Close()
+                                   End Sub)
+        second.OnMessage("Do you want to save changes to the Schedule?", DialogResult.Cancel)
+        second.OnForm(Of SchedulerForm)(Sub(s) s.Close())
+        second.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
+        second.ExitProgram()
+        second.Run()
+
+        Dim third As New ProgramRun()
+        Dim cells() As String = Nothing
+        third.PassTrialMessage()
+        OpenSchedule(third, "All", 1)
+        third.OnForm(Of SchedulerForm)(Sub(s)
+                                           cells = {Cell(s, 2, 2), Cell(s, 3, 3), Cell(s, 2, 9)}
+                                           s.Close()
+                                       End Sub)
+        third.ExitProgram()
+        third.Run()
+        Assert.Equal({"9:00 A-6:00 P  (L1:00-2:00)", "", "8"}, cells)
+    End Sub
+
 End Class

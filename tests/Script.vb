@@ -86,6 +86,11 @@ Public Module GridScript
         ClickCell(s, row, If(col < 8, col + 1, 2))
     End Sub
 
+    ''' <summary>The height in pixels of a grid row as drawn.</summary>
+    Public Function RowHeight(ByVal s As SchedulerForm, ByVal row As Integer) As Integer
+        Return CInt(Invoke(s.mfgEmpSched, "RowTop", row + 1)) - CInt(Invoke(s.mfgEmpSched, "RowTop", row))
+    End Function
+
     Public Function Cell(ByVal s As SchedulerForm, ByVal row As Integer, ByVal col As Integer) As String
         Return s.mfgEmpSched.get_TextMatrix(row, col)
     End Function
