@@ -41,6 +41,29 @@ Public Class ProgramRun
             Sub(f) f.DialogResult = answer))
     End Sub
 
+    ''' <summary>Waits for Mono's file dialog, types the file name into it and presses Save or Open.</summary>
+    Public Sub OnFileDialog(ByVal fileName As String)
+        steps.Enqueue(New KeyValuePair(Of Func(Of Form), Action(Of Form))(
+            Function() LastOpen(Function(f) f.GetType().Name = "DialogForm"),
+            Sub(f)
+                For Each c As Control In AllControls(f)
+                    If TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = fileName
+                Next
+                For Each c As Control In AllControls(f)
+                    If TypeOf c Is Button AndAlso (c.Text.Replace("&", "") = "Save" Or c.Text.Replace("&", "") = "Open") Then CType(c, Button).PerformClick()
+                Next
+            End Sub))
+    End Sub
+
+    Private Shared Function AllControls(ByVal parent As Control) As List(Of Control)
+        Dim found As New List(Of Control)
+        For Each c As Control In parent.Controls
+            found.Add(c)
+            found.AddRange(AllControls(c))
+        Next
+        Return found
+    End Function
+
     ''' <summary>The start's own first steps: the trial message, then the main window.</summary>
     Public Sub PassTrialMessage()
         OnMessage("Trial period is over")

@@ -173,4 +173,86 @@ Public Class ScheduleTests
         Assert.Equal({"9:00 A-6:00 P  (L1:00-2:00)", "", "8"}, cells)
     End Sub
 
+    <Fact>
+    Public Sub ShiftPresetsAreListedPastedIntoTheCellAndKeptAfterARestart()
+        Dim run As New ProgramRun()
+        Dim listed() As String = Nothing
+        Dim pasted, shown As String
+        run.PassTrialMessage()
+        AddEmployees(run, "Adams,Ann,,12.50")
+        run.OnForm(Of MainForm)(Sub(m) m.MenuItem24.PerformClick())
+        run.OnForm(Of ShiftsForm)(Sub(f)
+                                      f.StartComboBox.SelectedIndex = 17
+                                      f.LengthUpDown.Value = 4
+                                      f.AddButton.PerformClick()
+                                      f.StartComboBox.SelectedIndex = 32
+                                      f.LengthUpDown.Value = 8
+                                      f.AddButton.PerformClick()
+                                      f.OkButton.PerformClick()
+                                  End Sub)
+        run.OnForm(Of MainForm)(Sub(m) m.MenuItem24.PerformClick())
+        run.OnForm(Of ShiftsForm)(Sub(f)
+                                      For i As Integer = 3 To 10
+                                          f.AddButton.PerformClick()
+                                      Next
+                                  End Sub)
+        run.OnMessage("The maximum number of Shifts is 9")
+        run.OnForm(Of ShiftsForm)(Sub(f) f.CancelFormButton.PerformClick())
+        OpenSchedule(run, "All", 1)
+        run.OnForm(Of MainForm)(Sub(m)
+                                    Dim s As SchedulerForm = CType(m.ActiveMdiChild, SchedulerForm)
+                                    ClickCell(s, 2, 2)
+                                    m.ToolBar1.Buttons(8).DropDownMenu.MenuItems(0).PerformClick()
+                                    ProgramRun.PressButton(m, 8)
+                                    pasted = s.rtb1.Text
+                                    ClickCell(s, 2, 3)
+                                    shown = Cell(s, 2, 2)
+                                    s.Close()
+                                End Sub)
+        run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
+        run.ExitProgram()
+        run.Run()
+        Assert.Equal("8.5+4.0", pasted)
+        Assert.Equal("8:30 A-12:30 P", shown)
+
+        Dim again As New ProgramRun()
+        again.PassTrialMessage()
+        again.OnForm(Of MainForm)(Sub(m)
+                                      listed = m.ToolBar1.Buttons(8).DropDownMenu.MenuItems.Cast(Of MenuItem)().Select(Function(i) i.Text).ToArray()
+                                      m.MenuItem9.PerformClick()
+                                  End Sub)
+        again.Run()
+        Assert.Equal({"1  8:30 A + 4.0hrs", "2  4:00 P + 8.0hrs"}, listed)
+    End Sub
+
+    <Fact>
+    Public Sub AWeekSavedAsTemplateFillsAnotherWeek()
+        Dim run As New ProgramRun()
+        Dim cells() As String = Nothing
+        Dim template As String = Path.Combine(run.Folder, "Templates", "week.bin")
+        run.PassTrialMessage()
+        AddEmployees(run, "Adams,Ann,,12.50", "Brown,Bob,,10.00")
+        OpenSchedule(run, "All", 1)
+        run.OnForm(Of MainForm)(Sub(m)
+                                    Dim s As SchedulerForm = CType(m.ActiveMdiChild, SchedulerForm)
+                                    EnterShift(s, 2, 2, "9+8")
+                                    EnterShift(s, 3, 4, "10+6")
+                                    m.MenuItem19.PerformClick()
+                                End Sub)
+        run.OnFileDialog(template)
+        run.OnForm(Of SchedulerForm)(Sub(s) s.Close())
+        run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
+        OpenSchedule(run, "All", 0)
+        run.OnForm(Of MainForm)(Sub(m) m.UseTemplateItem.PerformClick())
+        run.OnFileDialog(template)
+        run.OnForm(Of SchedulerForm)(Sub(s)
+                                         cells = {Cell(s, 2, 2), Cell(s, 3, 4), Cell(s, 3, 9)}
+                                         s.Close()
+                                     End Sub)
+        run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
+        run.ExitProgram()
+        run.Run()
+        Assert.Equal({"9:00 A-5:00 P", "10:00 A-4:00 P", "6"}, cells)
+    End Sub
+
 End Class
