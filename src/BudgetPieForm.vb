@@ -20,6 +20,9 @@ Public Class BudgetPieForm
         whichSlice = ScheduleState.TimeLabels.GetUpperBound(0)
         ReDim pie(whichSlice)
         ReDim dept(whichSlice)
+        ' One colour for each of the at most 9 departments, and the pie left of the legend.
+        iSlice = New Integer() {0, KnownColor.RoyalBlue, KnownColor.Orange, KnownColor.ForestGreen, KnownColor.Crimson, KnownColor.Gold, KnownColor.MediumPurple, KnownColor.Turquoise, KnownColor.SaddleBrown, KnownColor.HotPink}
+        rectProgress = New Rectangle(10, 10, 200, 200)
 
         For Each lof In ScheduleState.TimeValues
             ai = ai + lof

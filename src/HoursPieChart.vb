@@ -31,12 +31,32 @@ Public Class HoursPieChart
     Private startAngle As Single
     Private textSize As SizeF
 
+    Private Sub HoursPieChart_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        'make the arrays, fonts and colours, then count the hours
+        '--------------------------------------------------------
+        dayHours = New Single(7) {}
+        dayNames = New String(6) {}
+        sweepAngles = New Single(6) {}
+        percentText = New String(6) {}
+        textFont = New Font("Arial", 10)
+        headerFont = New Font("Arial", 10, FontStyle.Bold)
+        boxSize = textFont.Height
+        textBrush = Brushes.Black
+        sliceColors = New Integer() {KnownColor.RoyalBlue, KnownColor.Orange, KnownColor.ForestGreen, KnownColor.Crimson, KnownColor.Gold, KnownColor.MediumPurple, KnownColor.Turquoise}
+        sliceBrush = New SolidBrush(Color.Black)
+        pieBounds = New Rectangle(10, 10, 200, 200)
+        LoadArrays()
+    End Sub
+
     Private Sub ChartMenu_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChartMenu.Popup
         'build context menu
         '-----------------
+        ' Popup fires on every right-click, so the items are cleared first; with no hours there is
+        ' nothing to print or sort.
+        ChartMenu.MenuItems.Clear()
+        If totalHours = 0 Then Exit Sub
         ChartMenu.MenuItems.Add("Print HatchStyle", AddressOf Me.PrintHatchStyle)
         ChartMenu.MenuItems.Add("Sort by Hours", AddressOf Me.SortHours)
-        LoadArrays()
 
     End Sub
 
