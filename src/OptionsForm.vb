@@ -52,7 +52,7 @@ Public Class OptionsForm
         'set first day of week list box selection to user preference
         Me.DayListBox.SelectedIndex = (ScheduleState.ShiftHours(1) - 1)
         'set default schedule orientation
-        If ScheduleState.ShiftHours(2) = 1 Then Me.rbLandscape.Checked = True
+        If ScheduleState.ShiftHours(2) = 1 Then Me.rbLandscape.Checked = True Else Me.PortraitRadio.Checked = True
         'set purge after combo box selection to user preference
         Me.PurgeComboBox.SelectedIndex = ScheduleState.ShiftHours(7)
 
