@@ -17,6 +17,9 @@ Public Module Printed
         Dim found As New List(Of String)
         Dim deadline As DateTime = DateTime.Now.AddSeconds(60)
         Do
+            ' Mono hands a finished job to CUPS when its print surface is collected.
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
             Threading.Thread.Sleep(500)
             found.Clear()
             If Directory.Exists(PdfFolder) Then

@@ -41,16 +41,22 @@ Public Class ProgramRun
             Sub(f) f.DialogResult = answer))
     End Sub
 
-    ''' <summary>Waits for Mono's file dialog, types the file name into it and presses Save or Open.</summary>
-    Public Sub OnFileDialog(ByVal fileName As String)
+    ''' <summary>
+    ''' Waits for one of Mono's common dialogs (file, print), types the file name into it if one is
+    ''' given and presses its Save, Open, Print or OK button.
+    ''' </summary>
+    Public Sub OnCommonDialog(Optional ByVal fileName As String = Nothing)
         steps.Enqueue(New KeyValuePair(Of Func(Of Form), Action(Of Form))(
             Function() LastOpen(Function(f) f.GetType().Name = "DialogForm"),
             Sub(f)
                 For Each c As Control In AllControls(f)
-                    If TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = fileName
+                    If fileName IsNot Nothing AndAlso TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = fileName
                 Next
                 For Each c As Control In AllControls(f)
-                    If TypeOf c Is Button AndAlso (c.Text.Replace("&", "") = "Save" Or c.Text.Replace("&", "") = "Open") Then CType(c, Button).PerformClick()
+                    If TypeOf c Is Button AndAlso {"Save", "Open", "Print", "OK"}.Contains(c.Text.Replace("&", "")) Then
+                        CType(c, Button).PerformClick()
+                        Exit For
+                    End If
                 Next
             End Sub))
     End Sub
