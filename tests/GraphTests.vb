@@ -26,6 +26,7 @@ Public Class GraphTests
     <Fact>
     Public Sub EachGraphDrawsFromTheDataAndThePayrollAndHoursChartsSort()
         Dim run As New ProgramRun()
+        Dim earlier As HashSet(Of String) = Printed.Before()
         Dim shares() As String = Nothing, budgetColor As Color
         Dim coverage() As Short = Nothing
         Dim payNames() As String = Nothing, sortedPayNames() As String = Nothing
@@ -62,6 +63,7 @@ Public Class GraphTests
                                            payMenu = PopUp(f.ctmPrint)
                                            f.ctmPrint.MenuItems(1).PerformClick()
                                            sortedPayNames = CType(Field(f, "nameTitle"), String())
+                                           f.ctmPrint.MenuItems(0).PerformClick()
                                            f.Close()
                                        End Sub)
         run.OnForm(Of MainForm)(Sub(m) m.MenuItem29.PerformClick())
@@ -72,6 +74,7 @@ Public Class GraphTests
                                          hours = CType(Field(f, "dayHours"), Single()).ToArray()
                                          f.ChartMenu.MenuItems(1).PerformClick()
                                          sortedDays = CType(Field(f, "dayNames"), String())
+                                         f.ChartMenu.MenuItems(0).PerformClick()
                                          f.Close()
                                      End Sub)
         run.OnForm(Of SchedulerForm)(Sub(s) s.Close())
@@ -89,6 +92,10 @@ Public Class GraphTests
         Assert.Equal({"Print HatchStyle", "Sort by Hours"}, hoursMenus(1))
         Assert.Equal({16.0F, 8.0F, 0.0F}, hours.Take(3).ToArray())
         Assert.StartsWith("Monday", sortedDays(0))
+        Dim prints() As String = Printed.Since(earlier, 2)
+        Assert.Matches("Brown,B +\$450\.00", prints(0))
+        Assert.Matches("Monday.*16\.00", prints(1))
+        Assert.Contains("Total hours: 24.00", prints(1))
     End Sub
 
 End Class

@@ -67,4 +67,35 @@ Public Class PersonnelTests
         Assert.DoesNotContain("Adams", File.ReadAllText(Path.Combine(run.Folder, "Employees.dat")))
     End Sub
 
+    <Fact>
+    Public Sub PersonnelReportPrintsTheChosenEmployeesAndFields()
+        Dim run As New ProgramRun()
+        Dim earlier As HashSet(Of String) = Printed.Before()
+        run.PassTrialMessage()
+        AddDepartments(run, {"Bar", "Kitchen"}, {"500", "800"})
+        AddEmployees(run, "Adams,Ann,Bar,12.50", "Brown,Bob,Kitchen,10.00", "Cole,Cid,Bar,11.00")
+        run.OnForm(Of MainForm)(Sub(m) m.MenuItem17.PerformClick())
+        run.OnForm(Of EmployeeListForm)(Sub(l) l.btnPrint.PerformClick())
+        run.OnForm(Of EmployeeFieldsForm)(Sub(f)
+                                              f.clb1.SetItemChecked(1, False)
+                                              f.clb2.SetItemChecked(0, True)
+                                              f.clb2.SetItemChecked(9, True)
+                                              f.btnPrint.PerformClick()
+                                          End Sub)
+        run.OnForm(Of PrintPreviewDialog)(Sub(p)
+                                              p.Document.PrintController = New Drawing.Printing.StandardPrintController()
+                                              p.Document.Print()
+                                              p.Close()
+                                          End Sub)
+        run.OnForm(Of EmployeeFieldsForm)(Sub(f) f.btnClose.PerformClick())
+        run.OnForm(Of EmployeeListForm)(Sub(l) l.btnOK.PerformClick())
+        run.ExitProgram()
+        run.Run()
+        Dim report As String = Printed.Since(earlier, 1).Single()
+        Assert.Matches("Name +Department +PayRate", report)
+        Assert.Matches("Adams, ?Ann +Bar +12\.50", report)
+        Assert.Matches("Cole, ?Cid +Bar +11\.00", report)
+        Assert.DoesNotContain("Brown", report)
+    End Sub
+
 End Class
