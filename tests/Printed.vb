@@ -4,7 +4,7 @@
 ''' </summary>
 Public Module Printed
 
-    Private ReadOnly PdfFolder As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+    Private ReadOnly PdfFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
 
     ''' <summary>The PDF files there now, to tell the new ones later.</summary>
     Public Function Before() As HashSet(Of String)

@@ -255,4 +255,37 @@ Public Class ScheduleTests
         Assert.Equal({"9:00 A-5:00 P", "10:00 A-4:00 P", "6"}, cells)
     End Sub
 
+    ''' <summary>Points at the clock face, hour h on the inner ring, and clicks.</summary>
+    Private Shared Sub ClickClock(ByVal s As SchedulerForm, ByVal hour As Double)
+        Dim angle As Double = (hour + 0.15) * Math.PI / 6
+        Dim origin As Point = s.PointToScreen(s.ClockPictureBox.Location)
+        Cursor.Position = New Point(origin.X + 60 + CInt(40 * Math.Sin(angle)), origin.Y + 60 - CInt(40 * Math.Cos(angle)))
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(Control).GetMethod("OnMouseMove", flags).Invoke(s.ClockPictureBox, New Object() {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0)})
+        GetType(Control).GetMethod("OnClick", flags).Invoke(s.ClockPictureBox, New Object() {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub TheClockPicksAStartAndTheHours()
+        Dim run As New ProgramRun()
+        Dim shown As String = ""
+        run.PassTrialMessage()
+        AddEmployees(run, "Adams,Ann,,12.50")
+        OpenSchedule(run, "All", 1)
+        run.OnForm(Of MainForm)(Sub(m)
+                                    Dim s As SchedulerForm = CType(m.ActiveMdiChild, SchedulerForm)
+                                    ProgramRun.PressButton(m, 6)
+                                    ClickCell(s, 2, 3)
+                                    ClickClock(s, 9)
+                                    ClickClock(s, 8)
+                                    shown = Cell(s, 2, 3)
+                                    ProgramRun.PressButton(m, 6)
+                                    s.Close()
+                                End Sub)
+        run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
+        run.ExitProgram()
+        run.Run()
+        Assert.Equal("9:00 A-5:00 P", shown)
+    End Sub
+
 End Class
