@@ -275,6 +275,8 @@ Public Class EmployeeListForm
 
     Private Sub populateselectedempnoalltype()
         ScheduleState.ShiftLimit = -1
+        ' Sized for the largest possible match count, as in the normal view.
+        ReDim ScheduleState.DayCounts(ScheduleState.PrintWidth)
         For u = 1 To ScheduleState.PrintWidth
             ' if the department listed matches the item selected in the combobox
             ' then populate the listbox with the name of the employees that are in that department

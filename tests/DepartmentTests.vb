@@ -18,7 +18,7 @@ Public Class DepartmentTests
         Dim run As New ProgramRun()
         run.PassTrialMessage()
         AddDepartments(run, {"Bar", "Kitchen", "Hall"}, {"500", "800", "300"})
-        AddEmployees(run, "Adams,Ann,Hall,10.00")
+        AddEmployees(run, "Adams,Ann,Hall,10.00", "Brown,Bob,Hall,11.00")
         run.OnForm(Of MainForm)(Sub(m) m.DepartmentsItem.PerformClick())
         run.OnForm(Of DepartmentForm)(Sub(d)
                                           TypeInto(d.NewDeptTextBox, "bar")
@@ -41,9 +41,10 @@ Public Class DepartmentTests
                                       End Sub)
         run.OnMessage("Are you sure you want to delete Hall", DialogResult.Yes)
         run.OnForm(Of EmployeeListForm)(Sub(l)
-                                            Assert.Equal(1, l.EmployeeList.Items.Count)
+                                            Assert.Equal(2, l.EmployeeList.Items.Count)
                                             l.ComboBox1.SelectedIndex = l.ComboBox1.Items.IndexOf("Bar")
                                             l.EmployeeList.SetSelected(0, True)
+                                            l.EmployeeList.SetSelected(1, True)
                                             l.btnOK.PerformClick()
                                         End Sub)
         run.OnForm(Of DepartmentForm)(Sub(d) d.OkButton.PerformClick())
@@ -51,8 +52,8 @@ Public Class DepartmentTests
         run.Run()
         Assert.Equal(New String() {Nothing, "Kitchen", "Bar", "D4", "D5", "D6", "D7", "D8", "D9"}, ScheduleState.TimeLabels)
         Assert.Equal(900.0F, ScheduleState.TimeValues(1))
-        Assert.Equal("Bar", ScheduleState.EmployeeRecords(1).Phone)
-        Assert.Equal("Bar", ScheduleState.EmployeeNames(1).Split(","c)(4))
+        Assert.Equal({"Bar", "Bar"}, {ScheduleState.EmployeeRecords(1).Phone, ScheduleState.EmployeeRecords(2).Phone})
+        Assert.Equal("Bar", ScheduleState.EmployeeNames(2).Split(","c)(4))
     End Sub
 
 End Class
