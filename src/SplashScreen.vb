@@ -57,6 +57,7 @@ Partial Public Class SplashScreen
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Timer1.Enabled = False
         aWin.Enabled = True
+        Me.Hide()
         Me.Close()
     End Sub
 
