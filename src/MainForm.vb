@@ -532,8 +532,8 @@ Public Class MainForm
                 w.Write(PlacehoTemp(KrossCurr, 0, 0))
                 ste &= PlacehoTemp(KrossCurr, 0, 0).ToString & " | "
                 Schift = 1
-                ' A zero key ends a day's list. Schift = lTNS stops at the array size.
-                Do Until PlacehoTemp(KrossCurr, Schift, 0) = 0 Or Schift = lTNS
+                ' A zero key ends a day's list; Schift > lTNS stops after the array's last slot.
+                Do Until Schift > lTNS OrElse PlacehoTemp(KrossCurr, Schift, 0) = 0
                     w.Write(PlacehoTemp(KrossCurr, Schift, 0))
                     ste &= PlacehoTemp(KrossCurr, Schift, 0).ToString & " | "
                     If PlacehoTemp(KrossCurr, Schift, 4) = 0 Then

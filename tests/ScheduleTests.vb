@@ -236,7 +236,7 @@ Public Class ScheduleTests
         run.OnForm(Of MainForm)(Sub(m)
                                     Dim s As SchedulerForm = CType(m.ActiveMdiChild, SchedulerForm)
                                     EnterShift(s, 2, 2, "9+8")
-                                    EnterShift(s, 3, 4, "10+6")
+                                    EnterShift(s, 3, 2, "10+6")
                                     m.MenuItem19.PerformClick()
                                 End Sub)
         run.OnCommonDialog(template)
@@ -246,7 +246,7 @@ Public Class ScheduleTests
         run.OnForm(Of MainForm)(Sub(m) m.UseTemplateItem.PerformClick())
         run.OnCommonDialog(template)
         run.OnForm(Of SchedulerForm)(Sub(s)
-                                         cells = {Cell(s, 2, 2), Cell(s, 3, 4), Cell(s, 3, 9)}
+                                         cells = {Cell(s, 2, 2), Cell(s, 3, 2), Cell(s, 3, 9)}
                                          s.Close()
                                      End Sub)
         run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
