@@ -261,6 +261,7 @@ Partial Class MainForm
         Me.MenuItem3.Index = 5
         Me.MenuItem3.MdiList = True
         Me.MenuItem3.Text = "&Window"
+        Me.MenuItem3.Visible = False
         '
         'HelpMenu
         '
