@@ -94,6 +94,7 @@ Module ScheduleStartup
             ScheduleState.ShiftHours(1) = 2 'first day of week
             ScheduleState.ShiftHours(2) = 1
             ScheduleState.ShiftHours(3) = 1
+            ScheduleState.HasChanges = True
             ScheduleState.ShiftHours(4) = 0
             ScheduleState.ShiftHours(5) = 8
             ScheduleState.ShiftHours(6) = 4

@@ -84,8 +84,8 @@ Public Class GraphTests
 
         Assert.Equal({"0.0%", "75.0%", "25.0%"}, shares)
         Assert.Equal(Color.RoyalBlue.ToArgb(), budgetColor.ToArgb())
-        ' Quarter hours 36 to 51 one on duty, 52 to 67 two, 68 to 83 one.
-        Assert.Equal({0S, 1S, 2S, 1S, 0S}, {coverage(35), coverage(36), coverage(60), coverage(83), coverage(84)})
+        ' Adams on duty in quarter hours 36 to 71 less the lunch 52 to 55, Cole 52 to 87 less 68 to 71.
+        Assert.Equal({0S, 1S, 1S, 2S, 1S, 1S, 0S}, {coverage(35), coverage(36), coverage(53), coverage(60), coverage(69), coverage(87), coverage(88)})
         Assert.Equal({"Adams,A", "Brown,B", "Cole,C"}, payNames)
         Assert.Equal({"Print grayscale", "Sort by pay"}, payMenu)
         Assert.Equal({"Brown,B", "Adams,A", "Cole,C"}, sortedPayNames)

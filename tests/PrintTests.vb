@@ -44,7 +44,7 @@ Public Class PrintTests
         Dim pages() As String = Printed.Since(earlier, 3).Where(Function(p) p.Contains("Adams, Ann")).ToArray()
         Assert.InRange(pages.Length, 3, 4)
         For Each page As String In pages
-            Assert.Contains("9:00 A-5:00 P", page)
+            Assert.Contains("9:00 A-6:00", page)
             Assert.Contains("10:00 A-4:00", page)
             Assert.Contains("Monday", page)
         Next
@@ -82,11 +82,11 @@ Public Class PrintTests
         run.OnForm(Of SchedulerForm)(Sub(s) s.Close())
         run.ExitProgram()
         run.Run()
-        Assert.Equal({Nothing, "Adams,A+9:00A-5:00P", "Brown,B+10:00A-4:00P"}, lines.ToArray())
+        Assert.Equal({Nothing, "Adams,A+9:00A-6:00P+(L1:00-2:00)", "Brown,B+10:00A-4:00P"}, lines.ToArray())
         ' libgdiplus leaves out the names, which the code draws into a box one line high.
         Dim page As String = Printed.Since(earlier, 1).Single()
         Assert.Contains(Format(monday, "D"), page)
-        Assert.Matches("9:00A-5:00P\s+10:00A-4:00P", page)
+        Assert.Matches("9:00A-6:00P\s+\(L1:00-2:00\)\s+10:00A-4:00P", page)
     End Sub
 
 End Class

@@ -74,10 +74,10 @@ Public Class ScheduleTests
         run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
         run.ExitProgram()
         run.Run()
-        Assert.Equal("9:00 A-6:00 P", cells(0))
+        Assert.Equal("9:00 A-7:00 P  (L1:30-2:30)", cells(0))
         Assert.Equal("45", total)
         Assert.Equal("$593.75", payroll)
-        Assert.Equal({"9:00 P-5:00 A", "<<(overlap)", "<error>"}, cells.Skip(1).ToArray())
+        Assert.Equal({"9:00 P-6:00 A  (L1:00-2:00)", "<<(overlap)", "<error>"}, cells.Skip(1).ToArray())
     End Sub
 
     <Fact>
@@ -109,7 +109,7 @@ Public Class ScheduleTests
         run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
         run.ExitProgram()
         run.Run()
-        Assert.Equal({"", "9:00 A-5:00 P", "9:00 A-5:00 P"}, cells)
+        Assert.Equal({"", "9:00 A-6:00 P  (L1:00-2:00)", "9:00 A-6:00 P  (L1:00-2:00)"}, cells)
         Assert.Equal("16", total)
         Assert.Equal("$200.00", payroll)
     End Sub
@@ -252,7 +252,7 @@ Public Class ScheduleTests
         run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
         run.ExitProgram()
         run.Run()
-        Assert.Equal({"9:00 A-5:00 P", "10:00 A-4:00 P", "6"}, cells)
+        Assert.Equal({"9:00 A-6:00 P  (L1:00-2:00)", "10:00 A-4:00 P", "6"}, cells)
     End Sub
 
     ''' <summary>Points at the clock face, hour h on the inner ring, and clicks.</summary>
@@ -285,7 +285,7 @@ Public Class ScheduleTests
         run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
         run.ExitProgram()
         run.Run()
-        Assert.Equal("9:00 A-5:00 P", shown)
+        Assert.Equal("9:00 A-6:00 P  (L1:00-2:00)", shown)
     End Sub
 
 End Class

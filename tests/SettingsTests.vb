@@ -73,7 +73,7 @@ Public Class SettingsTests
         again.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
         again.ExitProgram()
         again.Run()
-        Assert.Equal({"9:00 A-5:00 P", "9:00 A-5:45 P  (L1:00-1:45)", "9:00 A-3:00 P", "9:00 A-5:45 P  (L1:00-1:45)"}, cells)
+        Assert.Equal({"9:00 A-6:00 P  (L1:00-2:00)", "9:00 A-5:45 P  (L1:00-1:45)", "9:00 A-3:00 P", "9:00 A-5:45 P  (L1:00-1:45)"}, cells)
         Assert.Equal({True, True, 7D, 45D}, shown)
     End Sub
 
