@@ -166,8 +166,9 @@ Public Class AvailabilityForm
         Next
         For j = 1 To 14
             If MinSelected(j) = 0 Then
-                ' When both slots are 0 the day is off. The end slot is blanked and skipped.
-                If MinSelected(j + 1) = 0 Then
+                ' When a start slot and its end are both 0 the day is off. The end slot is blanked
+                ' and skipped. An end slot of 0 is midnight.
+                If j Mod 2 = 1 AndAlso MinSelected(j + 1) = 0 Then
                     TimeSelected(j) = "Day Off"
                     TimeSelected(j + 1) = ""
                     j = j + 1
@@ -203,9 +204,12 @@ Public Class AvailabilityForm
     End Sub
     Private Sub DayOffButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DayOffButton.Click
         ctl.Text = "Day Off"
-        ' A 0 to 0 pair is read back as a day off on load.
+        ' A 0 to 0 pair is read back as a day off on load. A time picked next shows the other
+        ' slot as the midnight that 0 stands for.
         MinSelected(j) = 0
         MinSelected(j + 1) = 0
+        TimeSelected(j) = "Midnight"
+        TimeSelected(j + 1) = "Midnight"
     End Sub
     Private Sub FullAvailButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FullAvailButton.Click
         TimeSelected(j) = "Midnight"
