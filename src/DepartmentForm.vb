@@ -262,7 +262,8 @@ Public Class DepartmentForm
                     total += ScheduleState.TimeValues(loopIndex)
                 Next
                 ScheduleState.StatusLabel.Text = Format$(total, "$#,##0.00")
-            Else
+            ElseIf deptCount > 0 Then
+                ' With no department left there is no budget to show.
                 loopIndex = 1
                 ' The loop also stops on the last slot without a match, so the test below checks
                 ' again before updating the status label.
