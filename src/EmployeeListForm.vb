@@ -124,14 +124,13 @@ Public Class EmployeeListForm
             ' if employee is registered and timelogs are present then 
             empno = CType(ScheduleState.EmployeeRecords(selempdel).Email, Integer)
             If Not ScheduleState.ParentForm Is Nothing Then
-                ' make timelogs invisible
-                ScheduleState.PreviousControl.Visible = False
-
                 ' MinuteCounts(o) holds the employee number shown on grid row o, and the search
                 ' starts at row 2. When three grid rows remain the parent form is closed instead
                 ' of a row being removed.
                 For o = 2 To CShort(ScheduleState.MinuteCounts.GetUpperBound(0))
                     If ScheduleState.MinuteCounts(o) = empno And ScheduleState.ScheduleGrid.Rows > 3 Then
+                        ' make timelogs invisible while the row goes; OnClosing shows them again
+                        ScheduleState.PreviousControl.Visible = False
                         Dim f As Short
                         Dim l As Short
                         Dim i As Short
