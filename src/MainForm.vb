@@ -479,6 +479,7 @@ Public Class MainForm
             Dim lTNS As Short = ScheduleState.ScheduleGrid.Rows - 2
             Dim Sitefn As String
             Dim MIA As Short
+            Dim cellIndex As Short
             Dim WriteCount As Short
             Dim ste As String
             Dim w As BinaryWriter
@@ -513,11 +514,12 @@ Public Class MainForm
                     If ScheduleState.HourGrid(KrossCurr, clduh) <> 0 Then
                         PlacehoTemp(KrossCurr, Schift, 0) = ScheduleState.MinuteCounts(clduh)
                         ' CountTable index is 10 * row + day - 9, e.g. row 2, day 1 gives 12. It
-                        ' matches gg9 in UseTemplateItem_Click.
-                        ScheduleState.RowNumber = 10 * clduh + KrossCurr - 9
+                        ' matches gg9 in UseTemplateItem_Click. A local index leaves RowNumber on the
+                        ' current cell.
+                        cellIndex = 10 * clduh + KrossCurr - 9
                         MIA = 1
                         Do While MIA <= 4
-                            PlacehoTemp(KrossCurr, Schift, MIA) = ScheduleState.CountTable(ScheduleState.RowNumber, MIA)
+                            PlacehoTemp(KrossCurr, Schift, MIA) = ScheduleState.CountTable(cellIndex, MIA)
                             MIA += 1
                         Loop
 
@@ -874,7 +876,7 @@ Public Class MainForm
                     TLen = CInt(lgl(z))
 
                     ' Reads up to three more slot values, stopping at the next key so the outer
-                    ' loop handles it.
+                    ' loop handles it. A record of start and length alone clears the old lunch.
                     Do Until TLen > 100 Or cc6 = 5
                         ScheduleState.CountTable(gg9, cc6) = TLen
                         cc6 += 1
@@ -886,7 +888,7 @@ Public Class MainForm
                         TLen = CInt(lgl(z))
 
                     Loop
-                    If cc6 = 4 Then
+                    If cc6 = 3 Then
                         ScheduleState.CountTable(gg9, 3) = 0
                         ScheduleState.CountTable(gg9, 4) = 0
                     End If
@@ -973,9 +975,8 @@ Public Class MainForm
 #Region "Toolbar"
 
     Private Sub ShowEditBox()
-        ' When the current column is off screen, TopRow moves to the current row before the edit
-        ' box is placed.
-        If Not ScheduleState.ScheduleGrid.get_ColIsVisible(ScheduleState.StartTicks) Then
+        ' When the current row is off screen, TopRow moves to it before the edit box is placed.
+        If Not ScheduleState.ScheduleGrid.get_RowIsVisible(ScheduleState.EndTicks) Then
             ScheduleState.ScheduleGrid.TopRow = ScheduleState.EndTicks
 
         End If

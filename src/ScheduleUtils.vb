@@ -122,6 +122,8 @@ Module ScheduleUtils
         Dim I2 As Integer
         Dim SCN As Integer
         Dim sumRow, I3 As Integer
+        ' A local cell index leaves ScheduleState.RowNumber on the current cell.
+        Dim cellIndex As Integer
 
         ' Converting the Double to Integer rounds, so a start time past noon lands on the next
         ' day.
@@ -159,15 +161,15 @@ Module ScheduleUtils
 
                     ' Each grid row owns a block of ten CountTable rows, and the day picks one of
                     ' them. Row 2, day 1 gives 12; row 2, day 7 gives 18; row 3, day 1 gives 22.
-                    ScheduleState.RowNumber = 10 * SCN + I2 - 9
+                    cellIndex = 10 * SCN + I2 - 9
 
                     If dateMatch = True Then
                         dateMatch = False
                         ScheduleState.YearIndex = ScheduleState.YearIndex - 1
                         sumRow = 0
                         For I3 = 1 To 4
-                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, I3) = ScheduleState.CountTable(ScheduleState.RowNumber, I3)
-                            sumRow = sumRow + ScheduleState.CountTable(ScheduleState.RowNumber, I3)
+                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, I3) = ScheduleState.CountTable(cellIndex, I3)
+                            sumRow = sumRow + ScheduleState.CountTable(cellIndex, I3)
                         Next
                         ' When all four counts are zero, clearing the id frees the slot.
                         If sumRow = 0 Then ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = 0
@@ -180,7 +182,7 @@ Module ScheduleUtils
                         Loop
                         ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.MinuteCounts(SCN)
                         For I3 = 1 To 4
-                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, I3) = ScheduleState.CountTable(ScheduleState.RowNumber, I3)
+                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, I3) = ScheduleState.CountTable(cellIndex, I3)
                         Next
                     End If
 
@@ -195,10 +197,10 @@ Module ScheduleUtils
                     If ScheduleState.HourGrid(I2, SCN) <> 0.0! Then
 
                         ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.MinuteCounts(SCN)
-                        ScheduleState.RowNumber = 10 * SCN + I2 - 9
+                        cellIndex = 10 * SCN + I2 - 9
                         For I3 = 1 To 4
 
-                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, I3) = ScheduleState.CountTable(ScheduleState.RowNumber, I3)
+                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, I3) = ScheduleState.CountTable(cellIndex, I3)
                         Next
                         ScheduleState.YearIndex = ScheduleState.YearIndex + 1
                     End If
