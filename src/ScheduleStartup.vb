@@ -112,9 +112,10 @@ Module ScheduleStartup
         Dim t1 As Integer = 0
         ScheduleState.PrintWidth = 0
 
+        Dim fs As FileStream = Nothing
         Try
             Dim cs As CryptoStream
-            Dim fs As FileStream = ScheduleState.EmployeesFile.Open(FileMode.Open)
+            fs = ScheduleState.EmployeesFile.Open(FileMode.Open)
             Dim sr As StreamReader
             Dim Decrypt As ICryptoTransform = ScheduleState.Cipher.CreateDecryptor(ScheduleState.KeyBytes, ScheduleState.InitVector)
             cs = New CryptoStream(fs, Decrypt, CryptoStreamMode.Read)
@@ -179,6 +180,8 @@ Module ScheduleStartup
             End If
 
         Catch
+            ' A file that failed to decrypt is still open and is closed before it is replaced.
+            If Not fs Is Nothing Then fs.Close()
             ' The backup is restored only once, then the load is retried. blnBakEdits stops a
             ' second failure from recursing without end.
             If File.Exists("Employees.bak") And blnBakEdits = False Then
@@ -281,23 +284,25 @@ Module ScheduleStartup
 
             ' Values above 20000 are date serials, each followed by its smaller values. A date
             ' after the cut-off goes with its values to Muppet2.Dat, and an older one goes to
-            ' archives.dat.
+            ' archives.dat. A date of the other kind ends an inner loop and is read again.
             Do While fs1.Position <> fs1.Length
                 Line1 = objBr.ReadInt32
                 Select Case Line1
                     Case Is > checkInt
                         objBw.Write(Line1)
                         If Line1 < ScheduleState.TotalShifts Then ScheduleState.TotalShifts = Line1
-                        Do Until fs1.Position = fs1.Length Or Line1 < checkInt And Line1 > 20000
+                        Do Until fs1.Position = fs1.Length Or Line1 <= checkInt And Line1 >= 20000
                             Line1 = objBr.ReadInt32
                             If Line1 > checkInt Or Line1 < 20000 Then objBw.Write(Line1)
                         Loop
+                        If Line1 <= checkInt And Line1 >= 20000 Then fs1.Position -= 4
                     Case 20000 To checkInt
                         objArchivesBw.Write(Line1)
                         Do Until fs1.Position = fs1.Length Or Line1 > checkInt
                             Line1 = objBr.ReadInt32
                             If Line1 <= checkInt Then objArchivesBw.Write(Line1)
                         Loop
+                        If Line1 > checkInt Then fs1.Position -= 4
                 End Select
             Loop
             If fs2.Length <> 0 Then blnKeepSchedules = True
@@ -553,6 +558,10 @@ Module ScheduleStartup
                 fsOld.Close()
             End If
         Catch ex As Exception
+            ' The files of a failed read are closed first, so the retry can create OldSchedules.dat
+            ' again.
+            If Not fsSched Is Nothing Then fsSched.Close()
+            If Not fsOld Is Nothing Then fsOld.Close()
             ' The first failure retries from Schedules.bak after clearing partial counts. A second
             ' failure gives up and points TotalShifts at this week.
             If ScheduleState.SchedulesFileName = "Schedules.dat" Then
