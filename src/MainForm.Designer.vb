@@ -332,7 +332,7 @@ Partial Class MainForm
         '
         'Help1
         '
-        Me.Help1.HelpNamespace = "C:\Visual Studio Projects\EmpSched001a\bin\Belsarel.chm"
+        Me.Help1.HelpNamespace = "Belsarel.chm"
         '
         'MainForm
         '

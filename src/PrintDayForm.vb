@@ -18,11 +18,12 @@ Public Class PrintDayForm
 
     Private Sub fPDay_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Converts the VisualBasic first-day value to the MonthCalendar Day enum, which starts at
-        ' Monday = 0. Monday 2 becomes 0 and Saturday 7 becomes 5.
+        ' Monday = 0. Monday 2 becomes 0, Saturday 7 becomes 5, Sunday 1 becomes 6 and the
+        ' system setting 0 becomes Default, 7.
         If ShiftHours(1) = 1 Then
-            FirDay = 7
-        ElseIf ShiftHours(1) = 0 Then
             FirDay = 6
+        ElseIf ShiftHours(1) = 0 Then
+            FirDay = 7
         Else
             FirDay = CShort(ShiftHours(1)) - 2
         End If

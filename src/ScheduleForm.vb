@@ -45,12 +45,12 @@ Public Class ScheduleForm
 
             DateArray(ThisDiff) = DateAdd("d", DayOffset, ScheduleDate)
 
-            ' Week numbers count from 1 January of the week's own year, so a week in the next year
-            ' is numbered from that year.
+            ' Week numbers count from 1 January of the week's own year, so a week in the next or
+            ' the last year is numbered from that year.
             If DateArray(ThisDiff).Year = Now.Year Then
                 seOne = DateSerial(Now.Year, 1, 1)
             Else
-                seOne = DateSerial(Now.Year + 1, 1, 1)
+                seOne = DateSerial(DateArray(ThisDiff).Year, 1, 1)
             End If
 
             Ans = DateDiff(DateInterval.WeekOfYear, seOne, DateArray(ThisDiff), frsDay, FirstWeekOfYear.FirstFullWeek)

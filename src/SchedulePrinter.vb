@@ -147,7 +147,7 @@ Public Function PrintGridPreview(ByVal e As System.Array, ByVal f As System.Arra
     iSched = e.GetUpperBound(0)
     colRW0 = dy
 
-    ReDim SSHdrs(iSched), colrW(iSched), ary(i2)
+    ReDim SSHdrs(iSched), colrW(iSched), ary(i2 - 1)
 
     Array.Copy(e, SSHdrs, iSched)
     Array.Copy(f, colrW, iSched)
@@ -208,8 +208,9 @@ Private Sub SchedWeekPrintReport1(ByVal sender As Object, ByVal e As System.Draw
         g.DrawString(SSHdrs(icnt), Font1b, Brushes.Black, NameOldTop, topMargin)
         NameOldTop += colrW(icnt).Width + 2
     Next icnt
-    ' buf ends as the full header width and is the width of each shaded band.
-    buf = NameOldTop
+    ' buf is the full header width, less the left margin it started from, and is the width of
+    ' each shaded band.
+    buf = NameOldTop - leftMargin
     CntSSHdrs = 0
     ' Reset per page so every page starts with a shaded row; shading then alternates.
     OK = True

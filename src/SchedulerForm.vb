@@ -995,7 +995,7 @@ Public Class SchedulerForm
     End Sub
 
     Private Sub mfgEmpSched_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSFlexGridLib.DMSFlexGridEvents_KeyDownEvent) Handles mfgEmpSched.KeyDownEvent
-        If Not mfgEmpSched.get_ColIsVisible(ScheduleState.StartTicks) Then
+        If Not mfgEmpSched.get_RowIsVisible(ScheduleState.EndTicks) Then
             mfgEmpSched.TopRow = ScheduleState.EndTicks
         End If
 
