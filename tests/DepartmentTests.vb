@@ -56,4 +56,28 @@ Public Class DepartmentTests
         Assert.Equal("Bar", ScheduleState.EmployeeNames(2).Split(","c)(4))
     End Sub
 
+    <Fact>
+    Public Sub TheOpenSchedulesOnlyDepartmentIsRebudgetedThenDeleted()
+        Dim run As New ProgramRun()
+        run.PassTrialMessage()
+        AddDepartments(run, {"Bar"}, {"500"})
+        AddEmployees(run, "Adams,Ann,Bar,10.00")
+        OpenSchedule(run, "Bar", 1)
+        run.OnForm(Of MainForm)(Sub(m) m.DepartmentsItem.PerformClick())
+        run.OnForm(Of DepartmentForm)(Sub(d)
+                                          Pick(d, "Bar", "OnDoubleClick")
+                                          d.BudgetTextBox.Text = "900"
+                                          d.AddButton.PerformClick()
+                                          Pick(d, "Bar", "OnItemActivate")
+                                          d.DeleteButton.PerformClick()
+                                      End Sub)
+        run.OnMessage("Are you sure you want to delete Bar", DialogResult.Yes)
+        run.OnForm(Of DepartmentForm)(Sub(d) d.OkButton.PerformClick())
+        run.OnForm(Of SchedulerForm)(Sub(s) s.Close())
+        run.ExitProgram()
+        run.Run()
+        Assert.Equal(New String() {Nothing}, ScheduleState.TimeLabels)
+        Assert.Equal("", ScheduleState.EmployeeNames(1).Split(","c)(4))
+    End Sub
+
 End Class

@@ -6,6 +6,7 @@ Public Class ScheduleTests
         Dim run As New ProgramRun()
         Dim s As SchedulerForm = Nothing
         Dim offColor As Color, offText As String = ""
+        Dim editBoxShown As New List(Of Boolean)
         run.PassTrialMessage()
         run.OnForm(Of MainForm)(Sub(m) m.MenuItem2.PerformClick())
         run.OnMessage("You must add employees before you can start scheduling")
@@ -35,6 +36,18 @@ Public Class ScheduleTests
                                          ClickCell(f, 3, 2)
                                          offColor = f.mfgEmpSched.CellBackColor
                                          offText = f.ShiftValue.Text
+                                         editBoxShown.Add(f.rtb1.Visible)
+                                     End Sub)
+        ' Brown of the Kitchen, deleted while the Bar's schedule is open, has no row there.
+        run.OnForm(Of MainForm)(Sub(m) m.MenuItem17.PerformClick())
+        run.OnForm(Of EmployeeListForm)(Sub(l)
+                                            l.EmployeeList.SelectedIndex = 1
+                                            l.DelEmp.PerformClick()
+                                        End Sub)
+        run.OnMessage("Are you sure you want to delete Brown", DialogResult.Yes)
+        run.OnForm(Of EmployeeListForm)(Sub(l) l.btnOK.PerformClick())
+        run.OnForm(Of SchedulerForm)(Sub(f)
+                                         editBoxShown.Add(f.rtb1.Visible)
                                          f.Close()
                                      End Sub)
         run.ExitProgram()
@@ -46,6 +59,7 @@ Public Class ScheduleTests
         Assert.Equal("$500.00", s.BudgetValue.Text)
         Assert.Equal(Color.Salmon, offColor)
         Assert.Equal("Day Off", offText)
+        Assert.Equal({True, True}, editBoxShown.ToArray())
     End Sub
 
     <Fact>
@@ -160,17 +174,43 @@ Public Class ScheduleTests
         second.ExitProgram()
         second.Run()
 
+        ' A copy after File > Save still takes the current cell.
         Dim third As New ProgramRun()
         Dim cells() As String = Nothing
         third.PassTrialMessage()
         OpenSchedule(third, "All", 1)
-        third.OnForm(Of SchedulerForm)(Sub(s)
-                                           cells = {Cell(s, 2, 2), Cell(s, 3, 3), Cell(s, 2, 9)}
-                                           s.Close()
-                                       End Sub)
+        third.OnForm(Of MainForm)(Sub(m)
+                                      Dim s As SchedulerForm = CType(m.ActiveMdiChild, SchedulerForm)
+                                      cells = {Cell(s, 2, 2), Cell(s, 3, 3), Cell(s, 2, 9), ""}
+                                      ClickCell(s, 2, 2)
+                                      m.CopyItem.PerformClick()
+                                      m.MenuItem21.PerformClick()
+                                      m.CopyItem.PerformClick()
+                                      ClickCell(s, 2, 4)
+                                      m.MenuItem16.PerformClick()
+                                      ClickCell(s, 2, 5)
+                                      cells(3) = Cell(s, 2, 4)
+                                      s.Close()
+                                  End Sub)
+        third.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
         third.ExitProgram()
         third.Run()
-        Assert.Equal({"9:00 A-6:00 P  (L1:00-2:00)", "", "8"}, cells)
+        Assert.Equal({"9:00 A-6:00 P  (L1:00-2:00)", "", "8", "9:00 A-6:00 P  (L1:00-2:00)"}, cells)
+
+        ' A Schedules.dat cut short is read again from Schedules.bak.
+        Using damaged As New FileStream(Path.Combine(third.Folder, "Schedules.dat"), FileMode.Append)
+            damaged.Write({1, 2}, 0, 2)
+        End Using
+        Dim fourth As New ProgramRun()
+        fourth.PassTrialMessage()
+        OpenSchedule(fourth, "All", 1)
+        fourth.OnForm(Of SchedulerForm)(Sub(s)
+                                            cells = {Cell(s, 2, 2)}
+                                            s.Close()
+                                        End Sub)
+        fourth.ExitProgram()
+        fourth.Run()
+        Assert.Equal({"9:00 A-6:00 P  (L1:00-2:00)"}, cells)
     End Sub
 
     <Fact>
@@ -229,6 +269,7 @@ Public Class ScheduleTests
     Public Sub AWeekSavedAsTemplateFillsAnotherWeek()
         Dim run As New ProgramRun()
         Dim cells() As String = Nothing
+        Dim pasted As String = ""
         Dim template As String = Path.Combine(run.Folder, "Templates", "week.bin")
         run.PassTrialMessage()
         AddEmployees(run, "Adams,Ann,,12.50", "Brown,Bob,,10.00")
@@ -237,13 +278,27 @@ Public Class ScheduleTests
                                     Dim s As SchedulerForm = CType(m.ActiveMdiChild, SchedulerForm)
                                     EnterShift(s, 2, 2, "9+8")
                                     EnterShift(s, 3, 2, "10+6")
+                                    ClickCell(s, 2, 2)
                                     m.MenuItem19.PerformClick()
                                 End Sub)
         run.OnCommonDialog(template)
-        run.OnForm(Of SchedulerForm)(Sub(s) s.Close())
+        ' Copy and paste after the save still take the current cell.
+        run.OnForm(Of MainForm)(Sub(m)
+                                    Dim s As SchedulerForm = CType(m.ActiveMdiChild, SchedulerForm)
+                                    m.CopyItem.PerformClick()
+                                    ClickCell(s, 2, 4)
+                                    m.MenuItem16.PerformClick()
+                                    ClickCell(s, 2, 5)
+                                    pasted = Cell(s, 2, 4)
+                                    s.Close()
+                                End Sub)
         run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
+        ' The template's lunchless shift replaces one with a lunch.
         OpenSchedule(run, "All", 0)
-        run.OnForm(Of MainForm)(Sub(m) m.UseTemplateItem.PerformClick())
+        run.OnForm(Of MainForm)(Sub(m)
+                                    EnterShift(CType(m.ActiveMdiChild, SchedulerForm), 3, 2, "9+8")
+                                    m.UseTemplateItem.PerformClick()
+                                End Sub)
         run.OnCommonDialog(template)
         run.OnForm(Of SchedulerForm)(Sub(s)
                                          cells = {Cell(s, 2, 2), Cell(s, 3, 2), Cell(s, 3, 9)}
@@ -252,17 +307,14 @@ Public Class ScheduleTests
         run.OnMessage("Do you want to save changes to the Schedule?", DialogResult.No)
         run.ExitProgram()
         run.Run()
+        Assert.Equal("9:00 A-6:00 P  (L1:00-2:00)", pasted)
         Assert.Equal({"9:00 A-6:00 P  (L1:00-2:00)", "10:00 A-4:00 P", "6"}, cells)
     End Sub
 
     ''' <summary>Points at the clock face, hour h on the inner ring, and clicks.</summary>
     Private Shared Sub ClickClock(ByVal s As SchedulerForm, ByVal hour As Double)
-        Dim angle As Double = (hour + 0.15) * Math.PI / 6
-        Dim origin As Point = s.PointToScreen(s.ClockPictureBox.Location)
-        Cursor.Position = New Point(origin.X + 60 + CInt(40 * Math.Sin(angle)), origin.Y + 60 - CInt(40 * Math.Cos(angle)))
-        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        GetType(Control).GetMethod("OnMouseMove", flags).Invoke(s.ClockPictureBox, New Object() {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0)})
-        GetType(Control).GetMethod("OnClick", flags).Invoke(s.ClockPictureBox, New Object() {EventArgs.Empty})
+        PointAtClock(s, s.ClockPictureBox, hour, 40)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(s.ClockPictureBox, New Object() {EventArgs.Empty})
     End Sub
 
     <Fact>

@@ -47,6 +47,17 @@ Public Module Script
         run.OnForm(Of EmployeeListForm)(Sub(l) l.btnOK.PerformClick())
     End Sub
 
+    ''' <summary>
+    ''' Points at hour h of a clock face drawn around (60, 60) of its picture box, at the given
+    ''' distance from the centre, and moves the mouse there as the clock's handlers read it.
+    ''' </summary>
+    Public Sub PointAtClock(ByVal form As Form, ByVal clock As Control, ByVal hour As Double, ByVal radius As Integer)
+        Dim angle As Double = (hour + 0.15) * Math.PI / 6
+        Dim origin As Point = form.PointToScreen(clock.Location)
+        Cursor.Position = New Point(origin.X + 60 + CInt(radius * Math.Sin(angle)), origin.Y + 60 - CInt(radius * Math.Cos(angle)))
+        GetType(Control).GetMethod("OnMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(clock, New Object() {New MouseEventArgs(MouseButtons.None, 0, 0, 0, 0)})
+    End Sub
+
 End Module
 
 ''' <summary>

@@ -6,6 +6,7 @@ Public Class SettingsTests
         Dim run As New ProgramRun()
         Dim shown() As Object = Nothing
         run.PassTrialMessage()
+        AddEmployees(run, "Adams,Ann,,12.50")
         run.OnForm(Of MainForm)(Sub(m) m.MenuItem5.PerformClick())
         run.OnForm(Of OptionsForm)(Sub(o)
                                        o.DayListBox.SelectedIndex = 0
@@ -20,12 +21,18 @@ Public Class SettingsTests
         again.PassTrialMessage()
         again.OnForm(Of MainForm)(Sub(m) m.MenuItem5.PerformClick())
         again.OnForm(Of OptionsForm)(Sub(o)
-                                         shown = {o.DayListBox.Text, o.PortraitRadio.Checked, o.PurgeComboBox.Text}
+                                         shown = {o.DayListBox.Text, o.PortraitRadio.Checked, o.PurgeComboBox.Text, Nothing}
                                          o.Cncl.PerformClick()
                                      End Sub)
+        ' The day schedule's calendar starts its weeks on the same day.
+        again.OnForm(Of MainForm)(Sub(m) m.MenuItem25.PerformClick())
+        again.OnForm(Of PrintDayForm)(Sub(p)
+                                          shown(3) = p.mc1.FirstDayOfWeek
+                                          p.CloseButton.PerformClick()
+                                      End Sub)
         again.ExitProgram()
         again.Run()
-        Assert.Equal({"Sunday", True, "6 months"}, shown)
+        Assert.Equal({"Sunday", True, "6 months", Day.Sunday}, shown)
     End Sub
 
     <Fact>
