@@ -146,7 +146,7 @@ Public Class DepartmentForm
                 Call RefreshDepartments()
                 If deptCount > 1 Then
                     For loopIndex = 1 To ScheduleState.PrintWidth
-                        If ScheduleState.EmployeeRecords(loopIndex).Phone = ScheduleState.ExportPath Then
+                        If ScheduleState.EmployeeRecords(loopIndex).Department = ScheduleState.ExportPath Then
                             ' Decrementing keeps loopIndex below PrintWidth on a match. A loop
                             ' that finishes without one leaves PrintWidth + 1, so the test below
                             ' opens the form only when an employee still has the deleted
@@ -161,8 +161,8 @@ Public Class DepartmentForm
                     End If
                 ElseIf deptCount = 1 Then
                     For loopIndex = 1 To ScheduleState.PrintWidth
-                        If ScheduleState.EmployeeRecords(loopIndex).Phone <> ScheduleState.TimeLabels(1) Then
-                            ScheduleState.EmployeeRecords(loopIndex).Phone = ScheduleState.TimeLabels(1)
+                        If ScheduleState.EmployeeRecords(loopIndex).Department <> ScheduleState.TimeLabels(1) Then
+                            ScheduleState.EmployeeRecords(loopIndex).Department = ScheduleState.TimeLabels(1)
                             ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(loopIndex), ",")
                             ScheduleState.ShiftNames(4) = ScheduleState.TimeLabels(1)
                             ' Only the first 18 fields are joined back, so each record must split
@@ -172,7 +172,7 @@ Public Class DepartmentForm
                     Next loopIndex
                 ElseIf deptCount = 0 Then
                     For loopIndex = 1 To ScheduleState.PrintWidth
-                        ScheduleState.EmployeeRecords(loopIndex).Phone = vbNullString
+                        ScheduleState.EmployeeRecords(loopIndex).Department = vbNullString
                         ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(loopIndex), ",")
                         ScheduleState.ShiftNames(4) = vbNullString
                         ScheduleState.EmployeeNames(loopIndex) = String.Join(",", ScheduleState.ShiftNames, 0, 18)

@@ -64,7 +64,7 @@ Public Class EmployeeDetailsForm
                     ComboBox1.Text = s(ctlCurrent.TabIndex)
                 End If
             Next ctlCurrent
-            ScheduleState.SelectedEmployee = ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).City
+            ScheduleState.SelectedEmployee = ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Availability
             LeftButton.Select()
         ElseIf ScheduleState.PendingNote = "Add" Then
             Me.Text = "New Employee"
@@ -153,15 +153,15 @@ Public Class EmployeeDetailsForm
         If txtPay.Text = "" Then txtPay.Text = "0.00"
         '////////////////////
         If ScheduleState.PendingNote = "Add" Then
-            ' The new employee takes the next slot. PrintHeight supplies the new ID kept in Email
-            ' and in slot 3.
+            ' The new employee takes the next slot. PrintHeight supplies the new ID kept in
+            ' EmployeeId and in slot 3.
             ScheduleState.PrintWidth += 1S : ScheduleState.ShiftStart = ScheduleState.PrintWidth
             ReDim Preserve ScheduleState.EmployeeNames(ScheduleState.PrintWidth), ScheduleState.EmployeeRecords(ScheduleState.PrintWidth)
             ScheduleState.PrintHeight += 1S
             aEmp(3) = CStr(ScheduleState.PrintHeight)
-            ScheduleState.EmployeeRecords(ScheduleState.PrintWidth).Email = aEmp(3)
+            ScheduleState.EmployeeRecords(ScheduleState.PrintWidth).EmployeeId = aEmp(3)
         Else
-            aEmp(3) = ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Email
+            aEmp(3) = ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).EmployeeId
         End If
 
 
@@ -196,18 +196,18 @@ Public Class EmployeeDetailsForm
         Else
             If Not ScheduleState.ParentForm Is Nothing Then
                 Dim formerd As Boolean = False
-                Dim m4 As Integer = CInt(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Email)
+                Dim m4 As Integer = CInt(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).EmployeeId)
                 Dim pay As Single
                 ' A numeric stored pay means the employee was hourly. formerd flags a switch of
                 ' pay type. The old value must be read before it is overwritten below.
-                If IsNumeric(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Address) Then
+                If IsNumeric(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Pay) Then
                     If rbSalary.Checked Then formerd = True
-                    pay = CSng(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Address)
+                    pay = CSng(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Pay)
                 Else
                     If HourlyRadio.Checked Then formerd = True
-                    pay = CSng(Mid(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Address, 1, ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Address.Length - 1))
+                    pay = CSng(Mid(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Pay, 1, ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Pay.Length - 1))
                 End If
-                ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Address = aEmp(5)
+                ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Pay = aEmp(5)
 
                 If CSng(txtPay.Text) <> pay Or formerd Then
                     EmpTemp = 0

@@ -59,14 +59,14 @@ Public Class EmployeeFieldsForm
         'loop through all of the employees the first time they're displayed on the form
         For t = 1 To ScheduleState.PrintWidth
             'check to see if the current emp's dept = the dept selected by the user
-            If ScheduleState.EmployeeRecords(t).Phone = ScheduleState.ScheduleLabels(0) Or ScheduleState.ScheduleLabels(0) = "All" Then
+            If ScheduleState.EmployeeRecords(t).Department = ScheduleState.ScheduleLabels(0) Or ScheduleState.ScheduleLabels(0) = "All" Then
                 'if it is, set the blnAllChk variable to True
                 blnAllChk = True
             Else
                 blnAllChk = False
             End If
             'add the current name to the clb1 control, and return the Boolean value denoted by blnAllChk
-            clb1.Items.Add(ScheduleState.EmployeeRecords(t).Status, blnAllChk)
+            clb1.Items.Add(ScheduleState.EmployeeRecords(t).ListedName, blnAllChk)
         Next
     End Sub
 
@@ -116,7 +116,7 @@ Public Class EmployeeFieldsForm
                 'increment the rebuiltRows by 1
                 rebuiltRows = rebuiltRows + 1
                 'copy the name of the current emp into the corresponding element of the builtNames array
-                builtNames(rebuiltRows) = ScheduleState.EmployeeRecords(fldNum).Status
+                builtNames(rebuiltRows) = ScheduleState.EmployeeRecords(fldNum).ListedName
                 'break out the current employee's comma separated data into the ShiftNames array
                 ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(fldNum), ",")
                 'loop through all of the selected fields

@@ -36,7 +36,7 @@ Public Class EmployeeListForm
             ScheduleState.ShiftStart = ScheduleState.DayCounts(EmployeeList.SelectedIndex)
         End If
         EmployeeList.Select()
-        f.Text = "Employee-" & ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Status
+        f.Text = "Employee-" & ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).ListedName
         f.ShowDialog(Me)
     End Sub
 
@@ -85,7 +85,7 @@ Public Class EmployeeListForm
             For o = 0 To CShort(listboxselectedrowscollection.Count - 1)
                 ' DayCounts maps each selected list position to its record index.
                 Dim empindex As Short = ScheduleState.DayCounts(listboxselectedrowscollection.Item(o))
-                ScheduleState.EmployeeRecords(empindex).Phone = ComboBox1.Text
+                ScheduleState.EmployeeRecords(empindex).Department = ComboBox1.Text
                 replacedb(empindex)
             Next
             ' Reassigned employees no longer match ExportPath, so the rebuilt list shrinks. The
@@ -118,11 +118,11 @@ Public Class EmployeeListForm
         Dim empno As Integer
         ' The name is read now because the delete shifts the arrays and changes what selempdel
         ' points to.
-        lname = ScheduleState.EmployeeRecords(selempdel).Status
+        lname = ScheduleState.EmployeeRecords(selempdel).ListedName
         p = MsgBox("Are you sure you want to delete " & lname & " from the active payroll?", MsgBoxStyle.YesNoCancel)
         If p = MsgBoxResult.Yes Then
             ' if employee is registered and timelogs are present then 
-            empno = CType(ScheduleState.EmployeeRecords(selempdel).Email, Integer)
+            empno = CType(ScheduleState.EmployeeRecords(selempdel).EmployeeId, Integer)
             If Not ScheduleState.ParentForm Is Nothing Then
                 ' MinuteCounts(o) holds the employee number shown on grid row o, and the search
                 ' starts at row 2. When three grid rows remain the parent form is closed instead
@@ -218,13 +218,13 @@ Public Class EmployeeListForm
             End If
             If ComboBox1.SelectedIndex = 0 Then
                 selempdel = CShort(EmployeeList.SelectedIndex + 1)
-                rtb1.Text = ScheduleState.EmployeeRecords(selempdel).Phone & Chr(13)
+                rtb1.Text = ScheduleState.EmployeeRecords(selempdel).Department & Chr(13)
             Else
                 selempdel = ScheduleState.DayCounts(EmployeeList.SelectedIndex)
                 rtb1.Text = ""
             End If
-            rtb1.Text = rtb1.Text & ScheduleState.EmployeeRecords(selempdel).Department & " " & ScheduleState.EmployeeRecords(selempdel).Title & " " & ScheduleState.EmployeeRecords(selempdel).Name & Chr(13)
-            rtb1.Text = rtb1.Text & ScheduleState.EmployeeRecords(selempdel).Notes
+            rtb1.Text = rtb1.Text & ScheduleState.EmployeeRecords(selempdel).FirstName & " " & ScheduleState.EmployeeRecords(selempdel).MiddleInitial & " " & ScheduleState.EmployeeRecords(selempdel).LastName & Chr(13)
+            rtb1.Text = rtb1.Text & ScheduleState.EmployeeRecords(selempdel).ContactDetails
         End If
     End Sub
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
@@ -279,10 +279,10 @@ Public Class EmployeeListForm
         For u = 1 To ScheduleState.PrintWidth
             ' if the department listed matches the item selected in the combobox
             ' then populate the listbox with the name of the employees that are in that department
-            If ScheduleState.EmployeeRecords(u).Phone = ScheduleState.ExportPath Then
+            If ScheduleState.EmployeeRecords(u).Department = ScheduleState.ExportPath Then
                 ScheduleState.ShiftLimit = CShort(ScheduleState.ShiftLimit + 1)
 
-                EmployeeList.Items.Add(ScheduleState.EmployeeRecords(u).Status)
+                EmployeeList.Items.Add(ScheduleState.EmployeeRecords(u).ListedName)
                 ScheduleState.DayCounts(ScheduleState.ShiftLimit) = u
             End If
         Next
@@ -307,14 +307,14 @@ Public Class EmployeeListForm
         'select only those employeess registered in that department
         If ComboBox1.SelectedIndex = 0 Then
             For u = 1 To ScheduleState.PrintWidth
-                EmployeeList.Items.Add(ScheduleState.EmployeeRecords(u).Status)
+                EmployeeList.Items.Add(ScheduleState.EmployeeRecords(u).ListedName)
             Next u
         Else
             ScheduleState.ShiftLimit = -1
             For u = 1 To ScheduleState.PrintWidth
-                If ScheduleState.EmployeeRecords(u).Phone = ComboBox1.Text Then
+                If ScheduleState.EmployeeRecords(u).Department = ComboBox1.Text Then
                     ScheduleState.ShiftLimit = CShort(ScheduleState.ShiftLimit + 1)
-                    EmployeeList.Items.Add(ScheduleState.EmployeeRecords(u).Status)
+                    EmployeeList.Items.Add(ScheduleState.EmployeeRecords(u).ListedName)
                     ScheduleState.DayCounts(ScheduleState.ShiftLimit) = u
                 End If
             Next u

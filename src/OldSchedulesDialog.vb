@@ -48,8 +48,8 @@ Public Class OldSchedulesDialog
                     idx += 1
                 Next
                 For emp As Short = 1 To ScheduleState.PrintWidth
-                    If CInt(ScheduleState.EmployeeRecords(emp).Email) = empKey And dayNumber <> 0 Then
-                        line = ScheduleState.EmployeeRecords(emp).Name & "," & Mid(ScheduleState.EmployeeRecords(emp).Department, 1, 1)
+                    If CInt(ScheduleState.EmployeeRecords(emp).EmployeeId) = empKey And dayNumber <> 0 Then
+                        line = ScheduleState.EmployeeRecords(emp).LastName & "," & Mid(ScheduleState.EmployeeRecords(emp).FirstName, 1, 1)
                         line &= "+" & Format(TimeSerial(0, slots(0) * 15, 0), "h:mmt") & "-" & Format(TimeSerial(0, (slots(0) + slots(1) + slots(3)) * 15, 0), "h:mmt")
                         If slots(3) <> 0 Then
                             line &= "+(L" & Format(TimeSerial(0, slots(2) * 15, 0), "h:mm") & "-" & Format(TimeSerial(0, (slots(2) + slots(3)) * 15, 0), "h:mm") & ")"

@@ -112,9 +112,9 @@ Public Class PrintDayForm
                         cCount = 1
                         Ansb = False
                         Do Until Ansb Or cCount = SCells
-                            If DayHourCounts(CountRaw, CountDepart, 0) = CDbl(EmployeeRecords(cCount).Email) Then
+                            If DayHourCounts(CountRaw, CountDepart, 0) = CDbl(EmployeeRecords(cCount).EmployeeId) Then
                                 Ansb = True
-                                workstation = EmployeeRecords(cCount).Name & "," & Mid(EmployeeRecords(cCount).Department, 1, 1)
+                                workstation = EmployeeRecords(cCount).LastName & "," & Mid(EmployeeRecords(cCount).FirstName, 1, 1)
 
                                 ' Times are kept in 15-minute units. Start 32 gives 480 minutes,
                                 ' 8:00 with a one-letter AM/PM mark, and fields 2 + 4 of 32 + 2

@@ -215,24 +215,24 @@ Module ScheduleStartup
                 ' A record needs at least 18 comma fields. A shorter one throws, and the catch
                 ' leaves that record and all later ones unfilled. Fields 12–15 are not used.
                 ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(i), ",")
-                ScheduleState.EmployeeRecords(i).Name = ScheduleState.ShiftNames(0)
-                ScheduleState.EmployeeRecords(i).Department = ScheduleState.ShiftNames(1)
-                ScheduleState.EmployeeRecords(i).Title = ScheduleState.ShiftNames(2)
-                ScheduleState.EmployeeRecords(i).Email = ScheduleState.ShiftNames(3)
-                ScheduleState.EmployeeRecords(i).Phone = ScheduleState.ShiftNames(4)
-                ScheduleState.EmployeeRecords(i).Address = ScheduleState.ShiftNames(5)
-                ScheduleState.EmployeeRecords(i).City = ScheduleState.ShiftNames(6)
+                ScheduleState.EmployeeRecords(i).LastName = ScheduleState.ShiftNames(0)
+                ScheduleState.EmployeeRecords(i).FirstName = ScheduleState.ShiftNames(1)
+                ScheduleState.EmployeeRecords(i).MiddleInitial = ScheduleState.ShiftNames(2)
+                ScheduleState.EmployeeRecords(i).EmployeeId = ScheduleState.ShiftNames(3)
+                ScheduleState.EmployeeRecords(i).Department = ScheduleState.ShiftNames(4)
+                ScheduleState.EmployeeRecords(i).Pay = ScheduleState.ShiftNames(5)
+                ScheduleState.EmployeeRecords(i).Availability = ScheduleState.ShiftNames(6)
                 ScheduleState.EmployeeRecords(i).ZipCode = ScheduleState.ShiftNames(7)
-                ScheduleState.EmployeeRecords(i).Notes = ScheduleState.ShiftNames(8) & Chr(13)
-                ScheduleState.EmployeeRecords(i).Notes += ScheduleState.ShiftNames(9) & " "
-                ScheduleState.EmployeeRecords(i).Notes += ScheduleState.ShiftNames(10) & " "
-                ScheduleState.EmployeeRecords(i).Notes += ScheduleState.ShiftNames(11) & Chr(13)
+                ScheduleState.EmployeeRecords(i).ContactDetails = ScheduleState.ShiftNames(8) & Chr(13)
+                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.ShiftNames(9) & " "
+                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.ShiftNames(10) & " "
+                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.ShiftNames(11) & Chr(13)
                 If ScheduleState.ShiftNames(16) <> "" Then
-                    ScheduleState.EmployeeRecords(i).Notes += "(" & ScheduleState.ShiftNames(16) & ") "
+                    ScheduleState.EmployeeRecords(i).ContactDetails += "(" & ScheduleState.ShiftNames(16) & ") "
                 End If
-                ScheduleState.EmployeeRecords(i).Notes += ScheduleState.ShiftNames(17)
+                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.ShiftNames(17)
 
-                ScheduleState.EmployeeRecords(i).Status = ScheduleState.EmployeeRecords(i).Name & "," & ScheduleState.EmployeeRecords(i).Department & " " & ScheduleState.EmployeeRecords(i).Title
+                ScheduleState.EmployeeRecords(i).ListedName = ScheduleState.EmployeeRecords(i).LastName & "," & ScheduleState.EmployeeRecords(i).FirstName & " " & ScheduleState.EmployeeRecords(i).MiddleInitial
             Next
         Catch
             Return Nothing
@@ -519,7 +519,7 @@ Module ScheduleStartup
                         ' an id missing from EmployeeRecords are skipped.
                         blnEmpFound = False
                         For empCtr = 1 To ScheduleState.PrintWidth
-                            If intVal = ScheduleState.EmployeeRecords(empCtr).Email Then
+                            If intVal = ScheduleState.EmployeeRecords(empCtr).EmployeeId Then
                                 blnEmpFound = True
                                 Exit For
                             End If

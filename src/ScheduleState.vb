@@ -7,21 +7,20 @@ Imports System.Security.Cryptography
 Module ScheduleState
 
     ''' <summary>
-    ''' One employee as ParseEmployeeRecords splits it: Name is the last name, Department the first
-    ''' name, Email the employee key, Phone the department, Address the pay, City the availability
-    ''' and Status the name as listed.
+    ''' One employee as ParseEmployeeRecords splits it. ContactDetails joins the address, city,
+    ''' state, zip code and phone fields; ListedName is the name as listed.
     ''' </summary>
     Public Structure EmployeeRecord
-        Public Name As String
+        Public LastName As String
+        Public FirstName As String
+        Public MiddleInitial As String
+        Public EmployeeId As String
         Public Department As String
-        Public Title As String
-        Public Email As String
-        Public Phone As String
-        Public Address As String
-        Public City As String
+        Public Pay As String
+        Public Availability As String
         Public ZipCode As String
-        Public Notes As String
-        Public Status As String
+        Public ContactDetails As String
+        Public ListedName As String
     End Structure
 
 #Region "Files"

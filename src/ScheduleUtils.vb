@@ -69,36 +69,36 @@ Module ScheduleUtils
         selectedIndex = ScheduleState.ShiftStart
         ScheduleState.IsSaved = True
         ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(selectedIndex), ",", -1)
-        ScheduleState.EmployeeRecords(selectedIndex).Name = ScheduleState.ShiftNames(0)
-        ScheduleState.EmployeeRecords(selectedIndex).Department = ScheduleState.ShiftNames(1)
-        ScheduleState.EmployeeRecords(selectedIndex).Title = ScheduleState.ShiftNames(2)
-        ScheduleState.EmployeeRecords(selectedIndex).Phone = ScheduleState.ShiftNames(4)
-        ScheduleState.EmployeeRecords(selectedIndex).Address = ScheduleState.ShiftNames(5)
-        ScheduleState.EmployeeRecords(selectedIndex).City = ScheduleState.ShiftNames(6)
+        ScheduleState.EmployeeRecords(selectedIndex).LastName = ScheduleState.ShiftNames(0)
+        ScheduleState.EmployeeRecords(selectedIndex).FirstName = ScheduleState.ShiftNames(1)
+        ScheduleState.EmployeeRecords(selectedIndex).MiddleInitial = ScheduleState.ShiftNames(2)
+        ScheduleState.EmployeeRecords(selectedIndex).Department = ScheduleState.ShiftNames(4)
+        ScheduleState.EmployeeRecords(selectedIndex).Pay = ScheduleState.ShiftNames(5)
+        ScheduleState.EmployeeRecords(selectedIndex).Availability = ScheduleState.ShiftNames(6)
         ScheduleState.EmployeeRecords(selectedIndex).ZipCode = ScheduleState.ShiftNames(7)
-        ' Notes gets three lines separated by vbCr: field 8, then fields 9 to 11 joined by spaces,
-        ' then the optional field 16 in brackets followed by field 17.
-        ScheduleState.EmployeeRecords(selectedIndex).Notes = ScheduleState.ShiftNames(8) & vbCr
-        ScheduleState.EmployeeRecords(selectedIndex).Notes = ScheduleState.EmployeeRecords(selectedIndex).Notes & ScheduleState.ShiftNames(9) & " "
-        ScheduleState.EmployeeRecords(selectedIndex).Notes = ScheduleState.EmployeeRecords(selectedIndex).Notes & ScheduleState.ShiftNames(10) & " "
-        ScheduleState.EmployeeRecords(selectedIndex).Notes = ScheduleState.EmployeeRecords(selectedIndex).Notes & ScheduleState.ShiftNames(11) & vbCr
-        If ScheduleState.ShiftNames(16) <> "" Then ScheduleState.EmployeeRecords(selectedIndex).Notes = ScheduleState.EmployeeRecords(selectedIndex).Notes & "(" & ScheduleState.ShiftNames(16) & ") "
-        ScheduleState.EmployeeRecords(selectedIndex).Notes = ScheduleState.EmployeeRecords(selectedIndex).Notes & ScheduleState.ShiftNames(17)
+        ' ContactDetails gets three lines separated by vbCr: field 8, then fields 9 to 11 joined by
+        ' spaces, then the optional field 16 in brackets followed by field 17.
+        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.ShiftNames(8) & vbCr
+        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.ShiftNames(9) & " "
+        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.ShiftNames(10) & " "
+        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.ShiftNames(11) & vbCr
+        If ScheduleState.ShiftNames(16) <> "" Then ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & "(" & ScheduleState.ShiftNames(16) & ") "
+        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.ShiftNames(17)
 
 
-        ' Status reads like "Name, Department Title" and is the text added to the list.
-        ScheduleState.EmployeeRecords(selectedIndex).Status = ScheduleState.EmployeeRecords(selectedIndex).Name & ", " & ScheduleState.EmployeeRecords(selectedIndex).Department & " " & ScheduleState.EmployeeRecords(selectedIndex).Title
+        ' ListedName reads like "LastName, FirstName MiddleInitial" and is the text added to the list.
+        ScheduleState.EmployeeRecords(selectedIndex).ListedName = ScheduleState.EmployeeRecords(selectedIndex).LastName & ", " & ScheduleState.EmployeeRecords(selectedIndex).FirstName & " " & ScheduleState.EmployeeRecords(selectedIndex).MiddleInitial
 
         If ScheduleState.PendingNote = "Add" Then
             ' A new entry is listed only when the filter label matches or is "All".
             If ScheduleState.ScheduleLabels(0) = ScheduleState.ScheduleLabels(1) Or ScheduleState.ScheduleLabels(0) = "All" Then
-                eventSetter1.Items.Add(ScheduleState.EmployeeRecords(selectedIndex).Status)
+                eventSetter1.Items.Add(ScheduleState.EmployeeRecords(selectedIndex).ListedName)
             End If
         Else
             ' Moves focus back one control, writes the notes into it, then returns focus to the
             ' list.
             ScheduleState.MainForm.SelectNextControl(eventSetter1, False, False, True, True)
-            ScheduleState.MainForm.ActiveControl.Text = ScheduleState.EmployeeRecords(selectedIndex).Notes
+            ScheduleState.MainForm.ActiveControl.Text = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails
 
             eventSetter1.Select()
 

@@ -392,24 +392,24 @@ Public Class SchedulerForm
 
         'Fill the grid with employee information
         For empIndex = 1 To ScheduleState.PrintWidth
-            If ScheduleState.EmployeeRecords(empIndex).Phone = ScheduleState.ScheduleTitle Or ScheduleState.ScheduleTitle = "All" Then
+            If ScheduleState.EmployeeRecords(empIndex).Department = ScheduleState.ScheduleTitle Or ScheduleState.ScheduleTitle = "All" Then
                 ' TextArray numbers cells row by row with ten columns, so this is column 0 of the
                 ' next employee row, and the job title goes in column 1.
                 cellIndex = (10 * ScheduleState.RowCount) + 10
                 With mfgEmpSched
-                    .set_TextArray(cellIndex, ScheduleState.EmployeeRecords(empIndex).Name)
-                    .set_TextArray(cellIndex + 1, ScheduleState.EmployeeRecords(empIndex).Department)
+                    .set_TextArray(cellIndex, ScheduleState.EmployeeRecords(empIndex).LastName)
+                    .set_TextArray(cellIndex + 1, ScheduleState.EmployeeRecords(empIndex).FirstName)
                 End With
-                ScheduleState.MinuteCounts(ScheduleState.RowCount + 1) = CInt(ScheduleState.EmployeeRecords(empIndex).Email)
+                ScheduleState.MinuteCounts(ScheduleState.RowCount + 1) = CInt(ScheduleState.EmployeeRecords(empIndex).EmployeeId)
 
                 ' A rate that is not a number costs no hourly pay. With its last character
                 ' dropped, a numeric rest is added as a fixed amount.
-                If IsNumeric(ScheduleState.EmployeeRecords(empIndex).Address) Then
-                    ScheduleState.HourGrid(8, ScheduleState.RowCount + 1) = CSng(ScheduleState.EmployeeRecords(empIndex).Address)
+                If IsNumeric(ScheduleState.EmployeeRecords(empIndex).Pay) Then
+                    ScheduleState.HourGrid(8, ScheduleState.RowCount + 1) = CSng(ScheduleState.EmployeeRecords(empIndex).Pay)
                 Else
                     ScheduleState.HourGrid(8, ScheduleState.RowCount + 1) = 0
 
-                    ScheduleState.ReportText = Mid(ScheduleState.EmployeeRecords(empIndex).Address, 1, (ScheduleState.EmployeeRecords(empIndex).Address.Length - 1))
+                    ScheduleState.ReportText = Mid(ScheduleState.EmployeeRecords(empIndex).Pay, 1, (ScheduleState.EmployeeRecords(empIndex).Pay.Length - 1))
 
                     If IsNumeric(ScheduleState.ReportText) Then
                         ScheduleState.HourTotals(ScheduleState.RowCount + 1) = CSng(ScheduleState.ReportText)
@@ -417,7 +417,7 @@ Public Class SchedulerForm
                     End If
                 End If
 
-                availability(ScheduleState.RowCount + 1) = ScheduleState.EmployeeRecords(empIndex).City
+                availability(ScheduleState.RowCount + 1) = ScheduleState.EmployeeRecords(empIndex).Availability
 
                 ScheduleState.RowCount = ScheduleState.RowCount + 1
             End If

@@ -52,7 +52,7 @@ Public Class DepartmentTests
         run.Run()
         Assert.Equal(New String() {Nothing, "Kitchen", "Bar", "D4", "D5", "D6", "D7", "D8", "D9"}, ScheduleState.TimeLabels)
         Assert.Equal(900.0F, ScheduleState.TimeValues(1))
-        Assert.Equal({"Bar", "Bar"}, {ScheduleState.EmployeeRecords(1).Phone, ScheduleState.EmployeeRecords(2).Phone})
+        Assert.Equal({"Bar", "Bar"}, {ScheduleState.EmployeeRecords(1).Department, ScheduleState.EmployeeRecords(2).Department})
         Assert.Equal("Bar", ScheduleState.EmployeeNames(2).Split(","c)(4))
     End Sub
 

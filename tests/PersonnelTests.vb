@@ -82,8 +82,8 @@ Public Class PersonnelTests
         again.ExitProgram()
         again.Run()
         Assert.Equal(New String() {"Adams,Ann ", "Cole,Cid "}, allNames)
-        Assert.Equal("11.00", ScheduleState.EmployeeRecords(2).Address)
-        Assert.Equal("0096000000960096009600963600", ScheduleState.EmployeeRecords(1).City)
+        Assert.Equal("11.00", ScheduleState.EmployeeRecords(2).Pay)
+        Assert.Equal("0096000000960096009600963600", ScheduleState.EmployeeRecords(1).Availability)
         Assert.Equal({"9:00 AM to Midnight", "9:00 AM to Midnight"}, saturday.ToArray())
         Assert.DoesNotContain("Adams", File.ReadAllText(Path.Combine(run.Folder, "Employees.dat")))
 
@@ -93,7 +93,7 @@ Public Class PersonnelTests
         restored.PassTrialMessage()
         restored.ExitProgram()
         restored.Run()
-        Assert.Equal({"Adams", "Cole"}, {ScheduleState.EmployeeRecords(1).Name, ScheduleState.EmployeeRecords(2).Name})
+        Assert.Equal({"Adams", "Cole"}, {ScheduleState.EmployeeRecords(1).LastName, ScheduleState.EmployeeRecords(2).LastName})
     End Sub
 
     <Fact>
