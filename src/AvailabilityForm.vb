@@ -155,13 +155,13 @@ Public Class AvailabilityForm
     ''' on every day, which is full availability.
     ''' </summary>
     Private Sub AvailabilityForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If ScheduleState.SelectedEmployee = "" Then
-            ScheduleState.SelectedEmployee = "0096009600960096009600960096"
+        If ScheduleState.EditedAvailability = "" Then
+            ScheduleState.EditedAvailability = "0096009600960096009600960096"
         End If
         Dim mins As Integer
         Dim pos As Short = 1
         For j = 1 To 14
-            MinSelected(j) = CInt(Mid(ScheduleState.SelectedEmployee, pos, 2))
+            MinSelected(j) = CInt(Mid(ScheduleState.EditedAvailability, pos, 2))
             pos = pos + 2
         Next
         For j = 1 To 14
@@ -271,9 +271,9 @@ Public Class AvailabilityForm
     ''' </summary>
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
         Dim P As Short = 1
-        ScheduleState.SelectedEmployee = ""
+        ScheduleState.EditedAvailability = ""
         For k As Short = 1 To 13 Step 2
-            ScheduleState.SelectedEmployee = ScheduleState.SelectedEmployee & Format(MinSelected(k), "00") & Format(MinSelected(k + 1), "00")
+            ScheduleState.EditedAvailability = ScheduleState.EditedAvailability & Format(MinSelected(k), "00") & Format(MinSelected(k + 1), "00")
             P = P + 1
         Next
         Me.Close()

@@ -15,16 +15,16 @@ Public Class BudgetPieForm
     Private Sub fGraphs1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim by As Single
 
-        ' pie and dept get one entry per TimeLabels slot, so TimeValues must not hold more values
-        ' than that or idx runs past the end.
-        whichSlice = ScheduleState.TimeLabels.GetUpperBound(0)
+        ' pie and dept get one entry per DepartmentNames slot, so DepartmentBudgets must not hold
+        ' more values than that or idx runs past the end.
+        whichSlice = ScheduleState.DepartmentNames.GetUpperBound(0)
         ReDim pie(whichSlice)
         ReDim dept(whichSlice)
         ' One colour for each of the at most 9 departments, and the pie left of the legend.
         iSlice = New Integer() {0, KnownColor.RoyalBlue, KnownColor.Orange, KnownColor.ForestGreen, KnownColor.Crimson, KnownColor.Gold, KnownColor.MediumPurple, KnownColor.Turquoise, KnownColor.SaddleBrown, KnownColor.HotPink}
         rectProgress = New Rectangle(10, 10, 200, 200)
 
-        For Each lof In ScheduleState.TimeValues
+        For Each lof In ScheduleState.DepartmentBudgets
             ai = ai + lof
         Next
 
@@ -35,7 +35,7 @@ Public Class BudgetPieForm
         If ai = 0 Then Exit Sub
 
         'calculate the percentage of each department and convert that to degrees
-        For Each lof In ScheduleState.TimeValues
+        For Each lof In ScheduleState.DepartmentBudgets
             ' Each share becomes degrees of the circle, e.g. 30 of 120 hours gives 90 degrees and
             ' "25.0%", since the % format multiplies by 100.
             pie(idx) = (360.0! * lof) / ai
@@ -78,7 +78,7 @@ Public Class BudgetPieForm
             myBrush.Color = myColor
             g.FillRectangle(myBrush, ateIt, h, r, r)
             g.DrawString(dept(sliceIdx), font1, Brushes.Black, ateIt + 100, h)
-            g.DrawString(ScheduleState.TimeLabels(sliceIdx), font1, Brushes.Black, ateIt + r, h)
+            g.DrawString(ScheduleState.DepartmentNames(sliceIdx), font1, Brushes.Black, ateIt + r, h)
 
             ' Angles run clockwise from the x axis, so starting at -90 puts the first slice at
             ' twelve o'clock and each slice starts where the last ended.

@@ -24,14 +24,14 @@ Public Class DepartmentForm
     Private Sub DepartmentForm_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ' Slot 0 is unused, so the upper bound equals the department count. An array holding only
         ' slot 0 gives 0.
-        deptCount = CShort(ScheduleState.TimeLabels.GetUpperBound(0))
+        deptCount = CShort(ScheduleState.DepartmentNames.GetUpperBound(0))
         ' Create ListView1 containg list of available departments
         DeptListView.Activation = System.Windows.Forms.ItemActivation.OneClick
         DeptListView.Columns.Add("Department", 80, HorizontalAlignment.Left)
         DeptListView.Columns.Add("Budget", 70, HorizontalAlignment.Right)
-        If ScheduleState.TimeLabels.Length <> 1 Then
-            Array.Copy(ScheduleState.TimeLabels, 1, deptNames, 1, deptCount)
-            Array.Copy(ScheduleState.TimeValues, 1, deptBudgets, 1, deptCount)
+        If ScheduleState.DepartmentNames.Length <> 1 Then
+            Array.Copy(ScheduleState.DepartmentNames, 1, deptNames, 1, deptCount)
+            Array.Copy(ScheduleState.DepartmentBudgets, 1, deptBudgets, 1, deptCount)
             For loopIndex = 1 To deptCount
                 budgetText = Format$(deptBudgets(loopIndex), "$#,##0.00")
                 DeptListView.Items.Add(deptNames(loopIndex))
@@ -129,7 +129,7 @@ Public Class DepartmentForm
             If answer = MsgBoxResult.Yes Then
                 ' The deleted name is kept here because the employee scan below compares against
                 ' it after the row is gone.
-                ScheduleState.ExportPath = DeptListView.Items(selectedIndex).Text
+                ScheduleState.DeletedDepartment = DeptListView.Items(selectedIndex).Text
                 DeptListView.Items.RemoveAt(selectedIndex)
                 ' Rows are 0-based and slots 1-based, so row selectedIndex sits in slot
                 ' selectedIndex + 1. Example: 4 departments, delete row 1: slots 2 and 3 take the
@@ -145,37 +145,37 @@ Public Class DepartmentForm
                 ' departments.
                 Call RefreshDepartments()
                 If deptCount > 1 Then
-                    For loopIndex = 1 To ScheduleState.PrintWidth
-                        If ScheduleState.EmployeeRecords(loopIndex).Department = ScheduleState.ExportPath Then
-                            ' Decrementing keeps loopIndex below PrintWidth on a match. A loop
-                            ' that finishes without one leaves PrintWidth + 1, so the test below
+                    For loopIndex = 1 To ScheduleState.EmployeeCount
+                        If ScheduleState.EmployeeRecords(loopIndex).Department = ScheduleState.DeletedDepartment Then
+                            ' Decrementing keeps loopIndex below EmployeeCount on a match. A loop
+                            ' that finishes without one leaves EmployeeCount + 1, so the test below
                             ' opens the form only when an employee still has the deleted
                             ' department.
                             loopIndex = loopIndex - 1
                             Exit For
                         End If
                     Next loopIndex
-                    If loopIndex < ScheduleState.PrintWidth Then
+                    If loopIndex < ScheduleState.EmployeeCount Then
                         Dim updateForm As New EmployeeListForm()
                         updateForm.ShowDialog(Me)
                     End If
                 ElseIf deptCount = 1 Then
-                    For loopIndex = 1 To ScheduleState.PrintWidth
-                        If ScheduleState.EmployeeRecords(loopIndex).Department <> ScheduleState.TimeLabels(1) Then
-                            ScheduleState.EmployeeRecords(loopIndex).Department = ScheduleState.TimeLabels(1)
-                            ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(loopIndex), ",")
-                            ScheduleState.ShiftNames(4) = ScheduleState.TimeLabels(1)
+                    For loopIndex = 1 To ScheduleState.EmployeeCount
+                        If ScheduleState.EmployeeRecords(loopIndex).Department <> ScheduleState.DepartmentNames(1) Then
+                            ScheduleState.EmployeeRecords(loopIndex).Department = ScheduleState.DepartmentNames(1)
+                            ScheduleState.RecordFields = Split(ScheduleState.EmployeeLines(loopIndex), ",")
+                            ScheduleState.RecordFields(4) = ScheduleState.DepartmentNames(1)
                             ' Only the first 18 fields are joined back, so each record must split
                             ' into at least 18 fields.
-                            ScheduleState.EmployeeNames(loopIndex) = String.Join(",", ScheduleState.ShiftNames, 0, 18)
+                            ScheduleState.EmployeeLines(loopIndex) = String.Join(",", ScheduleState.RecordFields, 0, 18)
                         End If
                     Next loopIndex
                 ElseIf deptCount = 0 Then
-                    For loopIndex = 1 To ScheduleState.PrintWidth
+                    For loopIndex = 1 To ScheduleState.EmployeeCount
                         ScheduleState.EmployeeRecords(loopIndex).Department = vbNullString
-                        ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(loopIndex), ",")
-                        ScheduleState.ShiftNames(4) = vbNullString
-                        ScheduleState.EmployeeNames(loopIndex) = String.Join(",", ScheduleState.ShiftNames, 0, 18)
+                        ScheduleState.RecordFields = Split(ScheduleState.EmployeeLines(loopIndex), ",")
+                        ScheduleState.RecordFields(4) = vbNullString
+                        ScheduleState.EmployeeLines(loopIndex) = String.Join(",", ScheduleState.RecordFields, 0, 18)
                     Next loopIndex
                 End If
             End If
@@ -236,30 +236,30 @@ Public Class DepartmentForm
         ' ReDim without Preserve empties both shared arrays, so they must be refilled from the
         ' local copies. Sizing them to deptCount keeps slot 0 unused and the upper bound equal to
         ' the count, which the Load handler relies on.
-        ReDim ScheduleState.TimeLabels(deptCount), ScheduleState.TimeValues(deptCount)
+        ReDim ScheduleState.DepartmentNames(deptCount), ScheduleState.DepartmentBudgets(deptCount)
         ' Must update base arrays because of Array.Sort:
-        Array.Copy(deptNames, 1, ScheduleState.TimeLabels, 1, deptCount)
-        Array.Copy(deptBudgets, 1, ScheduleState.TimeValues, 1, deptCount)
+        Array.Copy(deptNames, 1, ScheduleState.DepartmentNames, 1, deptCount)
+        Array.Copy(deptBudgets, 1, ScheduleState.DepartmentBudgets, 1, deptCount)
         ' Sorts the budgets ascending and moves each name with its budget, then both reverses give
         ' descending order. Example: 500, 1200, 800 becomes 1200, 800, 500. Equal budgets may come
         ' out in either order.
-        Array.Sort(ScheduleState.TimeValues, ScheduleState.TimeLabels, 1, deptCount)
-        Array.Reverse(ScheduleState.TimeValues, 1, deptCount)
-        Array.Reverse(ScheduleState.TimeLabels, 1, deptCount)
+        Array.Sort(ScheduleState.DepartmentBudgets, ScheduleState.DepartmentNames, 1, deptCount)
+        Array.Reverse(ScheduleState.DepartmentBudgets, 1, deptCount)
+        Array.Reverse(ScheduleState.DepartmentNames, 1, deptCount)
         ' Copy into LOCAL arrays
-        Array.Copy(ScheduleState.TimeLabels, 1, deptNames, 1, deptCount)
-        Array.Copy(ScheduleState.TimeValues, 1, deptBudgets, 1, deptCount)
+        Array.Copy(ScheduleState.DepartmentNames, 1, deptNames, 1, deptCount)
+        Array.Copy(ScheduleState.DepartmentBudgets, 1, deptBudgets, 1, deptCount)
         DeptListView.Items.Clear()
         For loopIndex = 1 To deptCount
-            budgetText = Format$(ScheduleState.TimeValues(loopIndex), "$#,##0.00")
-            DeptListView.Items.Add(ScheduleState.TimeLabels(loopIndex))
+            budgetText = Format$(ScheduleState.DepartmentBudgets(loopIndex), "$#,##0.00")
+            DeptListView.Items.Add(ScheduleState.DepartmentNames(loopIndex))
             DeptListView.Items.Item(loopIndex - 1).SubItems.Add(budgetText)
         Next
         If budgetChanged Then
             Dim total As Single = 0
             If ScheduleState.ScheduleTitle = "All" Then
                 For loopIndex = 1 To deptCount
-                    total += ScheduleState.TimeValues(loopIndex)
+                    total += ScheduleState.DepartmentBudgets(loopIndex)
                 Next
                 ScheduleState.StatusLabel.Text = Format$(total, "$#,##0.00")
             ElseIf deptCount > 0 Then
@@ -267,8 +267,8 @@ Public Class DepartmentForm
                 loopIndex = 1
                 ' The loop also stops on the last slot without a match, so the test below checks
                 ' again before updating the status label.
-                Do Until ScheduleState.TimeLabels(loopIndex) = ScheduleState.ScheduleTitle Or loopIndex = deptCount : loopIndex += 1 : Loop
-                If ScheduleState.TimeLabels(loopIndex) = ScheduleState.ScheduleTitle Then ScheduleState.StatusLabel.Text = Format$(ScheduleState.TimeValues(loopIndex), "$#,##0.00")
+                Do Until ScheduleState.DepartmentNames(loopIndex) = ScheduleState.ScheduleTitle Or loopIndex = deptCount : loopIndex += 1 : Loop
+                If ScheduleState.DepartmentNames(loopIndex) = ScheduleState.ScheduleTitle Then ScheduleState.StatusLabel.Text = Format$(ScheduleState.DepartmentBudgets(loopIndex), "$#,##0.00")
             End If
             budgetChanged = False
         End If

@@ -33,25 +33,25 @@ Public Class EmployeeDetailsForm
     Private Sub frmEmpPers_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Only slot 0 exists, so there are no departments to pick. Otherwise the list starts at 1
         ' and slot 0 is skipped.
-        If ScheduleState.TimeLabels.Length = 1 Then
+        If ScheduleState.DepartmentNames.Length = 1 Then
             ComboBox1.Enabled = False
             Deptlbl.ForeColor = Color.Gray
         Else
             Dim d As Short
-            For d = 1 To CShort(ScheduleState.TimeLabels.GetUpperBound(0))
-                ComboBox1.Items.Add(ScheduleState.TimeLabels(d))
+            For d = 1 To CShort(ScheduleState.DepartmentNames.GetUpperBound(0))
+                ComboBox1.Items.Add(ScheduleState.DepartmentNames(d))
             Next d
         End If
-        If ScheduleState.PendingNote = "Edit" Then
+        If ScheduleState.DetailsMode = "Edit" Then
             LeftButton.Text = "OK"
             btnMiddle.Visible = False
-            LNametxt.Text = ScheduleState.EmployeeNames(ScheduleState.ShiftStart)
+            LNametxt.Text = ScheduleState.EmployeeLines(ScheduleState.SelectedRecord)
             s = LNametxt.Text.Split(","c)
             ' A pay field that isn't numeric carries the trailing "S" salary marker, for example
             ' "450.00S" becomes "450.00" with Weekly Salary checked.
             If Not IsNumeric(s(5)) Then
-                ScheduleState.ReportText = Mid(s(5), 1, s(5).Length - 1)
-                If IsNumeric(ScheduleState.ReportText) Then s(5) = ScheduleState.ReportText
+                ScheduleState.SalaryText = Mid(s(5), 1, s(5).Length - 1)
+                If IsNumeric(ScheduleState.SalaryText) Then s(5) = ScheduleState.SalaryText
                 rbSalary.Checked = True
             End If
 
@@ -64,21 +64,21 @@ Public Class EmployeeDetailsForm
                     ComboBox1.Text = s(ctlCurrent.TabIndex)
                 End If
             Next ctlCurrent
-            ScheduleState.SelectedEmployee = ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Availability
+            ScheduleState.EditedAvailability = ScheduleState.EmployeeRecords(ScheduleState.SelectedRecord).Availability
             LeftButton.Select()
-        ElseIf ScheduleState.PendingNote = "Add" Then
+        ElseIf ScheduleState.DetailsMode = "Add" Then
             Me.Text = "New Employee"
-            If ScheduleState.TimeLabels.GetUpperBound(0) <= 0 Then
+            If ScheduleState.DepartmentNames.GetUpperBound(0) <= 0 Then
                 ComboBox1.Enabled = False
-            ElseIf ScheduleState.ScheduleLabels(0) <> "All" Then
-                ComboBox1.Text = ScheduleState.ScheduleLabels(0)
+            ElseIf ScheduleState.DepartmentFilter(0) <> "All" Then
+                ComboBox1.Text = ScheduleState.DepartmentFilter(0)
             Else
                 ComboBox1.SelectedIndex = 0
             End If
             LeftButton.Text = "Add"
             btnMiddle.Text = "Close"
             HireDateTextBox.Text = Format(Now, "M/d/yy")
-            ScheduleState.SelectedEmployee = "0096009600960096009600960096"
+            ScheduleState.EditedAvailability = "0096009600960096009600960096"
         End If
     End Sub
     Private Sub ACodetxt_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ACodetxt.KeyPress
@@ -119,8 +119,8 @@ Public Class EmployeeDetailsForm
     End Sub
     Private Sub btnLeft_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeftButton.Click
         addEmp()
-        ' In Add mode the form stays open for the next entry unless PrintWidth has reached 60.
-        If ScheduleState.PrintWidth >= 60 Then Me.Close()
+        ' In Add mode the form stays open for the next entry unless EmployeeCount has reached 60.
+        If ScheduleState.EmployeeCount >= 60 Then Me.Close()
     End Sub
 
     Private Sub btnRight_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RightButton.Click
@@ -141,7 +141,7 @@ Public Class EmployeeDetailsForm
     End Sub
     Private Sub addEmp()
         Dim avail As String
-        Dim lStr As ListBox = DirectCast(ScheduleState.MainForm.ActiveControl, ListBox)
+        Dim lStr As ListBox = DirectCast(ScheduleState.EmployeeListWindow.ActiveControl, ListBox)
         avail = ""
         ScheduleState.IsSaved = True
         If FirstNameTextBox.Text = "" Or LNametxt.Text = "" Then
@@ -152,16 +152,16 @@ Public Class EmployeeDetailsForm
         okay = True
         If txtPay.Text = "" Then txtPay.Text = "0.00"
         '////////////////////
-        If ScheduleState.PendingNote = "Add" Then
-            ' The new employee takes the next slot. PrintHeight supplies the new ID kept in
+        If ScheduleState.DetailsMode = "Add" Then
+            ' The new employee takes the next slot. LastEmployeeId supplies the new ID kept in
             ' EmployeeId and in slot 3.
-            ScheduleState.PrintWidth += 1S : ScheduleState.ShiftStart = ScheduleState.PrintWidth
-            ReDim Preserve ScheduleState.EmployeeNames(ScheduleState.PrintWidth), ScheduleState.EmployeeRecords(ScheduleState.PrintWidth)
-            ScheduleState.PrintHeight += 1S
-            aEmp(3) = CStr(ScheduleState.PrintHeight)
-            ScheduleState.EmployeeRecords(ScheduleState.PrintWidth).EmployeeId = aEmp(3)
+            ScheduleState.EmployeeCount += 1S : ScheduleState.SelectedRecord = ScheduleState.EmployeeCount
+            ReDim Preserve ScheduleState.EmployeeLines(ScheduleState.EmployeeCount), ScheduleState.EmployeeRecords(ScheduleState.EmployeeCount)
+            ScheduleState.LastEmployeeId += 1S
+            aEmp(3) = CStr(ScheduleState.LastEmployeeId)
+            ScheduleState.EmployeeRecords(ScheduleState.EmployeeCount).EmployeeId = aEmp(3)
         Else
-            aEmp(3) = ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).EmployeeId
+            aEmp(3) = ScheduleState.EmployeeRecords(ScheduleState.SelectedRecord).EmployeeId
         End If
 
 
@@ -178,14 +178,14 @@ Public Class EmployeeDetailsForm
         Next ctlCurrent
 
         If aEmp(0) = "" Or aEmp(1) = "" Then Exit Sub
-        aEmp(6) = ScheduleState.SelectedEmployee
+        aEmp(6) = ScheduleState.EditedAvailability
         ' The "S" suffix on the pay field is what Load and the pay comparison below use to tell
         ' salary from hourly.
         If rbSalary.Checked Then aEmp(5) &= "S"
-        ScheduleState.EmployeeNames(ScheduleState.ShiftStart) = String.Join(",", aEmp)
+        ScheduleState.EmployeeLines(ScheduleState.SelectedRecord) = String.Join(",", aEmp)
 
-        ScheduleState.ScheduleLabels(1) = ComboBox1.Text
-        If ScheduleState.PendingNote = "Add" Then
+        ScheduleState.DepartmentFilter(1) = ComboBox1.Text
+        If ScheduleState.DetailsMode = "Add" Then
             For Each ctlCurrent In Me.Controls
                 ' Clears the form for the next new employee, keeping the hourly default and
                 ' today's hire date.
@@ -196,18 +196,18 @@ Public Class EmployeeDetailsForm
         Else
             If Not ScheduleState.ParentForm Is Nothing Then
                 Dim formerd As Boolean = False
-                Dim m4 As Integer = CInt(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).EmployeeId)
+                Dim m4 As Integer = CInt(ScheduleState.EmployeeRecords(ScheduleState.SelectedRecord).EmployeeId)
                 Dim pay As Single
                 ' A numeric stored pay means the employee was hourly. formerd flags a switch of
                 ' pay type. The old value must be read before it is overwritten below.
-                If IsNumeric(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Pay) Then
+                If IsNumeric(ScheduleState.EmployeeRecords(ScheduleState.SelectedRecord).Pay) Then
                     If rbSalary.Checked Then formerd = True
-                    pay = CSng(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Pay)
+                    pay = CSng(ScheduleState.EmployeeRecords(ScheduleState.SelectedRecord).Pay)
                 Else
                     If HourlyRadio.Checked Then formerd = True
-                    pay = CSng(Mid(ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Pay, 1, ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Pay.Length - 1))
+                    pay = CSng(Mid(ScheduleState.EmployeeRecords(ScheduleState.SelectedRecord).Pay, 1, ScheduleState.EmployeeRecords(ScheduleState.SelectedRecord).Pay.Length - 1))
                 End If
-                ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).Pay = aEmp(5)
+                ScheduleState.EmployeeRecords(ScheduleState.SelectedRecord).Pay = aEmp(5)
 
                 If CSng(txtPay.Text) <> pay Or formerd Then
                     EmpTemp = 0

@@ -57,9 +57,9 @@ Public Class EmployeeFieldsForm
         'dimension the chooseFlds array
         ReDim Preserve chooseFlds(10)
         'loop through all of the employees the first time they're displayed on the form
-        For t = 1 To ScheduleState.PrintWidth
+        For t = 1 To ScheduleState.EmployeeCount
             'check to see if the current emp's dept = the dept selected by the user
-            If ScheduleState.EmployeeRecords(t).Department = ScheduleState.ScheduleLabels(0) Or ScheduleState.ScheduleLabels(0) = "All" Then
+            If ScheduleState.EmployeeRecords(t).Department = ScheduleState.DepartmentFilter(0) Or ScheduleState.DepartmentFilter(0) = "All" Then
                 'if it is, set the blnAllChk variable to True
                 blnAllChk = True
             Else
@@ -117,8 +117,8 @@ Public Class EmployeeFieldsForm
                 rebuiltRows = rebuiltRows + 1
                 'copy the name of the current emp into the corresponding element of the builtNames array
                 builtNames(rebuiltRows) = ScheduleState.EmployeeRecords(fldNum).ListedName
-                'break out the current employee's comma separated data into the ShiftNames array
-                ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(fldNum), ",")
+                'break out the current employee's comma separated data into the RecordFields array
+                ScheduleState.RecordFields = Split(ScheduleState.EmployeeLines(fldNum), ",")
                 'loop through all of the selected fields
                 For fileFldNum = 0 To selFlds.GetUpperBound(0)
                     'increment the rebuiltRows variable by 1
@@ -129,11 +129,11 @@ Public Class EmployeeFieldsForm
                     If selFlds(fileFldNum) = 17 Then
                         'when we're second through the loop we want to print the state
                         'therefore, add 1 to the index of variables in the names array
-                        builtNames(rebuiltRows) = ScheduleState.ShiftNames(selFlds(fileFldNum) - 1) + " " + ScheduleState.ShiftNames(selFlds(fileFldNum))
+                        builtNames(rebuiltRows) = ScheduleState.RecordFields(selFlds(fileFldNum) - 1) + " " + ScheduleState.RecordFields(selFlds(fileFldNum))
                     Else
                         ' Field numbers are 1-based, so field f sits at split element f - 1;
                         ' for example, Department (5) reads element 4.
-                        builtNames(rebuiltRows) = ScheduleState.ShiftNames(selFlds(fileFldNum) - 1)
+                        builtNames(rebuiltRows) = ScheduleState.RecordFields(selFlds(fileFldNum) - 1)
                     End If
                 Next
             Next

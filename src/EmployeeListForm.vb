@@ -26,17 +26,17 @@ Public Class EmployeeListForm
 
     Private Sub EditEmp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditEmp.Click
         Dim f As New EmployeeDetailsForm
-        ScheduleState.PendingNote = "Edit"
-        ScheduleState.MainForm = Windows.Forms.Form.ActiveForm
+        ScheduleState.DetailsMode = "Edit"
+        ScheduleState.EmployeeListWindow = Windows.Forms.Form.ActiveForm
         ' In the "All" view list position n is record n + 1, because EmployeeRecords starts at 1.
-        ' Filtered views look the record up through DayCounts instead.
+        ' Filtered views look the record up through ListedRecords instead.
         If ComboBox1.SelectedIndex = 0 Then
-            ScheduleState.ShiftStart = CShort(EmployeeList.SelectedIndex + 1)
+            ScheduleState.SelectedRecord = CShort(EmployeeList.SelectedIndex + 1)
         Else
-            ScheduleState.ShiftStart = ScheduleState.DayCounts(EmployeeList.SelectedIndex)
+            ScheduleState.SelectedRecord = ScheduleState.ListedRecords(EmployeeList.SelectedIndex)
         End If
         EmployeeList.Select()
-        f.Text = "Employee-" & ScheduleState.EmployeeRecords(ScheduleState.ShiftStart).ListedName
+        f.Text = "Employee-" & ScheduleState.EmployeeRecords(ScheduleState.SelectedRecord).ListedName
         f.ShowDialog(Me)
     End Sub
 
@@ -45,7 +45,7 @@ Public Class EmployeeListForm
         If Owner.Text = "Departments" Then
             emplistoriginally = True
         End If
-        ScheduleState.MainForm = Me
+        ScheduleState.EmployeeListWindow = Me
         If emplistoriginally = True Then
             ' change styling
             FormBorderStyle = Windows.Forms.FormBorderStyle.None
@@ -55,10 +55,10 @@ Public Class EmployeeListForm
             btnPrint.Visible = False
             EmployeeList.SelectionMode = SelectionMode.MultiSimple
             ComboBox1.SelectedItem = 1
-            rtb1.Text = "These employees worked in " & ScheduleState.ExportPath & ". Their department need to be reassigned"
+            rtb1.Text = "These employees worked in " & ScheduleState.DeletedDepartment & ". Their department need to be reassigned"
         Else
-            ' PrintWidth is the employee count, and adding stops at 60.
-            If ScheduleState.PrintWidth >= 60 Then
+            ' Adding stops at 60 employees.
+            If ScheduleState.EmployeeCount >= 60 Then
                 AddEmp.Enabled = False
             End If
             ' "All" must be added first so it sits at index 0, which every handler treats as the
@@ -66,12 +66,12 @@ Public Class EmployeeListForm
             ComboBox1.Items.Add("All")
         End If
 
-        If ScheduleState.TimeLabels.Length = 1 Then
+        If ScheduleState.DepartmentNames.Length = 1 Then
             ComboBox1.Enabled = False
         Else
-            ' The loop starts at 1, so TimeLabels(0) never becomes a filter entry.
-            For u = 1 To CShort(ScheduleState.TimeLabels.GetUpperBound(0))
-                ComboBox1.Items.Add(ScheduleState.TimeLabels(u))
+            ' The loop starts at 1, so DepartmentNames(0) never becomes a filter entry.
+            For u = 1 To CShort(ScheduleState.DepartmentNames.GetUpperBound(0))
+                ComboBox1.Items.Add(ScheduleState.DepartmentNames(u))
             Next
         End If
         ' Setting the index raises SelectedIndexChanged, which fills the list.
@@ -83,13 +83,13 @@ Public Class EmployeeListForm
             Dim listboxselectedrowscollection As ListBox.SelectedIndexCollection = EmployeeList.SelectedIndices
             ' assign each one of the employees to a different department 
             For o = 0 To CShort(listboxselectedrowscollection.Count - 1)
-                ' DayCounts maps each selected list position to its record index.
-                Dim empindex As Short = ScheduleState.DayCounts(listboxselectedrowscollection.Item(o))
+                ' ListedRecords maps each selected list position to its record index.
+                Dim empindex As Short = ScheduleState.ListedRecords(listboxselectedrowscollection.Item(o))
                 ScheduleState.EmployeeRecords(empindex).Department = ComboBox1.Text
                 replacedb(empindex)
             Next
-            ' Reassigned employees no longer match ExportPath, so the rebuilt list shrinks. The
-            ' form closes once nobody is left to reassign.
+            ' Reassigned employees no longer match DeletedDepartment, so the rebuilt list shrinks.
+            ' The form closes once nobody is left to reassign.
             EmployeeList.Items.Clear()
             populateselectedempnoalltype()
             If EmployeeList.Items.Count = 0 Then
@@ -103,12 +103,12 @@ Public Class EmployeeListForm
 
     Private Sub AddEmp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddEmp.Click
         Dim f As New EmployeeDetailsForm
-        ScheduleState.MainForm = Windows.Forms.Form.ActiveForm
+        ScheduleState.EmployeeListWindow = Windows.Forms.Form.ActiveForm
         EmployeeList.Select()
-        ScheduleState.PendingNote = "Add"
+        ScheduleState.DetailsMode = "Add"
         f.ShowDialog(Me)
         EmployeeCountLabel.Text = "Employees: " & EmployeeList.Items.Count.ToString
-        If ScheduleState.PrintWidth >= 60 Then
+        If ScheduleState.EmployeeCount >= 60 Then
             AddEmp.Enabled = False
         End If
     End Sub
@@ -185,13 +185,13 @@ Public Class EmployeeListForm
             End If
 
             ' decrement array of registration store based on index
-            ScheduleState.PrintWidth = CShort(ScheduleState.PrintWidth - 1)
+            ScheduleState.EmployeeCount = CShort(ScheduleState.EmployeeCount - 1)
 
-            For o = selempdel To ScheduleState.PrintWidth
-                ScheduleState.EmployeeNames(o) = ScheduleState.EmployeeNames(o + 1)
+            For o = selempdel To ScheduleState.EmployeeCount
+                ScheduleState.EmployeeLines(o) = ScheduleState.EmployeeLines(o + 1)
             Next o
-            ReDim Preserve ScheduleState.EmployeeNames(ScheduleState.PrintWidth)
-            ReDim Preserve ScheduleState.EmployeeRecords(ScheduleState.PrintWidth)
+            ReDim Preserve ScheduleState.EmployeeLines(ScheduleState.EmployeeCount)
+            ReDim Preserve ScheduleState.EmployeeRecords(ScheduleState.EmployeeCount)
             EmployeeList.Items.Clear()
             rtb1.Text = ""
 
@@ -220,7 +220,7 @@ Public Class EmployeeListForm
                 selempdel = CShort(EmployeeList.SelectedIndex + 1)
                 rtb1.Text = ScheduleState.EmployeeRecords(selempdel).Department & Chr(13)
             Else
-                selempdel = ScheduleState.DayCounts(EmployeeList.SelectedIndex)
+                selempdel = ScheduleState.ListedRecords(EmployeeList.SelectedIndex)
                 rtb1.Text = ""
             End If
             rtb1.Text = rtb1.Text & ScheduleState.EmployeeRecords(selempdel).FirstName & " " & ScheduleState.EmployeeRecords(selempdel).MiddleInitial & " " & ScheduleState.EmployeeRecords(selempdel).LastName & Chr(13)
@@ -233,15 +233,15 @@ Public Class EmployeeListForm
             EmployeeList.Items.Clear()
             populateselectedempnoalltype()
         Else
-            ' ScheduleLabels(0) keeps the current filter text.
-            ScheduleState.ScheduleLabels(0) = ComboBox1.Text
+            ' DepartmentFilter(0) keeps the current filter text.
+            ScheduleState.DepartmentFilter(0) = ComboBox1.Text
             ' to prevent the user from selecting an employee and switching to a department
             'the employee is not in
             rtb1.Text = ""
             EditEmp.Enabled = False
             DelEmp.Enabled = False
             ' Sized for the largest possible match count. populatecombobox trims it afterwards.
-            ReDim ScheduleState.DayCounts(ScheduleState.PrintWidth)
+            ReDim ScheduleState.ListedRecords(ScheduleState.EmployeeCount)
             EmployeeList.Items.Clear()
             populatecombobox()
         End If
@@ -273,28 +273,28 @@ Public Class EmployeeListForm
     End Sub
 
     Private Sub populateselectedempnoalltype()
-        ScheduleState.ShiftLimit = -1
+        ScheduleState.LastListed = -1
         ' Sized for the largest possible match count, as in the normal view.
-        ReDim ScheduleState.DayCounts(ScheduleState.PrintWidth)
-        For u = 1 To ScheduleState.PrintWidth
+        ReDim ScheduleState.ListedRecords(ScheduleState.EmployeeCount)
+        For u = 1 To ScheduleState.EmployeeCount
             ' if the department listed matches the item selected in the combobox
             ' then populate the listbox with the name of the employees that are in that department
-            If ScheduleState.EmployeeRecords(u).Department = ScheduleState.ExportPath Then
-                ScheduleState.ShiftLimit = CShort(ScheduleState.ShiftLimit + 1)
+            If ScheduleState.EmployeeRecords(u).Department = ScheduleState.DeletedDepartment Then
+                ScheduleState.LastListed = CShort(ScheduleState.LastListed + 1)
 
                 EmployeeList.Items.Add(ScheduleState.EmployeeRecords(u).ListedName)
-                ScheduleState.DayCounts(ScheduleState.ShiftLimit) = u
+                ScheduleState.ListedRecords(ScheduleState.LastListed) = u
             End If
         Next
     End Sub
     Private Sub replacedb(ByVal d As Short)
         ' replaces the bd entry after the employee is 
         ' switched into another department
-        ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(d), ",")
+        ScheduleState.RecordFields = Split(ScheduleState.EmployeeLines(d), ",")
         ' Field 4 holds the department. Only the first 18 fields are rejoined, so the entry needs
         ' at least 18 comma-separated fields.
-        ScheduleState.ShiftNames(4) = ComboBox1.Text
-        ScheduleState.EmployeeNames(d) = String.Join(",", ScheduleState.ShiftNames, 0, 18)
+        ScheduleState.RecordFields(4) = ComboBox1.Text
+        ScheduleState.EmployeeLines(d) = String.Join(",", ScheduleState.RecordFields, 0, 18)
 
     End Sub
     Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.Click
@@ -306,20 +306,20 @@ Public Class EmployeeListForm
         'then select all employees registered else
         'select only those employeess registered in that department
         If ComboBox1.SelectedIndex = 0 Then
-            For u = 1 To ScheduleState.PrintWidth
+            For u = 1 To ScheduleState.EmployeeCount
                 EmployeeList.Items.Add(ScheduleState.EmployeeRecords(u).ListedName)
             Next u
         Else
-            ScheduleState.ShiftLimit = -1
-            For u = 1 To ScheduleState.PrintWidth
+            ScheduleState.LastListed = -1
+            For u = 1 To ScheduleState.EmployeeCount
                 If ScheduleState.EmployeeRecords(u).Department = ComboBox1.Text Then
-                    ScheduleState.ShiftLimit = CShort(ScheduleState.ShiftLimit + 1)
+                    ScheduleState.LastListed = CShort(ScheduleState.LastListed + 1)
                     EmployeeList.Items.Add(ScheduleState.EmployeeRecords(u).ListedName)
-                    ScheduleState.DayCounts(ScheduleState.ShiftLimit) = u
+                    ScheduleState.ListedRecords(ScheduleState.LastListed) = u
                 End If
             Next u
-            ' With no matches ShiftLimit stays -1, and this leaves DayCounts empty.
-            ReDim Preserve ScheduleState.DayCounts(ScheduleState.ShiftLimit)
+            ' With no matches LastListed stays -1, and this leaves ListedRecords empty.
+            ReDim Preserve ScheduleState.ListedRecords(ScheduleState.LastListed)
         End If
     End Sub
 End Class

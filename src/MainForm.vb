@@ -371,8 +371,8 @@ Public Class MainForm
     End Sub
 
     Public Sub StartSchedule()
-        ' PrintWidth 0 is taken to mean there are no employees.
-        If ScheduleState.PrintWidth <> 0 Then
+        ' With no employees there is nothing to schedule.
+        If ScheduleState.EmployeeCount <> 0 Then
             Dim IToolBox As New ScheduleForm
 
             ' SelectedRow must equal today's whole-day number. Any other value closes the main
@@ -440,9 +440,9 @@ Public Class MainForm
         ' When the employee count outgrows DayHourCounts, data is saved at the old size first,
         ' because ReDim without Preserve clears the array. RollOverSchedules then fills the new
         ' one.
-        If ScheduleState.PrintWidth > ScheduleState.DayHourCounts.GetUpperBound(1) Then
+        If ScheduleState.EmployeeCount > ScheduleState.DayHourCounts.GetUpperBound(1) Then
             AutoSaveDate()
-            ReDim ScheduleState.DayHourCounts(40, ScheduleState.PrintWidth + 2, 4)
+            ReDim ScheduleState.DayHourCounts(40, ScheduleState.EmployeeCount + 2, 4)
             ScheduleStartup.RollOverSchedules()
         End If
     End Sub
@@ -741,7 +741,7 @@ Public Class MainForm
     End Sub
 
     Private Sub MenuItem25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem25.Click
-        If ScheduleState.PrintWidth <> 0 Then
+        If ScheduleState.EmployeeCount <> 0 Then
             Dim CheckPrint As PrintDayForm
             If ScheduleState.SelectedRow <> CInt(Int(Now.ToOADate)) Then
                 MsgBox("This trial version is now closing")

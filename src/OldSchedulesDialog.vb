@@ -47,7 +47,7 @@ Public Class OldSchedulesDialog
                     slots(sl) = values(idx)
                     idx += 1
                 Next
-                For emp As Short = 1 To ScheduleState.PrintWidth
+                For emp As Short = 1 To ScheduleState.EmployeeCount
                     If CInt(ScheduleState.EmployeeRecords(emp).EmployeeId) = empKey And dayNumber <> 0 Then
                         line = ScheduleState.EmployeeRecords(emp).LastName & "," & Mid(ScheduleState.EmployeeRecords(emp).FirstName, 1, 1)
                         line &= "+" & Format(TimeSerial(0, slots(0) * 15, 0), "h:mmt") & "-" & Format(TimeSerial(0, (slots(0) + slots(1) + slots(3)) * 15, 0), "h:mmt")

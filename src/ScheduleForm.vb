@@ -23,11 +23,11 @@ Public Class ScheduleForm
         frsDay = ShiftHours(1)
         Dim Ans As Long
 
-        ' Slot 0 of TimeLabels is not listed, because the designer already puts "All" at combo
+        ' Slot 0 of DepartmentNames is not listed, because the designer already puts "All" at combo
         ' index 0.
-        If TimeLabels.GetUpperBound(0) > 0 Then
-            For ThisCount = 1 To TimeLabels.GetUpperBound(0)
-                ComboBox1.Items.Add(TimeLabels(ThisCount))
+        If DepartmentNames.GetUpperBound(0) > 0 Then
+            For ThisCount = 1 To DepartmentNames.GetUpperBound(0)
+                ComboBox1.Items.Add(DepartmentNames(ThisCount))
             Next ThisCount
         End If
 

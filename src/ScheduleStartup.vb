@@ -110,7 +110,7 @@ Module ScheduleStartup
     Public Sub LoadEmployees()
         Dim P As Int16
         Dim t1 As Integer = 0
-        ScheduleState.PrintWidth = 0
+        ScheduleState.EmployeeCount = 0
 
         Dim fs As FileStream = Nothing
         Try
@@ -120,63 +120,63 @@ Module ScheduleStartup
             Dim Decrypt As ICryptoTransform = ScheduleState.Cipher.CreateDecryptor(ScheduleState.KeyBytes, ScheduleState.InitVector)
             cs = New CryptoStream(fs, Decrypt, CryptoStreamMode.Read)
             sr = New StreamReader(cs)
-            ScheduleState.PendingCode = sr.ReadToEnd
+            ScheduleState.EmployeeFileText = sr.ReadToEnd
             sr.Close()
 
             ' Decrypted text of 8 characters or fewer is treated as holding no data.
-            If ScheduleState.PendingCode.Length > 8 Then
+            If ScheduleState.EmployeeFileText.Length > 8 Then
                 Do
-                    t1 = ScheduleState.PendingCode.IndexOf("+", t1)
+                    t1 = ScheduleState.EmployeeFileText.IndexOf("+", t1)
                     If t1 <> -1 Then
-                        ScheduleState.PrintWidth = ScheduleState.PrintWidth + 1
+                        ScheduleState.EmployeeCount = ScheduleState.EmployeeCount + 1
                         t1 += "+".Length
                     End If
                 Loop While t1 <> -1
-                ReDim ScheduleState.EmployeeNames(ScheduleState.PrintWidth)
-                ScheduleState.EmployeeNames = Split(ScheduleState.PendingCode, "+")
-                lineIndex = ScheduleState.EmployeeNames.GetUpperBound(0) + 1
+                ReDim ScheduleState.EmployeeLines(ScheduleState.EmployeeCount)
+                ScheduleState.EmployeeLines = Split(ScheduleState.EmployeeFileText, "+")
+                lineIndex = ScheduleState.EmployeeLines.GetUpperBound(0) + 1
                 P = 0
                 ' Scan backward from the last record, at most 8 steps, to the GDixRybte marker.
                 ' Depa and Shift records after it are parsed on the way. lineIndex ends on the
                 ' marker.
                 Do
                     lineIndex -= 1
-                    If Mid(ScheduleState.EmployeeNames(lineIndex), 1, 4) = "Depa" Then
+                    If Mid(ScheduleState.EmployeeLines(lineIndex), 1, 4) = "Depa" Then
                         ParseDepartments()
                     End If
-                    If Mid(ScheduleState.EmployeeNames(lineIndex), 1, 5) = "Shift" Then
+                    If Mid(ScheduleState.EmployeeLines(lineIndex), 1, 5) = "Shift" Then
                         ParseShifts()
                     End If
                     P += 1
-                Loop Until Mid(ScheduleState.EmployeeNames(lineIndex), 1, 9) = "GDixRybte" Or lineIndex = 0 Or P = 8
+                Loop Until Mid(ScheduleState.EmployeeLines(lineIndex), 1, 9) = "GDixRybte" Or lineIndex = 0 Or P = 8
 
-                Seg = Split(ScheduleState.EmployeeNames(lineIndex), ",")
-                If IsNumeric(Seg(1)) Then ScheduleState.PrintHeight = CInt(Seg(1))
+                Seg = Split(ScheduleState.EmployeeLines(lineIndex), ",")
+                If IsNumeric(Seg(1)) Then ScheduleState.LastEmployeeId = CInt(Seg(1))
 
-                ' The employees sit at 1..lineIndex-1. Trimming to PrintWidth drops the marker and
+                ' The employees sit at 1..lineIndex-1. Trimming to EmployeeCount drops the marker and
                 ' the records after it.
-                ScheduleState.PrintWidth = lineIndex - 1
-                ReDim Preserve ScheduleState.EmployeeNames(ScheduleState.PrintWidth)
+                ScheduleState.EmployeeCount = lineIndex - 1
+                ReDim Preserve ScheduleState.EmployeeLines(ScheduleState.EmployeeCount)
                 ' ReDim Preserve may resize only the last dimension, so only the shift count
                 ' changes.
                 ReDim Preserve ScheduleState.ShiftData(2, shiftCount)
-                ReDim ScheduleState.EmployeeRecords(ScheduleState.PrintWidth)
-                ReDim ScheduleState.DayCounts(ScheduleState.PrintWidth)
-                If (ScheduleState.PrintWidth + 5) > 60 Then
+                ReDim ScheduleState.EmployeeRecords(ScheduleState.EmployeeCount)
+                ReDim ScheduleState.ListedRecords(ScheduleState.EmployeeCount)
+                If (ScheduleState.EmployeeCount + 5) > 60 Then
                     ReDim ScheduleState.DayHourCounts(40, 60, 4)
                 Else
-                    ReDim ScheduleState.DayHourCounts(40, ScheduleState.PrintWidth + 5, 4)
+                    ReDim ScheduleState.DayHourCounts(40, ScheduleState.EmployeeCount + 5, 4)
                 End If
                 ' The text starts with "+", so element 0 is empty. An empty string sorts first, so
                 ' employees stay at 1..PrintWidth. Sorting comes before ParseEmployeeRecords, so
                 ' the records follow the sorted order.
-                Array.Sort(ScheduleState.EmployeeNames)
+                Array.Sort(ScheduleState.EmployeeLines)
                 ParseEmployeeRecords()
 
-                ScheduleState.PendingCode = ""
+                ScheduleState.EmployeeFileText = ""
 
             Else
-                ReDim ScheduleState.TimeLabels(0)
+                ReDim ScheduleState.DepartmentNames(0)
             End If
 
         Catch
@@ -199,9 +199,9 @@ Module ScheduleStartup
                     If Directory.Exists(CurDir().ToString & "\Templates") Then Directory.Delete(CurDir().ToString & "\Templates", True)
                 End If
 
-                ScheduleState.TimeLabels = New String(0) {}
+                ScheduleState.DepartmentNames = New String(0) {}
                 ScheduleState.ShiftData = New String(2, 0) {}
-                ScheduleState.PrintHeight = 102
+                ScheduleState.LastEmployeeId = 102
                 Exit Sub
             End If
             LoadEmployees()
@@ -211,26 +211,26 @@ Module ScheduleStartup
 
     Public Function ParseEmployeeRecords() As Object
         Try
-            For i = 1 To ScheduleState.PrintWidth
+            For i = 1 To ScheduleState.EmployeeCount
                 ' A record needs at least 18 comma fields. A shorter one throws, and the catch
                 ' leaves that record and all later ones unfilled. Fields 12–15 are not used.
-                ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(i), ",")
-                ScheduleState.EmployeeRecords(i).LastName = ScheduleState.ShiftNames(0)
-                ScheduleState.EmployeeRecords(i).FirstName = ScheduleState.ShiftNames(1)
-                ScheduleState.EmployeeRecords(i).MiddleInitial = ScheduleState.ShiftNames(2)
-                ScheduleState.EmployeeRecords(i).EmployeeId = ScheduleState.ShiftNames(3)
-                ScheduleState.EmployeeRecords(i).Department = ScheduleState.ShiftNames(4)
-                ScheduleState.EmployeeRecords(i).Pay = ScheduleState.ShiftNames(5)
-                ScheduleState.EmployeeRecords(i).Availability = ScheduleState.ShiftNames(6)
-                ScheduleState.EmployeeRecords(i).ZipCode = ScheduleState.ShiftNames(7)
-                ScheduleState.EmployeeRecords(i).ContactDetails = ScheduleState.ShiftNames(8) & Chr(13)
-                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.ShiftNames(9) & " "
-                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.ShiftNames(10) & " "
-                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.ShiftNames(11) & Chr(13)
-                If ScheduleState.ShiftNames(16) <> "" Then
-                    ScheduleState.EmployeeRecords(i).ContactDetails += "(" & ScheduleState.ShiftNames(16) & ") "
+                ScheduleState.RecordFields = Split(ScheduleState.EmployeeLines(i), ",")
+                ScheduleState.EmployeeRecords(i).LastName = ScheduleState.RecordFields(0)
+                ScheduleState.EmployeeRecords(i).FirstName = ScheduleState.RecordFields(1)
+                ScheduleState.EmployeeRecords(i).MiddleInitial = ScheduleState.RecordFields(2)
+                ScheduleState.EmployeeRecords(i).EmployeeId = ScheduleState.RecordFields(3)
+                ScheduleState.EmployeeRecords(i).Department = ScheduleState.RecordFields(4)
+                ScheduleState.EmployeeRecords(i).Pay = ScheduleState.RecordFields(5)
+                ScheduleState.EmployeeRecords(i).Availability = ScheduleState.RecordFields(6)
+                ScheduleState.EmployeeRecords(i).ZipCode = ScheduleState.RecordFields(7)
+                ScheduleState.EmployeeRecords(i).ContactDetails = ScheduleState.RecordFields(8) & Chr(13)
+                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.RecordFields(9) & " "
+                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.RecordFields(10) & " "
+                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.RecordFields(11) & Chr(13)
+                If ScheduleState.RecordFields(16) <> "" Then
+                    ScheduleState.EmployeeRecords(i).ContactDetails += "(" & ScheduleState.RecordFields(16) & ") "
                 End If
-                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.ShiftNames(17)
+                ScheduleState.EmployeeRecords(i).ContactDetails += ScheduleState.RecordFields(17)
 
                 ScheduleState.EmployeeRecords(i).ListedName = ScheduleState.EmployeeRecords(i).LastName & "," & ScheduleState.EmployeeRecords(i).FirstName & " " & ScheduleState.EmployeeRecords(i).MiddleInitial
             Next
@@ -333,27 +333,27 @@ Module ScheduleStartup
 
     Private Sub ParseDepartments()
         Dim seg0 As Int16 = 0
-        deptSeg = Split(ScheduleState.EmployeeNames(lineIndex), ",")
+        deptSeg = Split(ScheduleState.EmployeeLines(lineIndex), ",")
 
         ' Fields after the tag come in label,value pairs. Example: "Depa,Bar,2,Hall,1.5" gives two
         ' entries. A non-numeric value becomes 0.
         For cntr0 As Int16 = 1 To deptSeg.GetUpperBound(0) - 1 Step 2
             seg0 += 1
-            ScheduleState.TimeLabels(seg0) = deptSeg(cntr0)
+            ScheduleState.DepartmentNames(seg0) = deptSeg(cntr0)
             If IsNumeric(deptSeg(cntr0 + 1)) Then
-                ScheduleState.TimeValues(seg0) = CSng(deptSeg(cntr0 + 1))
+                ScheduleState.DepartmentBudgets(seg0) = CSng(deptSeg(cntr0 + 1))
             Else
-                ScheduleState.TimeValues(seg0) = 0
+                ScheduleState.DepartmentBudgets(seg0) = 0
             End If
         Next
         deptSeg = Nothing
         ' Trims the arrays to the number of pairs read.
-        ReDim Preserve ScheduleState.TimeLabels(seg0)
-        ReDim Preserve ScheduleState.TimeValues(seg0)
+        ReDim Preserve ScheduleState.DepartmentNames(seg0)
+        ReDim Preserve ScheduleState.DepartmentBudgets(seg0)
     End Sub
 
     Private Sub ParseShifts()
-        Bss = Split(ScheduleState.EmployeeNames(lineIndex), ",")
+        Bss = Split(ScheduleState.EmployeeLines(lineIndex), ",")
         Dim timesa1 As Single
         Dim timesa2 As Single
         Dim sh1 As Int16
@@ -391,17 +391,17 @@ Module ScheduleStartup
             lngTimeDate = New Short(2) {}
 
             ScheduleState.IsSaved = False
-            ScheduleState.PendingCode = ""
+            ScheduleState.EmployeeFileText = ""
 
-            For i = 1 To ScheduleState.PrintWidth
-                ScheduleState.PendingCode += "+" & ScheduleState.EmployeeNames(i)
+            For i = 1 To ScheduleState.EmployeeCount
+                ScheduleState.EmployeeFileText += "+" & ScheduleState.EmployeeLines(i)
             Next
-            ScheduleState.PendingCode += "+GDixRybte," & ScheduleState.PrintHeight.ToString
+            ScheduleState.EmployeeFileText += "+GDixRybte," & ScheduleState.LastEmployeeId.ToString
             strSaveString = "+Depa"
-            For i = 1 To ScheduleState.TimeLabels.GetUpperBound(0)
-                strSaveString &= "," & ScheduleState.TimeLabels(i) & "," & ScheduleState.TimeValues(i)
+            For i = 1 To ScheduleState.DepartmentNames.GetUpperBound(0)
+                strSaveString &= "," & ScheduleState.DepartmentNames(i) & "," & ScheduleState.DepartmentBudgets(i)
             Next
-            ScheduleState.PendingCode += strSaveString
+            ScheduleState.EmployeeFileText += strSaveString
             If ScheduleState.ShiftData.GetUpperBound(1) > 0 Then
                 strSaveString = "+Shift"
                 For i = 1 To ScheduleState.ShiftData.GetUpperBound(1)
@@ -412,10 +412,10 @@ Module ScheduleStartup
                     lngTimeDate(1) = CSng(Right(ScheduleState.ShiftData(1, i), ScheduleState.ShiftData(1, i).Length - sh1t - 1)) * 4
                     strSaveString &= "," & Format(lngTimeDate(0), "00") & Format(lngTimeDate(1), "00")
                 Next
-                ScheduleState.PendingCode += strSaveString
+                ScheduleState.EmployeeFileText += strSaveString
             End If
 
-            sr.Write(ScheduleState.PendingCode)
+            sr.Write(ScheduleState.EmployeeFileText)
             sr.Flush()
             ' Writes the final padded block. Without it the file would not decrypt.
             cs.FlushFinalBlock()
@@ -479,7 +479,7 @@ Module ScheduleStartup
                 Select Case intVal
                     ' Dates from the start of this week through 35 days later are loaded into
                     ' DayHourCounts(date, employee, value). Indices must stay inside the bounds
-                    ' set in LoadEmployees: 40 dates, PrintWidth+5 (at most 60) employees, 4
+                    ' set in LoadEmployees: 40 dates, EmployeeCount+5 (at most 60) employees, 4
                     ' values.
                     Case ScheduleState.DayTotal To ScheduleState.WeekTotal
                         ScheduleState.YearIndex = 0
@@ -518,7 +518,7 @@ Module ScheduleStartup
                         ' blnEmpFound carries over to the values that follow, so the day values of
                         ' an id missing from EmployeeRecords are skipped.
                         blnEmpFound = False
-                        For empCtr = 1 To ScheduleState.PrintWidth
+                        For empCtr = 1 To ScheduleState.EmployeeCount
                             If intVal = ScheduleState.EmployeeRecords(empCtr).EmployeeId Then
                                 blnEmpFound = True
                                 Exit For

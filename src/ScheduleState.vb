@@ -26,7 +26,7 @@ Module ScheduleState
 #Region "Files"
     Public BackupPath As String
     Public SavePath As String
-    Public ExportPath As String
+    Public DeletedDepartment As String
     Public SchedulesFileName As String = "Schedules.dat"
     Public EmployeesFile As New FileInfo("Employees.dat")
     Public OldSchedulesFile As New FileInfo("OldSchedules.dat")
@@ -37,21 +37,21 @@ Module ScheduleState
 #End Region
 
 #Region "Employees and departments"
-    Public PendingCode As String
-    Public PendingNote As String
-    Public EmployeeNames() As String
+    Public EmployeeFileText As String
+    Public DetailsMode As String
+    Public EmployeeLines() As String
     Public EmployeeRecords() As EmployeeRecord
-    Public ShiftNames() As String
-    Public PrintWidth As Short
-    Public PrintHeight As Short
-    Public ShiftStart As Short
-    Public ShiftLimit As Short
-    Public DayCounts() As Short
-    Public SelectedEmployee As String
-    Public ReportText As String
-    Public ScheduleLabels(1) As String
-    Public TimeLabels(9) As String
-    Public TimeValues(9) As Single
+    Public RecordFields() As String
+    Public EmployeeCount As Short
+    Public LastEmployeeId As Short
+    Public SelectedRecord As Short
+    Public LastListed As Short
+    Public ListedRecords() As Short
+    Public EditedAvailability As String
+    Public SalaryText As String
+    Public DepartmentFilter(1) As String
+    Public DepartmentNames(9) As String
+    Public DepartmentBudgets(9) As Single
     Public ShiftData(2, 9) As String
 #End Region
 
@@ -95,7 +95,7 @@ Module ScheduleState
 #End Region
 
 #Region "Windows"
-    Public MainForm As Form
+    Public EmployeeListWindow As Form
     Public ParentForm As Form
     Public ShiftsDialog As Form
     Public ScheduleGrid As AxMSFlexGridLib.AxMSFlexGrid

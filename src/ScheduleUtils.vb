@@ -55,8 +55,8 @@ Module ScheduleUtils
 
 
     ''' <summary>
-    ''' Splits the comma-separated record at ShiftStart into the employee fields. The record needs
-    ''' at least 18 fields, since index 17 is read. Fields 3 and 12 to 15 are not used.
+    ''' Splits the comma-separated record at SelectedRecord into the employee fields. The record
+    ''' needs at least 18 fields, since index 17 is read. Fields 3 and 12 to 15 are not used.
     ''' </summary>
     Public Function ApplySelectedEntry()
 
@@ -65,40 +65,40 @@ Module ScheduleUtils
         Dim eventSetter1 As System.Windows.Forms.ListBox
 
         ' The active control must be a ListBox, because CType throws for any other control.
-        eventSetter1 = CType(ScheduleState.MainForm.ActiveControl, System.Windows.Forms.ListBox)
-        selectedIndex = ScheduleState.ShiftStart
+        eventSetter1 = CType(ScheduleState.EmployeeListWindow.ActiveControl, System.Windows.Forms.ListBox)
+        selectedIndex = ScheduleState.SelectedRecord
         ScheduleState.IsSaved = True
-        ScheduleState.ShiftNames = Split(ScheduleState.EmployeeNames(selectedIndex), ",", -1)
-        ScheduleState.EmployeeRecords(selectedIndex).LastName = ScheduleState.ShiftNames(0)
-        ScheduleState.EmployeeRecords(selectedIndex).FirstName = ScheduleState.ShiftNames(1)
-        ScheduleState.EmployeeRecords(selectedIndex).MiddleInitial = ScheduleState.ShiftNames(2)
-        ScheduleState.EmployeeRecords(selectedIndex).Department = ScheduleState.ShiftNames(4)
-        ScheduleState.EmployeeRecords(selectedIndex).Pay = ScheduleState.ShiftNames(5)
-        ScheduleState.EmployeeRecords(selectedIndex).Availability = ScheduleState.ShiftNames(6)
-        ScheduleState.EmployeeRecords(selectedIndex).ZipCode = ScheduleState.ShiftNames(7)
+        ScheduleState.RecordFields = Split(ScheduleState.EmployeeLines(selectedIndex), ",", -1)
+        ScheduleState.EmployeeRecords(selectedIndex).LastName = ScheduleState.RecordFields(0)
+        ScheduleState.EmployeeRecords(selectedIndex).FirstName = ScheduleState.RecordFields(1)
+        ScheduleState.EmployeeRecords(selectedIndex).MiddleInitial = ScheduleState.RecordFields(2)
+        ScheduleState.EmployeeRecords(selectedIndex).Department = ScheduleState.RecordFields(4)
+        ScheduleState.EmployeeRecords(selectedIndex).Pay = ScheduleState.RecordFields(5)
+        ScheduleState.EmployeeRecords(selectedIndex).Availability = ScheduleState.RecordFields(6)
+        ScheduleState.EmployeeRecords(selectedIndex).ZipCode = ScheduleState.RecordFields(7)
         ' ContactDetails gets three lines separated by vbCr: field 8, then fields 9 to 11 joined by
         ' spaces, then the optional field 16 in brackets followed by field 17.
-        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.ShiftNames(8) & vbCr
-        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.ShiftNames(9) & " "
-        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.ShiftNames(10) & " "
-        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.ShiftNames(11) & vbCr
-        If ScheduleState.ShiftNames(16) <> "" Then ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & "(" & ScheduleState.ShiftNames(16) & ") "
-        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.ShiftNames(17)
+        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.RecordFields(8) & vbCr
+        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.RecordFields(9) & " "
+        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.RecordFields(10) & " "
+        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.RecordFields(11) & vbCr
+        If ScheduleState.RecordFields(16) <> "" Then ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & "(" & ScheduleState.RecordFields(16) & ") "
+        ScheduleState.EmployeeRecords(selectedIndex).ContactDetails = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails & ScheduleState.RecordFields(17)
 
 
         ' ListedName reads like "LastName, FirstName MiddleInitial" and is the text added to the list.
         ScheduleState.EmployeeRecords(selectedIndex).ListedName = ScheduleState.EmployeeRecords(selectedIndex).LastName & ", " & ScheduleState.EmployeeRecords(selectedIndex).FirstName & " " & ScheduleState.EmployeeRecords(selectedIndex).MiddleInitial
 
-        If ScheduleState.PendingNote = "Add" Then
+        If ScheduleState.DetailsMode = "Add" Then
             ' A new entry is listed only when the filter label matches or is "All".
-            If ScheduleState.ScheduleLabels(0) = ScheduleState.ScheduleLabels(1) Or ScheduleState.ScheduleLabels(0) = "All" Then
+            If ScheduleState.DepartmentFilter(0) = ScheduleState.DepartmentFilter(1) Or ScheduleState.DepartmentFilter(0) = "All" Then
                 eventSetter1.Items.Add(ScheduleState.EmployeeRecords(selectedIndex).ListedName)
             End If
         Else
             ' Moves focus back one control, writes the notes into it, then returns focus to the
             ' list.
-            ScheduleState.MainForm.SelectNextControl(eventSetter1, False, False, True, True)
-            ScheduleState.MainForm.ActiveControl.Text = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails
+            ScheduleState.EmployeeListWindow.SelectNextControl(eventSetter1, False, False, True, True)
+            ScheduleState.EmployeeListWindow.ActiveControl.Text = ScheduleState.EmployeeRecords(selectedIndex).ContactDetails
 
             eventSetter1.Select()
 
@@ -152,7 +152,7 @@ Module ScheduleUtils
                 For SCN = 2 To rowCounter - 1
                     ScheduleState.YearIndex = 1
 
-                    While dateMatch = False And ScheduleState.YearIndex <= ScheduleState.PrintWidth
+                    While dateMatch = False And ScheduleState.YearIndex <= ScheduleState.EmployeeCount
 
                         If ScheduleState.MinuteCounts(SCN) = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) Then dateMatch = True
 

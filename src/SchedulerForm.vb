@@ -76,8 +76,8 @@ Public Class SchedulerForm
         ScheduleState.OvertimeHours = 0
 
         ' Sized for every employee before FlexConfig fills it by grid row.
-        ReDim availability(ScheduleState.PrintWidth + 1)
-        ReDim ScheduleState.HourTotals(ScheduleState.PrintWidth + 1)
+        ReDim availability(ScheduleState.EmployeeCount + 1)
+        ReDim ScheduleState.HourTotals(ScheduleState.EmployeeCount + 1)
 
         Call FlexConfig()
 
@@ -92,8 +92,8 @@ Public Class SchedulerForm
         ' TextArray 12 and 18 are row 1, columns 2 and 8: the first and last dates of the week.
         Me.Text = ScheduleState.ScheduleTitle & " " & mfgEmpSched.get_TextArray(12).ToString & " - " & mfgEmpSched.get_TextArray(18).ToString
 
-        ' empIndex is left at PrintWidth + 1 by the loop in FlexConfig, so FlexConfig must run
-        ' first. ShiftTable then covers RowNumber up to 10 * PrintWidth + 9, the last column of
+        ' empIndex is left at EmployeeCount + 1 by the loop in FlexConfig, so FlexConfig must run
+        ' first. ShiftTable then covers RowNumber up to 10 * EmployeeCount + 9, the last column of
         ' the last row.
         ReDim ScheduleState.ShiftTable(2, 10 * (empIndex + 1))
         ReDim ScheduleState.CountTable(10 * empIndex, 4)
@@ -128,11 +128,11 @@ Public Class SchedulerForm
         'Budget for the week
         If ScheduleState.WeekNumber = 0 Then
             fractions(0) = 0
-            For loopIndex = 1 To ScheduleState.TimeValues.GetUpperBound(0)
-                fractions(0) = fractions(0) + ScheduleState.TimeValues(loopIndex)
+            For loopIndex = 1 To ScheduleState.DepartmentBudgets.GetUpperBound(0)
+                fractions(0) = fractions(0) + ScheduleState.DepartmentBudgets(loopIndex)
             Next
         Else
-            fractions(0) = ScheduleState.TimeValues(ScheduleState.WeekNumber)
+            fractions(0) = ScheduleState.DepartmentBudgets(ScheduleState.WeekNumber)
         End If
 
         BudgetValue.Text = Format(fractions(0), "$#,##0.00")
@@ -208,9 +208,9 @@ Public Class SchedulerForm
                     'Match the employee ids of the grid against the stored day
                     For gridRow = 2 To mfgEmpSched.Rows - 1
                         ScheduleState.YearIndex = 1
-                        ' Employee slots 1 to PrintWidth hold the employee id in slot 0.
+                        ' Employee slots 1 to EmployeeCount hold the employee id in slot 0.
                         ' MinuteCounts holds the id of each grid row.
-                        Do Until empFound Or ScheduleState.YearIndex > ScheduleState.PrintWidth
+                        Do Until empFound Or ScheduleState.YearIndex > ScheduleState.EmployeeCount
                             If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.MinuteCounts(gridRow) Then
                                 empFound = True
                                 Array.Clear(timeArr, 0, 5)
@@ -356,7 +356,7 @@ Public Class SchedulerForm
 
         With mfgEmpSched
             'Set rows to employee count.  Will be variable number.
-            .Rows = ScheduleState.PrintWidth + 2
+            .Rows = ScheduleState.EmployeeCount + 2
         End With
 
         'Initialize flexgrid column heading information
@@ -391,7 +391,7 @@ Public Class SchedulerForm
         mfgEmpSched.set_TextArray(9, "Hours")
 
         'Fill the grid with employee information
-        For empIndex = 1 To ScheduleState.PrintWidth
+        For empIndex = 1 To ScheduleState.EmployeeCount
             If ScheduleState.EmployeeRecords(empIndex).Department = ScheduleState.ScheduleTitle Or ScheduleState.ScheduleTitle = "All" Then
                 ' TextArray numbers cells row by row with ten columns, so this is column 0 of the
                 ' next employee row, and the job title goes in column 1.
@@ -409,10 +409,10 @@ Public Class SchedulerForm
                 Else
                     ScheduleState.HourGrid(8, ScheduleState.RowCount + 1) = 0
 
-                    ScheduleState.ReportText = Mid(ScheduleState.EmployeeRecords(empIndex).Pay, 1, (ScheduleState.EmployeeRecords(empIndex).Pay.Length - 1))
+                    ScheduleState.SalaryText = Mid(ScheduleState.EmployeeRecords(empIndex).Pay, 1, (ScheduleState.EmployeeRecords(empIndex).Pay.Length - 1))
 
-                    If IsNumeric(ScheduleState.ReportText) Then
-                        ScheduleState.HourTotals(ScheduleState.RowCount + 1) = CSng(ScheduleState.ReportText)
+                    If IsNumeric(ScheduleState.SalaryText) Then
+                        ScheduleState.HourTotals(ScheduleState.RowCount + 1) = CSng(ScheduleState.SalaryText)
                         ScheduleState.AverageHours += ScheduleState.HourTotals(ScheduleState.RowCount + 1)
                     End If
                 End If

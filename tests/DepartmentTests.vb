@@ -50,10 +50,10 @@ Public Class DepartmentTests
         run.OnForm(Of DepartmentForm)(Sub(d) d.OkButton.PerformClick())
         run.ExitProgram()
         run.Run()
-        Assert.Equal(New String() {Nothing, "Kitchen", "Bar", "D4", "D5", "D6", "D7", "D8", "D9"}, ScheduleState.TimeLabels)
-        Assert.Equal(900.0F, ScheduleState.TimeValues(1))
+        Assert.Equal(New String() {Nothing, "Kitchen", "Bar", "D4", "D5", "D6", "D7", "D8", "D9"}, ScheduleState.DepartmentNames)
+        Assert.Equal(900.0F, ScheduleState.DepartmentBudgets(1))
         Assert.Equal({"Bar", "Bar"}, {ScheduleState.EmployeeRecords(1).Department, ScheduleState.EmployeeRecords(2).Department})
-        Assert.Equal("Bar", ScheduleState.EmployeeNames(2).Split(","c)(4))
+        Assert.Equal("Bar", ScheduleState.EmployeeLines(2).Split(","c)(4))
     End Sub
 
     <Fact>
@@ -76,8 +76,8 @@ Public Class DepartmentTests
         run.OnForm(Of SchedulerForm)(Sub(s) s.Close())
         run.ExitProgram()
         run.Run()
-        Assert.Equal(New String() {Nothing}, ScheduleState.TimeLabels)
-        Assert.Equal("", ScheduleState.EmployeeNames(1).Split(","c)(4))
+        Assert.Equal(New String() {Nothing}, ScheduleState.DepartmentNames)
+        Assert.Equal("", ScheduleState.EmployeeLines(1).Split(","c)(4))
     End Sub
 
 End Class
