@@ -48,7 +48,7 @@ Public Class CoverageGraphForm
         'if dept 9 is selected, then do nothing
 
         'call for the hours
-        If ScheduleState.StartTicks = 9 Then
+        If ScheduleState.CurrentCol = 9 Then
             'do nothing
         Else
             popgh()
@@ -133,13 +133,13 @@ Public Class CoverageGraphForm
     Private Sub popgh()
 
         Dim scalez As Integer
-        Me.Text = "Coverage for " & ScheduleState.ScheduleGrid.get_TextMatrix(1, ScheduleState.StartTicks)
+        Me.Text = "Coverage for " & ScheduleState.ScheduleGrid.get_TextMatrix(1, ScheduleState.CurrentCol)
 
         ' Except for column 2, shifts of the preceding column that run past slot 95 are wrapped
         ' into the start of this day.
-        If ScheduleState.StartTicks <> 2 Then
-            stj1(1) = 10 + ScheduleState.StartTicks - 1
-            stj1(2) = 10 * (ScheduleState.ScheduleGrid.Rows - 2) + ScheduleState.StartTicks - 1
+        If ScheduleState.CurrentCol <> 2 Then
+            stj1(1) = 10 + ScheduleState.CurrentCol - 1
+            stj1(2) = 10 * (ScheduleState.ScheduleGrid.Rows - 2) + ScheduleState.CurrentCol - 1
 
             For idx = stj1(1) To stj1(2) Step 10
                 If ScheduleState.CountTable(idx, 2) <> 0 Then
@@ -182,8 +182,8 @@ Public Class CoverageGraphForm
 
 
         'for second dept
-        stj1(1) = 10 + ScheduleState.StartTicks
-        stj1(2) = 10 * (ScheduleState.ScheduleGrid.Rows - 2) + ScheduleState.StartTicks
+        stj1(1) = 10 + ScheduleState.CurrentCol
+        stj1(2) = 10 * (ScheduleState.ScheduleGrid.Rows - 2) + ScheduleState.CurrentCol
 
         ' The selected column's own shifts, clipped at slot 95; any part past midnight is left
         ' out.
@@ -262,9 +262,9 @@ Public Class CoverageGraphForm
 
     Private Sub bnRefresh_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bnRefresh.Click
         'no reference, or nothing at all
-        If ScheduleState.ParentForm Is Nothing Then
+        If ScheduleState.ScheduleWindow Is Nothing Then
             Me.Close()
-        ElseIf ScheduleState.StartTicks = 9 Then
+        ElseIf ScheduleState.CurrentCol = 9 Then
         Else
             ' popgh only adds to farr, so it must be cleared first or a refresh would double every
             ' count.
@@ -278,7 +278,7 @@ Public Class CoverageGraphForm
 
 
     Private Sub fgraph2_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        If ScheduleState.ParentForm IsNot Nothing Then
+        If ScheduleState.ScheduleWindow IsNot Nothing Then
             ScheduleState.MenuItems(3).MenuItems.Item(1).Enabled = True
         End If
 

@@ -94,7 +94,7 @@ Public Class DepartmentForm
             DeptListView.Items.Item(editIndex).SubItems.Add(budgetText)
             DeptListView.Items.RemoveAt(editIndex + 1)
             'If the budget figure changes on the StartScreen, change it
-            If Not ScheduleState.ParentForm Is Nothing Then
+            If Not ScheduleState.ScheduleWindow Is Nothing Then
                 ' The main screen total is only recalculated if it shows all departments or the
                 ' one being rebudgeted. The flag is cleared in RefreshDepartments.
                 If ScheduleState.ScheduleTitle = "All" Or ScheduleState.ScheduleTitle = deptNames(editIndex + 1) Then
@@ -261,14 +261,14 @@ Public Class DepartmentForm
                 For loopIndex = 1 To deptCount
                     total += ScheduleState.DepartmentBudgets(loopIndex)
                 Next
-                ScheduleState.StatusLabel.Text = Format$(total, "$#,##0.00")
+                ScheduleState.BudgetValueLabel.Text = Format$(total, "$#,##0.00")
             ElseIf deptCount > 0 Then
                 ' With no department left there is no budget to show.
                 loopIndex = 1
                 ' The loop also stops on the last slot without a match, so the test below checks
                 ' again before updating the status label.
                 Do Until ScheduleState.DepartmentNames(loopIndex) = ScheduleState.ScheduleTitle Or loopIndex = deptCount : loopIndex += 1 : Loop
-                If ScheduleState.DepartmentNames(loopIndex) = ScheduleState.ScheduleTitle Then ScheduleState.StatusLabel.Text = Format$(ScheduleState.DepartmentBudgets(loopIndex), "$#,##0.00")
+                If ScheduleState.DepartmentNames(loopIndex) = ScheduleState.ScheduleTitle Then ScheduleState.BudgetValueLabel.Text = Format$(ScheduleState.DepartmentBudgets(loopIndex), "$#,##0.00")
             End If
             budgetChanged = False
         End If

@@ -194,7 +194,7 @@ Public Class EmployeeDetailsForm
             HourlyRadio.Checked = True
             HireDateTextBox.Text = Format(Now, "M/d/yy")
         Else
-            If Not ScheduleState.ParentForm Is Nothing Then
+            If Not ScheduleState.ScheduleWindow Is Nothing Then
                 Dim formerd As Boolean = False
                 Dim m4 As Integer = CInt(ScheduleState.EmployeeRecords(ScheduleState.SelectedRecord).EmployeeId)
                 Dim pay As Single
@@ -213,15 +213,15 @@ Public Class EmployeeDetailsForm
                     EmpTemp = 0
                     ' The search starts at index 1 and stops at the last slot. Totals are changed
                     ' only when the ID is actually found.
-                    Do : EmpTemp += 1S : Loop Until ScheduleState.MinuteCounts(EmpTemp) = m4 Or EmpTemp = ScheduleState.MinuteCounts.GetUpperBound(0)
-                    If ScheduleState.MinuteCounts(EmpTemp) = m4 Then
+                    Do : EmpTemp += 1S : Loop Until ScheduleState.RowEmployeeIds(EmpTemp) = m4 Or EmpTemp = ScheduleState.RowEmployeeIds.GetUpperBound(0)
+                    If ScheduleState.RowEmployeeIds(EmpTemp) = m4 Then
                         ' Hourly pay goes in row 8 of HourGrid. Salary zeroes that rate and sets
                         ' the weekly total directly.
                         If HourlyRadio.Checked Then
                             ScheduleState.HourGrid(8, EmpTemp) = CSng(txtPay.Text)
                         Else
                             ScheduleState.HourGrid(8, EmpTemp) = 0
-                            ScheduleState.HourTotals(EmpTemp) = CSng(txtPay.Text)
+                            ScheduleState.RowSalaries(EmpTemp) = CSng(txtPay.Text)
                         End If
                         ScheduleState.HourGrid(0, 0) = 0 '<<-reset counter
                         Call ScheduleUtils.ComputeTotals()

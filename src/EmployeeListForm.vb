@@ -123,14 +123,14 @@ Public Class EmployeeListForm
         If p = MsgBoxResult.Yes Then
             ' if employee is registered and timelogs are present then 
             empno = CType(ScheduleState.EmployeeRecords(selempdel).EmployeeId, Integer)
-            If Not ScheduleState.ParentForm Is Nothing Then
-                ' MinuteCounts(o) holds the employee number shown on grid row o, and the search
+            If Not ScheduleState.ScheduleWindow Is Nothing Then
+                ' RowEmployeeIds(o) holds the employee number shown on grid row o, and the search
                 ' starts at row 2. When three grid rows remain the parent form is closed instead
                 ' of a row being removed.
-                For o = 2 To CShort(ScheduleState.MinuteCounts.GetUpperBound(0))
-                    If ScheduleState.MinuteCounts(o) = empno And ScheduleState.ScheduleGrid.Rows > 3 Then
+                For o = 2 To CShort(ScheduleState.RowEmployeeIds.GetUpperBound(0))
+                    If ScheduleState.RowEmployeeIds(o) = empno And ScheduleState.ScheduleGrid.Rows > 3 Then
                         ' make timelogs invisible while the row goes; OnClosing shows them again
-                        ScheduleState.PreviousControl.Visible = False
+                        ScheduleState.EditBox.Visible = False
                         Dim f As Short
                         Dim l As Short
                         Dim i As Short
@@ -142,7 +142,7 @@ Public Class EmployeeListForm
                         ' since the dept is going to be deleted 
                         ' move everything in the array up one row
                         For u = o To CShort(ScheduleState.ScheduleGrid.Rows - 2)
-                            ScheduleState.MinuteCounts(u) = ScheduleState.MinuteCounts(u + 1)
+                            ScheduleState.RowEmployeeIds(u) = ScheduleState.RowEmployeeIds(u + 1)
                             For i = 0 To 10
                                 ScheduleState.HourGrid(i, u) = ScheduleState.HourGrid(i, u + 1)
                             Next i
@@ -171,14 +171,14 @@ Public Class EmployeeListForm
                         ScheduleState.ScheduleGrid.RemoveItem(o)
                         ' Shrinking must come after the shift, or ReDim Preserve would drop data
                         ' that still needs to move.
-                        ReDim Preserve ScheduleState.MinuteCounts(ScheduleState.MinuteCounts.GetUpperBound(0) - 1)
+                        ReDim Preserve ScheduleState.RowEmployeeIds(ScheduleState.RowEmployeeIds.GetUpperBound(0) - 1)
                         ReDim Preserve ScheduleState.ShiftTable(2, ScheduleState.ShiftTable.GetUpperBound(1) - 10)
                         ScheduleUtils.ComputeTotals()
-                        ' Tells OnClosing to restore PreviousControl, which was hidden above.
+                        ' Tells OnClosing to restore EditBox, which was hidden above.
                         btempdel = True
                         Exit For
-                    ElseIf ScheduleState.MinuteCounts(o) = empno And ScheduleState.ScheduleGrid.Rows = 3 Then
-                        ScheduleState.ParentForm.Close()
+                    ElseIf ScheduleState.RowEmployeeIds(o) = empno And ScheduleState.ScheduleGrid.Rows = 3 Then
+                        ScheduleState.ScheduleWindow.Close()
                         Exit For
                     End If
                 Next
@@ -248,12 +248,12 @@ Public Class EmployeeListForm
         EmployeeCountLabel.Text = "Employees: " & EmployeeList.Items.Count.ToString
     End Sub
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
-        If Not ScheduleState.ParentForm Is Nothing And btempdel = True Then
+        If Not ScheduleState.ScheduleWindow Is Nothing And btempdel = True Then
             ScheduleState.ScheduleGrid.Row = 2
             ScheduleState.ScheduleGrid.Col = 2
-            ScheduleState.PreviousControl.Text = ScheduleState.ScheduleGrid.get_TextMatrix(2, 2)
-            If ScheduleState.PreviousControl.Visible = False Then
-                ScheduleState.PreviousControl.Visible = True
+            ScheduleState.EditBox.Text = ScheduleState.ScheduleGrid.get_TextMatrix(2, 2)
+            If ScheduleState.EditBox.Visible = False Then
+                ScheduleState.EditBox.Visible = True
             End If
         End If
         Call ScheduleStartup.SaveEmployees()

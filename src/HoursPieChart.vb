@@ -242,7 +242,7 @@ Public Class HoursPieChart
     Private Sub HoursPieChart_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'enable menu option to show graph
         '--------------------------------
-        If CBool(Not ScheduleState.ParentForm Is Nothing) Then _
+        If CBool(Not ScheduleState.ScheduleWindow Is Nothing) Then _
                 ScheduleState.MenuItems(3).MenuItems.Item(3).Enabled = True
     End Sub
 
@@ -273,9 +273,9 @@ Public Class HoursPieChart
         'write title of the schedule
         '---------------------------
         lineTop = e.PageBounds.Top + 100
-        textSize = printGraphics.MeasureString(ScheduleState.ParentForm.Text, textFont)
+        textSize = printGraphics.MeasureString(ScheduleState.ScheduleWindow.Text, textFont)
         ' The title is centred: (page width - text width) / 2.
-        printGraphics.DrawString(ScheduleState.ParentForm.Text, textFont, textBrush, _
+        printGraphics.DrawString(ScheduleState.ScheduleWindow.Text, textFont, textBrush, _
             (e.PageBounds.Width - textSize.Width) / 2, lineTop)
         lineTop = lineTop + textFont.Height + 8
 

@@ -58,8 +58,8 @@ Public Class MainForm
         Next
         ' Row height in pixels. The cell-height button compares it with 30 to toggle between 30
         ' and 15.
-        ScheduleState.GridSize.Height = 30
-        ScheduleState.GridSize.Width = 60
+        ScheduleState.CellSize.Height = 30
+        ScheduleState.CellSize.Width = 60
         Me.LoadButtonImages()
         Me.LoadShiftMenu()
         ScheduleStartup.RollOverSchedules()
@@ -146,21 +146,21 @@ Public Class MainForm
 
     Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem14.Click
         ' Column 9 holds each row's total, so cut, copy and paste are refused there.
-        If ScheduleState.StartTicks <> 9 Then
+        If ScheduleState.CurrentCol <> 9 Then
             CopySelection = True
             CutCopyPaste()
         End If
     End Sub
 
     Private Sub MenuItem16_Click(ByVal sender As System.Object, ByVal e2 As System.EventArgs) Handles MenuItem16.Click
-        If ScheduleState.StartTicks <> 9 Then
-            If ScheduleState.PreviousControl.Visible = False Then
+        If ScheduleState.CurrentCol <> 9 Then
+            If ScheduleState.EditBox.Visible = False Then
                 ShowEditBox()
             End If
-            ScheduleState.PreviousControl.Focus()
+            ScheduleState.EditBox.Focus()
             Dim clip As IDataObject = Clipboard.GetDataObject()
-            ScheduleState.ShiftTable(1, ScheduleState.RowNumber) = PasteStr
-            ScheduleState.PreviousControl.Text = PasteStr
+            ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = PasteStr
+            ScheduleState.EditBox.Text = PasteStr
         End If
     End Sub
 
@@ -169,7 +169,7 @@ Public Class MainForm
     End Sub
 
     Private Sub CopyItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyItem.Click
-        If ScheduleState.StartTicks <> 9 Then
+        If ScheduleState.CurrentCol <> 9 Then
             CopySelection = False
             CutCopyPaste()
         End If
@@ -183,49 +183,49 @@ Public Class MainForm
         ScheduleState.IsBusy = True
         ScheduleState.ScheduleGrid.Focus()
         ' Focus is moved to the grid first. If the grid did not take it, nothing happens.
-        If ScheduleState.ParentForm.ActiveControl.GetType.ToString = "AxMSFlexGridLib.AxMSFlexGrid" Then
+        If ScheduleState.ScheduleWindow.ActiveControl.GetType.ToString = "AxMSFlexGridLib.AxMSFlexGrid" Then
 
             ' Mono gives Nothing for an empty clipboard where Windows gives an empty data object.
             Dim clip As IDataObject = If(Clipboard.GetDataObject(), New DataObject)
-            clip.SetData(DataFormats.Text, False, ScheduleState.ShiftTable(1, ScheduleState.RowNumber))
-            PasteStr = ScheduleState.ShiftTable(1, ScheduleState.RowNumber)
+            clip.SetData(DataFormats.Text, False, ScheduleState.ShiftTable(1, ScheduleState.CurrentCell))
+            PasteStr = ScheduleState.ShiftTable(1, ScheduleState.CurrentCell)
 
             ModIndex = ScheduleState.ScheduleGrid.Text
 
             If CopySelection Then
-                ScheduleState.PreviousControl.Text = ""
+                ScheduleState.EditBox.Text = ""
                 ScheduleState.ScheduleGrid.Text = ""
-                ScheduleState.Tolerance = 0
-                ScheduleState.ShiftTable(1, ScheduleState.RowNumber) = ""
+                ScheduleState.EnteredHours = 0
+                ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = ""
                 Counter = 1
                 Do While Counter <= 4
-                    ScheduleState.CountTable(ScheduleState.RowNumber, Counter) = 0
+                    ScheduleState.CountTable(ScheduleState.CurrentCell, Counter) = 0
                     Counter += 1
                 Loop
 
                 ' Hours in HourGrid(10, row) cost an extra half of the row multiplier. Example:
                 ' HourGrid(10, row) 3, cell hours 5, multiplier 12: Remainder is -2, so 3 * 12 *
                 ' 0.5 = 18 comes off here and 5 * 12 = 60 below, 78 in all.
-                If ScheduleState.HourGrid(10, ScheduleState.EndTicks) <> 0 Then
-                    Remainder = ScheduleState.HourGrid(10, ScheduleState.EndTicks) - ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks)
+                If ScheduleState.HourGrid(10, ScheduleState.CurrentRow) <> 0 Then
+                    Remainder = ScheduleState.HourGrid(10, ScheduleState.CurrentRow) - ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow)
                     If Remainder >= 0 Then
-                        ScheduleState.HourGrid(0, 0) -= (ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) * ScheduleState.HourGrid(8, ScheduleState.EndTicks)) * 0.5F
-                        ScheduleState.HourGrid(10, ScheduleState.EndTicks) = Remainder
+                        ScheduleState.HourGrid(0, 0) -= (ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow)) * 0.5F
+                        ScheduleState.HourGrid(10, ScheduleState.CurrentRow) = Remainder
                     Else
-                        ScheduleState.HourGrid(0, 0) -= (ScheduleState.HourGrid(10, ScheduleState.EndTicks) * ScheduleState.HourGrid(8, ScheduleState.EndTicks)) * 0.5F
-                        ScheduleState.HourGrid(10, ScheduleState.EndTicks) = 0
+                        ScheduleState.HourGrid(0, 0) -= (ScheduleState.HourGrid(10, ScheduleState.CurrentRow) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow)) * 0.5F
+                        ScheduleState.HourGrid(10, ScheduleState.CurrentRow) = 0
                     End If
                 End If
                 ' HourGrid(0, row) is the row total, HourGrid(0, 0) the week cost, HourGrid(8,
                 ' row) the row multiplier.
-                ScheduleState.HourGrid(0, ScheduleState.EndTicks) -= ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks)
-                ScheduleState.OvertimeHours -= ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks)
-                ScheduleState.HourGrid(0, 0) -= ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) * ScheduleState.HourGrid(8, ScheduleState.EndTicks)
+                ScheduleState.HourGrid(0, ScheduleState.CurrentRow) -= ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow)
+                ScheduleState.WeekHours -= ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow)
+                ScheduleState.HourGrid(0, 0) -= ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow)
                 ' Must follow the subtractions above, which read the old cell hours.
-                ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) = 0
-                ScheduleState.ScheduleGrid.set_TextMatrix(ScheduleState.EndTicks, 9, ScheduleState.HourGrid(0, ScheduleState.EndTicks).ToString())
-                ScheduleState.ScheduleGrid.set_TextArray(19, ScheduleState.OvertimeHours.ToString) 'Show cost of day
-                ScheduleState.TitleLabel.Text = Format(ScheduleState.HourGrid(0, 0), "$#,###.00") 'Show cost of week
+                ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) = 0
+                ScheduleState.ScheduleGrid.set_TextMatrix(ScheduleState.CurrentRow, 9, ScheduleState.HourGrid(0, ScheduleState.CurrentRow).ToString())
+                ScheduleState.ScheduleGrid.set_TextArray(19, ScheduleState.WeekHours.ToString) 'Show hours of week
+                ScheduleState.PayValueLabel.Text = Format(ScheduleState.HourGrid(0, 0), "$#,###.00") 'Show cost of week
             End If
 
         End If
@@ -283,47 +283,47 @@ Public Class MainForm
                 PrintSchedule()
             Case 3
 
-                If ScheduleState.StartTicks <> 9 Then
+                If ScheduleState.CurrentCol <> 9 Then
                     CopySelection = True
                     CutCopyPaste()
                 End If
 
             Case 4
 
-                If ScheduleState.StartTicks <> 9 Then
+                If ScheduleState.CurrentCol <> 9 Then
                     CopySelection = False
                     CutCopyPaste()
                 End If
             Case 5
 
-                If ScheduleState.StartTicks <> 9 Then
-                    If ScheduleState.PreviousControl.Visible = False Then
+                If ScheduleState.CurrentCol <> 9 Then
+                    If ScheduleState.EditBox.Visible = False Then
                         ShowEditBox()
                     End If
-                    ScheduleState.PreviousControl.Focus()
-                    ScheduleState.ShiftTable(1, ScheduleState.RowNumber) = PasteStr
-                    ScheduleState.PreviousControl.Text = PasteStr
+                    ScheduleState.EditBox.Focus()
+                    ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = PasteStr
+                    ScheduleState.EditBox.Text = PasteStr
                 End If
 
             Case 6
-                ' Toggles IsReadOnly. FocusedControl is shown only while it is set, over a visible
+                ' Toggles ClockMode. ClockBox is shown only while it is set, over a visible
                 ' row, outside column 9.
-                If ScheduleState.IsReadOnly Then
-                    ScheduleState.IsReadOnly = False
-                    ScheduleState.FocusedControl.Visible = False
+                If ScheduleState.ClockMode Then
+                    ScheduleState.ClockMode = False
+                    ScheduleState.ClockBox.Visible = False
                 Else
-                    ScheduleState.IsReadOnly = True
-                    If ScheduleState.ScheduleGrid.get_RowIsVisible(ScheduleState.EndTicks) Then
-                        If Not ScheduleState.PreviousControl.Visible Then
+                    ScheduleState.ClockMode = True
+                    If ScheduleState.ScheduleGrid.get_RowIsVisible(ScheduleState.CurrentRow) Then
+                        If Not ScheduleState.EditBox.Visible Then
                             ' FlexGrid positions are in twips. Dividing by 15 gives pixels at 96
                             ' DPI.
                             r2 = New Point(CInt(ScheduleState.ScheduleGrid.CellLeft / 15), CInt(ScheduleState.ScheduleGrid.CellTop / 15))
-                            ScheduleState.ToolBarLocation = r2
-                            ScheduleState.PreviousControl.Location = New Point(ScheduleState.ToolBarLocation.X + ScheduleState.ScheduleGrid.Location.X, ScheduleState.ToolBarLocation.Y + ScheduleState.ScheduleGrid.Location.Y)
+                            ScheduleState.CellLocation = r2
+                            ScheduleState.EditBox.Location = New Point(ScheduleState.CellLocation.X + ScheduleState.ScheduleGrid.Location.X, ScheduleState.CellLocation.Y + ScheduleState.ScheduleGrid.Location.Y)
 
                         End If
-                        If ScheduleState.StartTicks <> 9 Then
-                            ScheduleState.FocusedControl.Visible = True
+                        If ScheduleState.CurrentCol <> 9 Then
+                            ScheduleState.ClockBox.Visible = True
                         Else
                             Exit Sub
                         End If
@@ -334,34 +334,34 @@ Public Class MainForm
 
             Case 7
                 Dim r As Point
-                If ScheduleState.GridSize.Height = 30 Then
+                If ScheduleState.CellSize.Height = 30 Then
                     ToolBar1.Buttons(7).ImageIndex = 10
-                    ScheduleState.GridSize.Height = 15
+                    ScheduleState.CellSize.Height = 15
                 Else
                     ToolBar1.Buttons(7).ImageIndex = 7
-                    ScheduleState.GridSize.Height = 30
+                    ScheduleState.CellSize.Height = 30
                 End If
                 ' RowHeight takes twips: 30 px becomes 450, 15 px 225. Rows 0 and 1 keep their
                 ' height.
-                ScheduleState.RowLimit = 15 * ScheduleState.GridSize.Height
+                ScheduleState.RowHeightTwips = 15 * ScheduleState.CellSize.Height
                 For Counter = 2 To ScheduleState.ScheduleGrid.Rows - 1
-                    ScheduleState.ScheduleGrid.set_RowHeight(Counter, ScheduleState.RowLimit)
+                    ScheduleState.ScheduleGrid.set_RowHeight(Counter, ScheduleState.RowHeightTwips)
                 Next Counter
                 r = New Point(CInt(ScheduleState.ScheduleGrid.CellLeft / 15), CInt(ScheduleState.ScheduleGrid.CellTop / 15))
-                ScheduleState.PreviousControl.Location = New Point(r.X + ScheduleState.ScheduleGrid.Location.X, r.Y + ScheduleState.ScheduleGrid.Location.Y)
-                ScheduleState.PreviousControl.Size = New Size(CInt(ScheduleState.ScheduleGrid.CellWidth / 15), ScheduleState.GridSize.Height)
+                ScheduleState.EditBox.Location = New Point(r.X + ScheduleState.ScheduleGrid.Location.X, r.Y + ScheduleState.ScheduleGrid.Location.Y)
+                ScheduleState.EditBox.Size = New Size(CInt(ScheduleState.ScheduleGrid.CellWidth / 15), ScheduleState.CellSize.Height)
 
             Case 8
 
                 ' ShiftIndex 0 means no shift has been picked from the drop-down.
-                If ScheduleState.StartTicks <> 9 And ShiftIndex <> 0 Then
-                    If ScheduleState.PreviousControl.Visible = False Then
+                If ScheduleState.CurrentCol <> 9 And ShiftIndex <> 0 Then
+                    If ScheduleState.EditBox.Visible = False Then
                         ShowEditBox()
                     End If
-                    ScheduleState.PreviousControl.Focus()
+                    ScheduleState.EditBox.Focus()
                     Dim clip As IDataObject = Clipboard.GetDataObject()
-                    ScheduleState.ShiftTable(1, ScheduleState.RowNumber) = ScheduleState.ShiftData(1, ShiftIndex)
-                    ScheduleState.PreviousControl.Text = ScheduleState.ShiftData(1, ShiftIndex)
+                    ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = ScheduleState.ShiftData(1, ShiftIndex)
+                    ScheduleState.EditBox.Text = ScheduleState.ShiftData(1, ShiftIndex)
 
                 End If
             Case 9
@@ -388,12 +388,12 @@ Public Class MainForm
                 Dim SChild As New SchedulerForm
                 ' A zero saved size opens the child maximized. Otherwise it reuses the saved
                 ' location and size.
-                If (ScheduleState.ToolBarSize.Height = 0) Then
+                If (ScheduleState.ScheduleWindowSize.Height = 0) Then
                     SChild.WindowState = FormWindowState.Maximized
                 Else
                     SChild.SuspendLayout()
-                    SChild.Location = ScheduleState.ButtonLocation
-                    SChild.Size = ScheduleState.ToolBarSize
+                    SChild.Location = ScheduleState.ScheduleWindowLocation
+                    SChild.Size = ScheduleState.ScheduleWindowSize
                     SChild.ResumeLayout()
                 End If
                 SChild.MdiParent = Me
@@ -463,8 +463,8 @@ Public Class MainForm
 
     ''' <summary>
     ''' Template format is a stream of Int32. For each of 7 days there is a day code (Sunday 10001
-    ''' to Saturday 10007), then for each employee working that day the MinuteCounts key, then start
-    ''' and length, plus lunch start and lunch length only when lunch length is nonzero.
+    ''' to Saturday 10007), then for each employee working that day the RowEmployeeIds key, then
+    ''' start and length, plus lunch start and lunch length only when lunch length is nonzero.
     ''' UseTemplateItem_Click tells these apart by size alone: above 10000 a day, above 100 a key,
     ''' else a slot value. So slot values must stay at or below 100 and keys between 101 and 10000.
     ''' </summary>
@@ -473,7 +473,7 @@ Public Class MainForm
 
         ScheduleState.ScheduleGrid.Focus()
 
-        If ScheduleState.ParentForm.ActiveControl.GetType.ToString = "AxMSFlexGridLib.AxMSFlexGrid" Then
+        If ScheduleState.ScheduleWindow.ActiveControl.GetType.ToString = "AxMSFlexGridLib.AxMSFlexGrid" Then
             Dim Schift As Integer
             Dim KrossCurr, clduh As Short
             Dim lTNS As Short = ScheduleState.ScheduleGrid.Rows - 2
@@ -512,10 +512,10 @@ Public Class MainForm
                 Schift = 1
                 For clduh = 2 To ScheduleState.ScheduleGrid.Rows - 1
                     If ScheduleState.HourGrid(KrossCurr, clduh) <> 0 Then
-                        PlacehoTemp(KrossCurr, Schift, 0) = ScheduleState.MinuteCounts(clduh)
+                        PlacehoTemp(KrossCurr, Schift, 0) = ScheduleState.RowEmployeeIds(clduh)
                         ' CountTable index is 10 * row + day - 9, e.g. row 2, day 1 gives 12. It
-                        ' matches gg9 in UseTemplateItem_Click. A local index leaves RowNumber on the
-                        ' current cell.
+                        ' matches gg9 in UseTemplateItem_Click. A local index leaves
+                        ' CurrentCell on the current cell.
                         cellIndex = 10 * clduh + KrossCurr - 9
                         MIA = 1
                         Do While MIA <= 4
@@ -845,13 +845,13 @@ Public Class MainForm
 
                 ElseIf TLen > 100 Then 'Employee data downloaded
                     ar = 2
-                    ' Looks up the key in MinuteCounts rows 2 to RowCount. If no row has it,
+                    ' Looks up the key in RowEmployeeIds rows 2 to RowCount. If no row has it,
                     ' values are skipped up to the next key. Reaching the last value ends the load
                     ' after recomputing totals.
-                    Do Until TLen = ScheduleState.MinuteCounts(ar) Or ar = ScheduleState.RowCount
+                    Do Until TLen = ScheduleState.RowEmployeeIds(ar) Or ar = ScheduleState.RowCount
                         ar += 1
                     Loop
-                    If TLen <> ScheduleState.MinuteCounts(ar) Then
+                    If TLen <> ScheduleState.RowEmployeeIds(ar) Then
                         Do 'while employee number is not the right one
                             z += 1
                             TLen = CInt(lgl(z))
@@ -976,18 +976,18 @@ Public Class MainForm
 
     Private Sub ShowEditBox()
         ' When the current row is off screen, TopRow moves to it before the edit box is placed.
-        If Not ScheduleState.ScheduleGrid.get_RowIsVisible(ScheduleState.EndTicks) Then
-            ScheduleState.ScheduleGrid.TopRow = ScheduleState.EndTicks
+        If Not ScheduleState.ScheduleGrid.get_RowIsVisible(ScheduleState.CurrentRow) Then
+            ScheduleState.ScheduleGrid.TopRow = ScheduleState.CurrentRow
 
         End If
 
 
         Dim r As Point
         r = New Point(CInt(ScheduleState.ScheduleGrid.CellLeft / 15), CInt(ScheduleState.ScheduleGrid.CellTop / 15))
-        ScheduleState.ToolBarLocation = r
-        ScheduleState.PreviousControl.Location = New Point(ScheduleState.ToolBarLocation.X + ScheduleState.ScheduleGrid.Location.X, ScheduleState.ToolBarLocation.Y + ScheduleState.ScheduleGrid.Location.Y)
-        ScheduleState.PreviousControl.Visible = True
-        If ScheduleState.IsReadOnly Then ScheduleState.FocusedControl.Visible = True
+        ScheduleState.CellLocation = r
+        ScheduleState.EditBox.Location = New Point(ScheduleState.CellLocation.X + ScheduleState.ScheduleGrid.Location.X, ScheduleState.CellLocation.Y + ScheduleState.ScheduleGrid.Location.Y)
+        ScheduleState.EditBox.Visible = True
+        If ScheduleState.ClockMode Then ScheduleState.ClockBox.Visible = True
 
     End Sub
 

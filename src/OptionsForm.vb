@@ -57,7 +57,7 @@ Public Class OptionsForm
         Me.PurgeComboBox.SelectedIndex = ScheduleState.ShiftHours(7)
 
         'allow changing the first day of week only when no schedule is open
-        If ScheduleState.ParentForm Is Nothing And ScheduleState.ShiftsDialog Is Nothing Then
+        If ScheduleState.ScheduleWindow Is Nothing And ScheduleState.ShiftsDialog Is Nothing Then
             Me.DayListBox.Enabled = True
         End If
 

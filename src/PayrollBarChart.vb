@@ -39,7 +39,7 @@ Public Class PayrollBarChart
         numberOfEmployees = ScheduleState.ScheduleGrid.Rows
         ReDim nameTitle(numberOfEmployees)
         ReDim payAmounts(numberOfEmployees)
-        Me.Text = Me.Text & " " & ScheduleState.ParentForm.Text.ToString()
+        Me.Text = Me.Text & " " & ScheduleState.ScheduleWindow.Text.ToString()
         maxPayroll = 0
         barGap = 2
         barHeight = 15
@@ -50,7 +50,7 @@ Public Class PayrollBarChart
             ' A row with a nonzero column 8 counts only if its column 9 is nonzero. Otherwise the
             ' row is skipped and gets no bar.
             If ScheduleState.HourGrid(8, ctr) = 0 Then
-                Me.payAmounts(employeeCount) = ScheduleState.HourTotals(ctr)
+                Me.payAmounts(employeeCount) = ScheduleState.RowSalaries(ctr)
                 ' The label is the column 0 text, a comma, then the first character of the column
                 ' 1 text.
                 Me.nameTitle(employeeCount) = ScheduleState.ScheduleGrid.get_TextMatrix(ctr, 0) & "," & Mid(ScheduleState.ScheduleGrid.get_TextMatrix(ctr, 1), 1, 1)

@@ -60,7 +60,7 @@ Public Class PrintDayForm
 
         If IsBusy = True Then
 
-            If Not ScheduleState.ParentForm Is Nothing Then
+            If Not ScheduleState.ScheduleWindow Is Nothing Then
 
                 ' Cells 12 and 18 of the weekly grid give its first and last dates. Only a day
                 ' inside them is offered a save, and Cancel stops the print.

@@ -78,39 +78,39 @@ Module ScheduleState
     Public ScheduleTitle As String
     Public WeekNumber As Short
     Public HourGrid(10, 60) As Single
-    Public MinuteCounts(60) As Integer
-    Public HourTotals() As Single
+    Public RowEmployeeIds(60) As Integer
+    Public RowSalaries() As Single
     Public ShiftTable(,) As String
     Public CountTable(,) As Integer
     Public RowCount As Short
-    Public RowNumber As Short
-    Public RowLimit As Integer
-    Public StartTicks As Short
-    Public EndTicks As Short
-    Public OvertimeHours As Single
-    Public AverageHours As Single
-    Public Tolerance As Single
-    Public SelectedName As String
+    Public CurrentCell As Short
+    Public RowHeightTwips As Integer
+    Public CurrentCol As Short
+    Public CurrentRow As Short
+    Public WeekHours As Single
+    Public SalaryTotal As Single
+    Public EnteredHours As Single
+    Public EnteredText As String
     Public PageNumber As Short
 #End Region
 
 #Region "Windows"
     Public EmployeeListWindow As Form
-    Public ParentForm As Form
+    Public ScheduleWindow As Form
     Public ShiftsDialog As Form
     Public ScheduleGrid As AxMSFlexGridLib.AxMSFlexGrid
-    Public PreviousControl As Control
-    Public FocusedControl As Control
-    Public TitleLabel As Label
-    Public StatusLabel As Label
+    Public EditBox As Control
+    Public ClockBox As Control
+    Public PayValueLabel As Label
+    Public BudgetValueLabel As Label
     Public MainToolBar As ToolBar
     Public ToolBarButtons() As ToolBarButton
     Public ButtonImages(12) As Bitmap
     Public MenuItems(6) As MenuItem
-    Public GridSize As Size
-    Public ToolBarLocation As Point
-    Public ToolBarSize As Size
-    Public ButtonLocation As Point
+    Public CellSize As Size
+    Public CellLocation As Point
+    Public ScheduleWindowSize As Size
+    Public ScheduleWindowLocation As Point
 #End Region
 
 #Region "Flags"
@@ -120,7 +120,7 @@ Module ScheduleState
     Public IsLocked As Boolean
     Public IsBusy As Boolean
     Public IsLoaded As Boolean
-    Public IsReadOnly As Boolean
+    Public ClockMode As Boolean
     Public ShowSplash As Boolean
     Public ShiftsChanged As Boolean
 #End Region

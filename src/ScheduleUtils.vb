@@ -110,8 +110,8 @@ Module ScheduleUtils
 
     ''' <summary>
     ''' For seven days from aptStrtDate, merges the hours grid into DayHourCounts. For a slot m,
-    ''' (m,0,0) holds the day's OLE date number, (m,j,0) an id from MinuteCounts, and (m,j,1..4) its
-    ''' four counts.
+    ''' (m,0,0) holds the day's OLE date number, (m,j,0) an id from RowEmployeeIds, and (m,j,1..4)
+    ''' its four counts.
     ''' </summary>
     Public Function FillScheduleGrid(ByVal aptStrtDate As Date, ByVal rowCounter As Integer)
 
@@ -122,7 +122,7 @@ Module ScheduleUtils
         Dim I2 As Integer
         Dim SCN As Integer
         Dim sumRow, I3 As Integer
-        ' A local cell index leaves ScheduleState.RowNumber on the current cell.
+        ' A local cell index leaves ScheduleState.CurrentCell on the current cell.
         Dim cellIndex As Integer
 
         ' Converting the Double to Integer rounds, so a start time past noon lands on the next
@@ -154,7 +154,7 @@ Module ScheduleUtils
 
                     While dateMatch = False And ScheduleState.YearIndex <= ScheduleState.EmployeeCount
 
-                        If ScheduleState.MinuteCounts(SCN) = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) Then dateMatch = True
+                        If ScheduleState.RowEmployeeIds(SCN) = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) Then dateMatch = True
 
                         ScheduleState.YearIndex = ScheduleState.YearIndex + 1
                     End While
@@ -180,7 +180,7 @@ Module ScheduleUtils
                         Do While ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) <> 0
                             ScheduleState.YearIndex = ScheduleState.YearIndex + 1
                         Loop
-                        ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.MinuteCounts(SCN)
+                        ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.RowEmployeeIds(SCN)
                         For I3 = 1 To 4
                             ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, I3) = ScheduleState.CountTable(cellIndex, I3)
                         Next
@@ -196,7 +196,7 @@ Module ScheduleUtils
                 For SCN = 2 To rowCounter - 1
                     If ScheduleState.HourGrid(I2, SCN) <> 0.0! Then
 
-                        ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.MinuteCounts(SCN)
+                        ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.RowEmployeeIds(SCN)
                         cellIndex = 10 * SCN + I2 - 9
                         For I3 = 1 To 4
 
@@ -223,8 +223,8 @@ Module ScheduleUtils
         Dim lastRow As Short
         Dim I, I2 As Short
         lastRow = ScheduleState.ScheduleGrid.Rows - 1
-        ScheduleState.OvertimeHours = 0
-        ScheduleState.AverageHours = 0
+        ScheduleState.WeekHours = 0
+        ScheduleState.SalaryTotal = 0
 
 
         ScheduleState.HourGrid(0, 0) = 0.0!
@@ -238,14 +238,13 @@ Module ScheduleUtils
 
             ScheduleState.HourGrid(0, I2) = HoursInADay 'each rows is calculated
 
-            ' OvertimeHours collects every row's hours, not only overtime.
-            ScheduleState.OvertimeHours = ScheduleState.OvertimeHours + HoursInADay
+            ScheduleState.WeekHours = ScheduleState.WeekHours + HoursInADay
             ScheduleState.ScheduleGrid.set_TextMatrix(I2, 9, ScheduleState.HourGrid(0, I2).ToString()) 'total hours in row
 
-            ' A zero rate adds the row's HourTotals value to AverageHours, which joins the cost at
+            ' A zero rate adds the row's RowSalaries value to SalaryTotal, which joins the cost at
             ' the end.
             If ScheduleState.HourGrid(8, I2) = 0.0 Then
-                ScheduleState.AverageHours = ScheduleState.AverageHours + ScheduleState.HourTotals(I2)
+                ScheduleState.SalaryTotal = ScheduleState.SalaryTotal + ScheduleState.RowSalaries(I2)
             Else
                 ScheduleState.HourGrid(9, I2) = ScheduleState.HourGrid(8, I2) * ScheduleState.HourGrid(0, I2)
                 ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) + ScheduleState.HourGrid(9, I2)
@@ -268,11 +267,11 @@ Module ScheduleUtils
 
 
         'other hours
-        ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) + ScheduleState.AverageHours
+        ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) + ScheduleState.SalaryTotal
         ' 1234.5 shows as "$1,234.50". Values below one show no leading zero, as in "$.50".
-        ScheduleState.TitleLabel.Text = Format(ScheduleState.HourGrid(0, 0), "$#,###.00")
+        ScheduleState.PayValueLabel.Text = Format(ScheduleState.HourGrid(0, 0), "$#,###.00")
         ' TextArray takes a flat cell index: row times Cols plus column.
-        ScheduleState.ScheduleGrid.set_TextArray(19, ScheduleState.OvertimeHours.ToString())
+        ScheduleState.ScheduleGrid.set_TextArray(19, ScheduleState.WeekHours.ToString())
 
     End Function
     ''' <summary>

@@ -70,14 +70,13 @@ Public Class SchedulerForm
 
         'Initialize form variables
         ScheduleState.RowCount = 1
-        ' StartTicks holds the current grid column and EndTicks the current row.
-        ScheduleState.StartTicks = 2
-        ScheduleState.EndTicks = 1
-        ScheduleState.OvertimeHours = 0
+        ScheduleState.CurrentCol = 2
+        ScheduleState.CurrentRow = 1
+        ScheduleState.WeekHours = 0
 
         ' Sized for every employee before FlexConfig fills it by grid row.
         ReDim availability(ScheduleState.EmployeeCount + 1)
-        ReDim ScheduleState.HourTotals(ScheduleState.EmployeeCount + 1)
+        ReDim ScheduleState.RowSalaries(ScheduleState.EmployeeCount + 1)
 
         Call FlexConfig()
 
@@ -87,14 +86,14 @@ Public Class SchedulerForm
         ReDim Preserve ScheduleState.HourGrid(10, ScheduleState.RowCount + 1)
         ScheduleState.IsBusy = False
 
-        ScheduleState.ParentForm = Me
+        ScheduleState.ScheduleWindow = Me
 
         ' TextArray 12 and 18 are row 1, columns 2 and 8: the first and last dates of the week.
         Me.Text = ScheduleState.ScheduleTitle & " " & mfgEmpSched.get_TextArray(12).ToString & " - " & mfgEmpSched.get_TextArray(18).ToString
 
         ' empIndex is left at EmployeeCount + 1 by the loop in FlexConfig, so FlexConfig must run
-        ' first. ShiftTable then covers RowNumber up to 10 * EmployeeCount + 9, the last column of
-        ' the last row.
+        ' first. ShiftTable then covers CurrentCell up to 10 * EmployeeCount + 9, the last
+        ' column of the last row.
         ReDim ScheduleState.ShiftTable(2, 10 * (empIndex + 1))
         ReDim ScheduleState.CountTable(10 * empIndex, 4)
 
@@ -113,12 +112,12 @@ Public Class SchedulerForm
         xbin.AddRectangle(New Drawing.Rectangle(100, 50, 20, 30))
         ClockPictureBox.Region = New Region(xbin)
 
-        ScheduleState.FocusedControl = ClockPictureBox
-        ScheduleState.PreviousControl = rtb1
+        ScheduleState.ClockBox = ClockPictureBox
+        ScheduleState.EditBox = rtb1
         ScheduleState.ScheduleGrid = mfgEmpSched
 
-        ScheduleState.TitleLabel = PayValue
-        ScheduleState.StatusLabel = BudgetValue
+        ScheduleState.PayValueLabel = PayValue
+        ScheduleState.BudgetValueLabel = BudgetValue
 
         If ScheduleState.ToolBarButtons(6).Pushed = True Then
             ClockPictureBox.Visible = True
@@ -140,25 +139,25 @@ Public Class SchedulerForm
         ' More than two rows means at least one employee is listed.
         If mfgEmpSched.Rows > 2 Then
             ScheduleStartup.EnableMenuItems()
-            ScheduleState.EndTicks = mfgEmpSched.Row
-            ScheduleState.StartTicks = mfgEmpSched.Col
+            ScheduleState.CurrentRow = mfgEmpSched.Row
+            ScheduleState.CurrentCol = mfgEmpSched.Col
 
             ' Row and column 0 are the header corner, so selection moves to the first day of the
             ' first employee.
-            If ScheduleState.EndTicks + ScheduleState.StartTicks = 0 Then
+            If ScheduleState.CurrentRow + ScheduleState.CurrentCol = 0 Then
                 mfgEmpSched.Row = 2
                 mfgEmpSched.Col = 2
             End If
 
-            ScheduleState.RowNumber = (10 * (ScheduleState.EndTicks - 1)) + ScheduleState.StartTicks
+            ScheduleState.CurrentCell = (10 * (ScheduleState.CurrentRow - 1)) + ScheduleState.CurrentCol
 
             'Initialize clipboard text and clicked status
             cellText = mfgEmpSched.get_TextMatrix(2, 2)
             backupText = ""
-            ScheduleState.SelectedName = cellText
+            ScheduleState.EnteredText = cellText
             selectingStart = True
 
-            ShiftValue.Text = ScheduleState.ShiftTable(0, ScheduleState.RowNumber)
+            ShiftValue.Text = ScheduleState.ShiftTable(0, ScheduleState.CurrentCell)
             If ShiftValue.Text = "Day Off" Then
                 rtb1.BackColor = Color.Red
             Else
@@ -173,7 +172,7 @@ Public Class SchedulerForm
         controlsReady = True
 
         'let's set the size of the RichTextBox:
-        rtb1.Size = New System.Drawing.Size(mfgEmpSched.CellWidth / 15, ScheduleState.GridSize.Height)
+        rtb1.Size = New System.Drawing.Size(mfgEmpSched.CellWidth / 15, ScheduleState.CellSize.Height)
     End Sub
 
     Private Sub schedlist()
@@ -209,16 +208,16 @@ Public Class SchedulerForm
                     For gridRow = 2 To mfgEmpSched.Rows - 1
                         ScheduleState.YearIndex = 1
                         ' Employee slots 1 to EmployeeCount hold the employee id in slot 0.
-                        ' MinuteCounts holds the id of each grid row.
+                        ' RowEmployeeIds holds the id of each grid row.
                         Do Until empFound Or ScheduleState.YearIndex > ScheduleState.EmployeeCount
-                            If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.MinuteCounts(gridRow) Then
+                            If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.RowEmployeeIds(gridRow) Then
                                 empFound = True
                                 Array.Clear(timeArr, 0, 5)
 
-                                ' This uses the same cell numbering as RowNumber elsewhere, where
+                                ' This uses the same cell numbering as CurrentCell elsewhere, where
                                 ' dateCell - 10 is the grid column. Example: grid row 2 with
                                 ' dateCell 12 gives 12, the same as 10 * (2 - 1) + 2.
-                                ScheduleState.RowNumber = (10 * (gridRow - 2)) + dateCell
+                                ScheduleState.CurrentCell = (10 * (gridRow - 2)) + dateCell
 
                                 If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 4) = 0 Then
                                     ScheduleState.DayIndex = 2
@@ -233,7 +232,7 @@ Public Class SchedulerForm
                                     ' and the break slots stay empty.
                                     minutes = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, ScheduleState.DayIndex) * 15
                                     timeArr(ScheduleState.DayIndex) = TimeSerial(0, minutes, 0)
-                                    ScheduleState.CountTable(ScheduleState.RowNumber, ScheduleState.DayIndex) = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, ScheduleState.DayIndex)
+                                    ScheduleState.CountTable(ScheduleState.CurrentCell, ScheduleState.DayIndex) = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, ScheduleState.DayIndex)
                                     ScheduleState.DayIndex = ScheduleState.DayIndex - 1
                                 Loop Until ScheduleState.DayIndex = 0
 
@@ -255,7 +254,7 @@ Public Class SchedulerForm
 
                                 ' Stored as start hour plus hours, the same "start+hours" form
                                 ' that rtb1_Leave parses.
-                                ScheduleState.ShiftTable(1, ScheduleState.RowNumber) = (ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 1) / 4).ToString & "+" & hoursText
+                                ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = (ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 1) / 4).ToString & "+" & hoursText
                                 shiftText = timeText(1) & "-" & timeText(2)
 
                                 If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 4) <> 0 Then
@@ -287,9 +286,9 @@ Public Class SchedulerForm
 
             'Insert Row sums into Sum column of FlexGrid
             ScheduleState.HourGrid(0, rowIndex) = rowTotal
-            ' OvertimeHours accumulates every row's hours. It is the week total shown in row 1,
+            ' WeekHours accumulates every row's hours. It is the week total shown in row 1,
             ' column 9.
-            ScheduleState.OvertimeHours += rowTotal
+            ScheduleState.WeekHours += rowTotal
             mfgEmpSched.set_TextMatrix(rowIndex, 9, ScheduleState.HourGrid(0, rowIndex).ToString)
 
             ScheduleState.HourGrid(9, rowIndex) = ScheduleState.HourGrid(8, rowIndex) * ScheduleState.HourGrid(0, rowIndex)
@@ -306,27 +305,27 @@ Public Class SchedulerForm
             'Availability of the employee, seven blocks of four digits
             If availability(rowIndex).Length = 28 Then
                 ' Column 2 of this row. The slot advances with each weekday.
-                ScheduleState.RowNumber = (10 * (rowIndex - 1)) + 2
+                ScheduleState.CurrentCell = (10 * (rowIndex - 1)) + 2
                 For colIndex = 0 To 6
-                    ScheduleState.ShiftTable(0, ScheduleState.RowNumber) = Mid(availability(rowIndex), dayOffsets(colIndex), 4)
-                    If ScheduleState.ShiftTable(0, ScheduleState.RowNumber) = "0000" Then
-                        ScheduleState.ShiftTable(0, ScheduleState.RowNumber) = "Day Off"
+                    ScheduleState.ShiftTable(0, ScheduleState.CurrentCell) = Mid(availability(rowIndex), dayOffsets(colIndex), 4)
+                    If ScheduleState.ShiftTable(0, ScheduleState.CurrentCell) = "0000" Then
+                        ScheduleState.ShiftTable(0, ScheduleState.CurrentCell) = "Day Off"
                         mfgEmpSched.Row = rowIndex
                         mfgEmpSched.Col = colIndex + 2
                         mfgEmpSched.CellBackColor = Color.Salmon
-                    ElseIf ScheduleState.ShiftTable(0, ScheduleState.RowNumber) = "0096" Then
-                        ScheduleState.ShiftTable(0, ScheduleState.RowNumber) = "Open"
+                    ElseIf ScheduleState.ShiftTable(0, ScheduleState.CurrentCell) = "0096" Then
+                        ScheduleState.ShiftTable(0, ScheduleState.CurrentCell) = "Open"
                     Else
                         ' Both loops have ended here, so their counters are reused to hold
                         ' minutes. A block is two digits of start quarter hours followed by two
                         ' digits of end quarter hours. Example: "3668" shows "9:00 AM to 5:00 PM".
                         ' "0096" spans the whole day.
-                        dayNumber = (CInt(Mid(ScheduleState.ShiftTable(0, ScheduleState.RowNumber), 1, 2))) * 15
-                        gridRow = (CInt(Mid(ScheduleState.ShiftTable(0, ScheduleState.RowNumber), 3, 2))) * 15
-                        ScheduleState.ShiftTable(0, ScheduleState.RowNumber) = Format(TimeSerial(0, dayNumber, 0), TimeFormat) & " to " & Format(TimeSerial(0, gridRow, 0), TimeFormat)
+                        dayNumber = (CInt(Mid(ScheduleState.ShiftTable(0, ScheduleState.CurrentCell), 1, 2))) * 15
+                        gridRow = (CInt(Mid(ScheduleState.ShiftTable(0, ScheduleState.CurrentCell), 3, 2))) * 15
+                        ScheduleState.ShiftTable(0, ScheduleState.CurrentCell) = Format(TimeSerial(0, dayNumber, 0), TimeFormat) & " to " & Format(TimeSerial(0, gridRow, 0), TimeFormat)
                     End If
 
-                    ScheduleState.RowNumber = ScheduleState.RowNumber + 1
+                    ScheduleState.CurrentCell = ScheduleState.CurrentCell + 1
                 Next
             End If
         Next rowIndex
@@ -334,25 +333,25 @@ Public Class SchedulerForm
         ' Availability is only loaded by FlexConfig, so it is no longer needed after this pass.
         Erase availability
 
-        ' AverageHours adds a fixed amount for each employee whose pay rate is not a number.
-        ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) + ScheduleState.AverageHours
+        ' SalaryTotal adds a fixed amount for each employee whose pay rate is not a number.
+        ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) + ScheduleState.SalaryTotal
 
         PayValue.Text = Format(ScheduleState.HourGrid(0, 0), "$#,###.00")
 
         If mfgEmpSched.Rows > 2 Then
-            ScheduleState.RowNumber = 12
+            ScheduleState.CurrentCell = 12
             mfgEmpSched.Row = 2
             mfgEmpSched.Col = 2
         End If
 
         'Display total hours so far in this schedule
-        mfgEmpSched.set_TextArray(19, ScheduleState.OvertimeHours.ToString)
+        mfgEmpSched.set_TextArray(19, ScheduleState.WeekHours.ToString)
     End Sub
 
     Private Sub FlexConfig()
-        ScheduleState.AverageHours = 0
+        ScheduleState.SalaryTotal = 0
         'Configure FlexGrid control
-        Dim cellheight As Integer = ScheduleState.GridSize.Height * 15
+        Dim cellheight As Integer = ScheduleState.CellSize.Height * 15
 
         With mfgEmpSched
             'Set rows to employee count.  Will be variable number.
@@ -400,7 +399,7 @@ Public Class SchedulerForm
                     .set_TextArray(cellIndex, ScheduleState.EmployeeRecords(empIndex).LastName)
                     .set_TextArray(cellIndex + 1, ScheduleState.EmployeeRecords(empIndex).FirstName)
                 End With
-                ScheduleState.MinuteCounts(ScheduleState.RowCount + 1) = CInt(ScheduleState.EmployeeRecords(empIndex).EmployeeId)
+                ScheduleState.RowEmployeeIds(ScheduleState.RowCount + 1) = CInt(ScheduleState.EmployeeRecords(empIndex).EmployeeId)
 
                 ' A rate that is not a number costs no hourly pay. With its last character
                 ' dropped, a numeric rest is added as a fixed amount.
@@ -412,8 +411,8 @@ Public Class SchedulerForm
                     ScheduleState.SalaryText = Mid(ScheduleState.EmployeeRecords(empIndex).Pay, 1, (ScheduleState.EmployeeRecords(empIndex).Pay.Length - 1))
 
                     If IsNumeric(ScheduleState.SalaryText) Then
-                        ScheduleState.HourTotals(ScheduleState.RowCount + 1) = CSng(ScheduleState.SalaryText)
-                        ScheduleState.AverageHours += ScheduleState.HourTotals(ScheduleState.RowCount + 1)
+                        ScheduleState.RowSalaries(ScheduleState.RowCount + 1) = CSng(ScheduleState.SalaryText)
+                        ScheduleState.SalaryTotal += ScheduleState.RowSalaries(ScheduleState.RowCount + 1)
                     End If
                 End If
 
@@ -425,9 +424,9 @@ Public Class SchedulerForm
 
         ' Arrays were sized for all employees and are trimmed to the rows actually shown. RowCount
         ' is also the last grid row index.
-        ReDim Preserve ScheduleState.MinuteCounts(ScheduleState.RowCount)
+        ReDim Preserve ScheduleState.RowEmployeeIds(ScheduleState.RowCount)
         ReDim Preserve availability(ScheduleState.RowCount)
-        ReDim Preserve ScheduleState.HourTotals(ScheduleState.RowCount)
+        ReDim Preserve ScheduleState.RowSalaries(ScheduleState.RowCount)
 
         mfgEmpSched.ScrollTrack = True
     End Sub
@@ -446,22 +445,22 @@ Public Class SchedulerForm
 
     Private Sub rtb1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles rtb1.Enter
         ' Column 9 holds row totals and has no day column to remember.
-        If ScheduleState.StartTicks < 9 Then
-            ScheduleState.Tolerance = ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks)
+        If ScheduleState.CurrentCol < 9 Then
+            ScheduleState.EnteredHours = ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow)
         End If
 
         ' Cells show the "start+hours" text for editing, while column 9 shows the row's hour
         ' total.
-        If ScheduleState.StartTicks <> 9 Then
-            rtb1.Text = ScheduleState.ShiftTable(1, ScheduleState.RowNumber)
+        If ScheduleState.CurrentCol <> 9 Then
+            rtb1.Text = ScheduleState.ShiftTable(1, ScheduleState.CurrentCell)
         Else
-            rtb1.Text = ScheduleState.HourGrid(0, ScheduleState.EndTicks)
+            rtb1.Text = ScheduleState.HourGrid(0, ScheduleState.CurrentRow)
         End If
         textChanged = True
     End Sub
 
     Private Sub rtb1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles rtb1.KeyDown
-        If rtb1.Visible = True And ScheduleState.StartTicks <> 9 Then
+        If rtb1.Visible = True And ScheduleState.CurrentCol <> 9 Then
 
             ' Clip writes the typed text into the cell before focus and the current cell move.
             If cursorPos = 0 And eventArgs.KeyCode = System.Windows.Forms.Keys.Left Then
@@ -469,7 +468,7 @@ Public Class SchedulerForm
                 mfgEmpSched.Clip = rtb1.Text
                 mfgEmpSched.Focus()
 
-                If ScheduleState.EndTicks > 1 And ScheduleState.StartTicks > 2 Then
+                If ScheduleState.CurrentRow > 1 And ScheduleState.CurrentCol > 2 Then
                     mfgEmpSched.Col = mfgEmpSched.Col - 1
                 End If
 
@@ -478,16 +477,16 @@ Public Class SchedulerForm
                 mfgEmpSched.Clip = rtb1.Text
                 mfgEmpSched.Focus()
 
-                If ScheduleState.EndTicks > 1 And ScheduleState.StartTicks < 9 Then
+                If ScheduleState.CurrentRow > 1 And ScheduleState.CurrentCol < 9 Then
                     mfgEmpSched.Col = mfgEmpSched.Col + 1
                 End If
-            ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.Up And ScheduleState.EndTicks > 2 Then
+            ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.Up And ScheduleState.CurrentRow > 2 Then
                 eventArgs.Handled = True
                 mfgEmpSched.Clip = rtb1.Text
                 mfgEmpSched.Focus()
                 mfgEmpSched.Row = mfgEmpSched.Row - 1
 
-            ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.Down And ScheduleState.EndTicks < mfgEmpSched.Rows - 1 Then
+            ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.Down And ScheduleState.CurrentRow < mfgEmpSched.Rows - 1 Then
                 eventArgs.Handled = True
                 mfgEmpSched.Clip = rtb1.Text
                 mfgEmpSched.Focus()
@@ -502,7 +501,7 @@ Public Class SchedulerForm
                     eventArgs.Handled = True
 
                 ElseIf eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
-                    rtb1.Text = ScheduleState.ShiftTable(1, ScheduleState.RowNumber)
+                    rtb1.Text = ScheduleState.ShiftTable(1, ScheduleState.CurrentCell)
                     mfgEmpSched.Focus()
 
                 End If
@@ -515,7 +514,7 @@ Public Class SchedulerForm
 
     Private Sub rtb1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles rtb1.Leave
         ' Column 9 is read only, so nothing is parsed.
-        If ScheduleState.StartTicks = 9 Then
+        If ScheduleState.CurrentCol = 9 Then
             Exit Sub
         End If
 
@@ -523,7 +522,7 @@ Public Class SchedulerForm
 
         hourOffset = 0
 
-        ScheduleState.ShiftTable(1, ScheduleState.RowNumber) = rtb1.Text
+        ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = rtb1.Text
 
         plusIndex = CShort(cellText.IndexOf("+"))
 
@@ -572,11 +571,11 @@ Public Class SchedulerForm
                     mfgEmpSched.Clip = "<error>"
                     rtb1.Text = "<error>"
 
-                    ' Tolerance holds the cell's hours from when the text box was entered. A
+                    ' EnteredHours holds the cell's hours from when the text box was entered. A
                     ' nonzero value means hours and pay must be removed.
-                    If ScheduleState.Tolerance <> 0 Then
-                        ScheduleState.HourGrid(0, ScheduleState.EndTicks) = ScheduleState.HourGrid(0, ScheduleState.EndTicks) - ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks)
-                        ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) - (ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) * ScheduleState.HourGrid(8, ScheduleState.EndTicks))
+                    If ScheduleState.EnteredHours <> 0 Then
+                        ScheduleState.HourGrid(0, ScheduleState.CurrentRow) = ScheduleState.HourGrid(0, ScheduleState.CurrentRow) - ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow)
+                        ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) - (ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow))
                         total_pay(0)
                     End If
 
@@ -604,15 +603,15 @@ Public Class SchedulerForm
                     hours(hourIndex) = wholeHours(hourIndex) + fractions(hourIndex)
                 Next hourIndex
 
-                ScheduleState.ShiftTable(1, ScheduleState.RowNumber) = hours(1).ToString & "+" & CStr(hours(2))
+                ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = hours(1).ToString & "+" & CStr(hours(2))
                 ' The break starts 30 minutes per scheduled hour, plus EndHour, after the shift
                 ' start. Example: an 8 hour shift gives 240 + EndHour minutes.
                 leadMinutes = (30.0 * (wholeHours(2) + fractions(2))) + ScheduleState.EndHour
                 ' Only a change in hours moves the totals. Pay moves by the difference times the
                 ' row's rate.
-                If hours(2) <> ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) Then
-                    ScheduleState.HourGrid(0, ScheduleState.EndTicks) = ScheduleState.HourGrid(0, ScheduleState.EndTicks) + (hours(2) - ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks))
-                    ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) + ((hours(2) - ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks)) * ScheduleState.HourGrid(8, ScheduleState.EndTicks))
+                If hours(2) <> ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) Then
+                    ScheduleState.HourGrid(0, ScheduleState.CurrentRow) = ScheduleState.HourGrid(0, ScheduleState.CurrentRow) + (hours(2) - ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow))
+                    ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) + ((hours(2) - ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow)) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow))
                     total_pay(hours(2))
                 End If
 
@@ -647,15 +646,15 @@ Public Class SchedulerForm
                     Me.cellText = cellText & "  (L" & Format(timeArray(3), ShortTimeFormat) & "-" & Format(timeArray(4), ShortTimeFormat) & ")"
                 End If
 
-            ElseIf ScheduleState.Tolerance <> 0 Then
-                ScheduleState.HourGrid(0, ScheduleState.EndTicks) = ScheduleState.HourGrid(0, ScheduleState.EndTicks) - ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks)
-                ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) - (ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) * ScheduleState.HourGrid(8, ScheduleState.EndTicks))
+            ElseIf ScheduleState.EnteredHours <> 0 Then
+                ScheduleState.HourGrid(0, ScheduleState.CurrentRow) = ScheduleState.HourGrid(0, ScheduleState.CurrentRow) - ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow)
+                ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) - (ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow))
                 total_pay(0)
             End If
 
-        ElseIf ScheduleState.Tolerance <> 0 Then
-            ScheduleState.HourGrid(0, ScheduleState.EndTicks) = ScheduleState.HourGrid(0, ScheduleState.EndTicks) - ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks)
-            ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) - (ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) * ScheduleState.HourGrid(8, ScheduleState.EndTicks))
+        ElseIf ScheduleState.EnteredHours <> 0 Then
+            ScheduleState.HourGrid(0, ScheduleState.CurrentRow) = ScheduleState.HourGrid(0, ScheduleState.CurrentRow) - ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow)
+            ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) - (ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow))
             total_pay(0)
         End If
 
@@ -663,27 +662,27 @@ Public Class SchedulerForm
 
         curCount = 0
         ' A zero hour cell holds no packed times.
-        If ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) = 0 Then
+        If ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) = 0 Then
             For loopPos = 1 To 4
-                ScheduleState.CountTable(ScheduleState.RowNumber, loopPos) = 0
+                ScheduleState.CountTable(ScheduleState.CurrentCell, loopPos) = 0
             Next loopPos
         Else
             'Insert the shift values into the array
-            ScheduleState.CountTable(ScheduleState.RowNumber, 1) = CInt(Hour(timeArray(1)) * 4 + (Minute(timeArray(1)) / 15))
-            ScheduleState.CountTable(ScheduleState.RowNumber, 2) = CInt(ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) * 4)
+            ScheduleState.CountTable(ScheduleState.CurrentCell, 1) = CInt(Hour(timeArray(1)) * 4 + (Minute(timeArray(1)) / 15))
+            ScheduleState.CountTable(ScheduleState.CurrentCell, 2) = CInt(ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) * 4)
 
             ' Minute 37 is the marker set when there is no break, so both break slots are zeroed.
             If Minute(timeArray(4)) = 37 Then
-                ScheduleState.CountTable(ScheduleState.RowNumber, 3) = 0
-                ScheduleState.CountTable(ScheduleState.RowNumber, 4) = 0
+                ScheduleState.CountTable(ScheduleState.CurrentCell, 3) = 0
+                ScheduleState.CountTable(ScheduleState.CurrentCell, 4) = 0
             Else
-                ScheduleState.CountTable(ScheduleState.RowNumber, 3) = CInt(Hour(timeArray(3)) * 4 + (Minute(timeArray(3)) / 15))
-                ScheduleState.CountTable(ScheduleState.RowNumber, 4) = CInt(ScheduleState.StartHour / 15)
+                ScheduleState.CountTable(ScheduleState.CurrentCell, 3) = CInt(Hour(timeArray(3)) * 4 + (Minute(timeArray(3)) / 15))
+                ScheduleState.CountTable(ScheduleState.CurrentCell, 4) = CInt(ScheduleState.StartHour / 15)
             End If
 
             For loopPos = 1 To 4
                 If loopPos <> 3 Then
-                    curCount = curCount + ScheduleState.CountTable(ScheduleState.RowNumber, loopPos)
+                    curCount = curCount + ScheduleState.CountTable(ScheduleState.CurrentCell, loopPos)
                 End If
             Next loopPos
         End If
@@ -692,31 +691,31 @@ Public Class SchedulerForm
 
         ' IsBusy marks unsaved changes when the cell text differs from its text on entry. Closing
         ' asks to save only then.
-        If ScheduleState.IsBusy = False And String.Compare(ScheduleState.SelectedName, cellText) <> 0 Then
+        If ScheduleState.IsBusy = False And String.Compare(ScheduleState.EnteredText, cellText) <> 0 Then
             ScheduleState.IsBusy = True
         End If
 
         'Check whether the current schedule overlaps with the schedule in front of it
-        If ScheduleState.StartTicks > 2 And ScheduleState.CountTable(ScheduleState.RowNumber, 2) <> 0 AndAlso ScheduleState.CountTable(ScheduleState.RowNumber - 1, 2) > 0 Then
+        If ScheduleState.CurrentCol > 2 And ScheduleState.CountTable(ScheduleState.CurrentCell, 2) <> 0 AndAlso ScheduleState.CountTable(ScheduleState.CurrentCell - 1, 2) > 0 Then
             'Sum the quarter hours of the previous cell
             prevCount = 0
             For loopPos = 1 To 4
                 If loopPos <> 3 Then
-                    prevCount += ScheduleState.CountTable(ScheduleState.RowNumber - 1, loopPos)
+                    prevCount += ScheduleState.CountTable(ScheduleState.CurrentCell - 1, loopPos)
                 End If
             Next loopPos
 
             If prevCount > 96 Then
                 prevCount -= 96
-                If prevCount > ScheduleState.CountTable(ScheduleState.RowNumber, 1) Then
+                If prevCount > ScheduleState.CountTable(ScheduleState.CurrentCell, 1) Then
                     mfgEmpSched.Clip = "<<(overlap)"
                     rtb1.Text = "<<(overlap)"
                     For loopPos = 1 To 4
                         If loopPos <> 3 Then
-                            ScheduleState.CountTable(ScheduleState.RowNumber, loopPos) = 0
+                            ScheduleState.CountTable(ScheduleState.CurrentCell, loopPos) = 0
                         End If
                     Next loopPos
-                    ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) = 0
+                    ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) = 0
                     ScheduleUtils.ComputeTotals()
                     textChanged = False
                 End If
@@ -724,15 +723,15 @@ Public Class SchedulerForm
         End If
 
         'Check whether the current schedule overlaps with the next schedule
-        If curCount > 96 And ScheduleState.StartTicks < 8 And ScheduleState.CountTable(ScheduleState.RowNumber + 1, 2) > 0 Then
+        If curCount > 96 And ScheduleState.CurrentCol < 8 And ScheduleState.CountTable(ScheduleState.CurrentCell + 1, 2) > 0 Then
             curCount -= 96
-            If curCount > ScheduleState.CountTable(ScheduleState.RowNumber + 1, 1) Then
+            If curCount > ScheduleState.CountTable(ScheduleState.CurrentCell + 1, 1) Then
                 mfgEmpSched.Clip = "(overlap) >>"
                 rtb1.Text = "(overlap) >>"
                 For loopPos = 1 To 4
-                    ScheduleState.CountTable(ScheduleState.RowNumber, loopPos) = 0
+                    ScheduleState.CountTable(ScheduleState.CurrentCell, loopPos) = 0
                 Next loopPos
-                ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) = 0
+                ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) = 0
                 ScheduleUtils.ComputeTotals()
                 textChanged = False
             End If
@@ -740,7 +739,7 @@ Public Class SchedulerForm
     End Sub
 
     Private Sub mfgEmpSched_OnKeyUp(ByVal eventSender As System.Object, ByVal eventArgs As AxMSFlexGridLib.DMSFlexGridEvents_KeyUpEvent) Handles mfgEmpSched.KeyUpEvent
-        If ScheduleState.StartTicks = 9 Then
+        If ScheduleState.CurrentCol = 9 Then
             Exit Sub
         End If
 
@@ -777,7 +776,7 @@ Public Class SchedulerForm
             End Select
 
         Else
-            ScheduleState.ShiftTable(1, ScheduleState.RowNumber) = ""
+            ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = ""
             rtb1.Focus()
         End If
 
@@ -888,7 +887,7 @@ Public Class SchedulerForm
     End Sub
 
     Private Sub ClockPictureBox_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ClockPictureBox.Click
-        If ScheduleState.StartTicks = 9 Then
+        If ScheduleState.CurrentCol = 9 Then
             Exit Sub
         End If
 
@@ -903,7 +902,7 @@ Public Class SchedulerForm
                 clockHour = clockHour + 12
             End If
             ' The start is stored as a 24 hour value, so "9.5p" is kept as 21.5.
-            ScheduleState.ShiftTable(1, ScheduleState.RowNumber) = (clockHour + clockMinutes).ToString
+            ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = (clockHour + clockMinutes).ToString
             selectingStart = False
         Else
             'Second click picks the hours
@@ -911,10 +910,10 @@ Public Class SchedulerForm
                 clockMinutes = 0.5
             End If
             ' ShiftTable is kept in step with rtb1 because rtb1_Enter reloads the box from it.
-            ScheduleState.ShiftTable(1, ScheduleState.RowNumber) = ScheduleState.ShiftTable(1, ScheduleState.RowNumber) & "+" & (clockHour + clockMinutes).ToString
+            ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) & "+" & (clockHour + clockMinutes).ToString
             rtb1.Text = rtb1.Text & "+" & (clockHour + clockMinutes).ToString
             selectingStart = True
-            mfgEmpSched.set_TextMatrix(ScheduleState.EndTicks, ScheduleState.StartTicks, rtb1.Text)
+            mfgEmpSched.set_TextMatrix(ScheduleState.CurrentRow, ScheduleState.CurrentCol, rtb1.Text)
             ' Moving focus into rtb1 and then to the grid runs rtb1_Leave, which parses the
             ' "start+hours" text just built.
             rtb1.Focus()
@@ -950,7 +949,7 @@ Public Class SchedulerForm
         ' cell.
         If controlsReady = True Then
             rtb1.Visible = False
-            If ScheduleState.IsReadOnly = True Then
+            If ScheduleState.ClockMode = True Then
                 ClockPictureBox.Visible = False
             End If
         End If
@@ -959,26 +958,26 @@ Public Class SchedulerForm
     Private Sub mfgEmpSched_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As AxMSFlexGridLib.DMSFlexGridEvents_MouseDownEvent) Handles mfgEmpSched.MouseDownEvent
         mouseRow = mfgEmpSched.Row
         mouseCol = mfgEmpSched.Col
-        ScheduleState.EndTicks = mfgEmpSched.Row
-        ScheduleState.StartTicks = mfgEmpSched.Col
+        ScheduleState.CurrentRow = mfgEmpSched.Row
+        ScheduleState.CurrentCol = mfgEmpSched.Col
 
         If rtb1.Visible = False Then
             'Initiates the clock
-            If ScheduleState.IsReadOnly = True Then
+            If ScheduleState.ClockMode = True Then
 
-                If mfgEmpSched.get_RowIsVisible(ScheduleState.EndTicks) = True And ScheduleState.StartTicks < 9 Then
+                If mfgEmpSched.get_RowIsVisible(ScheduleState.CurrentRow) = True And ScheduleState.CurrentCol < 9 Then
                     ClockPictureBox.Visible = True
                 End If
 
             Else
                 'Extract the top of the item clicked
-                ScheduleState.ToolBarLocation = New Point((mfgEmpSched.CellLeft / 15), (mfgEmpSched.CellTop / 15))
+                ScheduleState.CellLocation = New Point((mfgEmpSched.CellLeft / 15), (mfgEmpSched.CellTop / 15))
 
                 'Place textbox into a location that's based upon the cell's top and left
-                rtb1.Location = New Point(ScheduleState.ToolBarLocation.X + mfgEmpSched.Location.X, ScheduleState.ToolBarLocation.Y + mfgEmpSched.Location.Y)
+                rtb1.Location = New Point(ScheduleState.CellLocation.X + mfgEmpSched.Location.X, ScheduleState.CellLocation.Y + mfgEmpSched.Location.Y)
 
                 'If cell is visible and not the far right column, then show the text box on the screen
-                If mfgEmpSched.get_RowIsVisible(ScheduleState.EndTicks) = True And ScheduleState.StartTicks < 9 Then
+                If mfgEmpSched.get_RowIsVisible(ScheduleState.CurrentRow) = True And ScheduleState.CurrentCol < 9 Then
                     rtb1.Visible = True
                 End If
             End If
@@ -995,17 +994,17 @@ Public Class SchedulerForm
     End Sub
 
     Private Sub mfgEmpSched_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSFlexGridLib.DMSFlexGridEvents_KeyDownEvent) Handles mfgEmpSched.KeyDownEvent
-        If Not mfgEmpSched.get_RowIsVisible(ScheduleState.EndTicks) Then
-            mfgEmpSched.TopRow = ScheduleState.EndTicks
+        If Not mfgEmpSched.get_RowIsVisible(ScheduleState.CurrentRow) Then
+            mfgEmpSched.TopRow = ScheduleState.CurrentRow
         End If
 
         If rtb1.Visible = False Then
-            ScheduleState.ToolBarLocation = New Point((mfgEmpSched.CellLeft / 15), (mfgEmpSched.CellTop / 15))
-            rtb1.Location = New Point(ScheduleState.ToolBarLocation.X + mfgEmpSched.Location.X, ScheduleState.ToolBarLocation.Y + mfgEmpSched.Location.Y)
+            ScheduleState.CellLocation = New Point((mfgEmpSched.CellLeft / 15), (mfgEmpSched.CellTop / 15))
+            rtb1.Location = New Point(ScheduleState.CellLocation.X + mfgEmpSched.Location.X, ScheduleState.CellLocation.Y + mfgEmpSched.Location.Y)
             rtb1.Visible = True
         End If
 
-        If ScheduleState.IsReadOnly = True Then
+        If ScheduleState.ClockMode = True Then
             ClockPictureBox.Visible = True
         End If
     End Sub
@@ -1039,10 +1038,10 @@ Public Class SchedulerForm
 
         'Variable storage for window state and size
         If Me.WindowState = FormWindowState.Maximized Then
-            ScheduleState.ToolBarSize.Height = 0
+            ScheduleState.ScheduleWindowSize.Height = 0
         Else
-            ScheduleState.ToolBarSize = Me.Size
-            ScheduleState.ButtonLocation = Me.Location
+            ScheduleState.ScheduleWindowSize = Me.Size
+            ScheduleState.ScheduleWindowLocation = Me.Location
         End If
 
         'Disable Child window menu
@@ -1059,9 +1058,9 @@ Public Class SchedulerForm
         'Zero out schedule arrays
         ReDim ScheduleState.HourGrid(10, 60)
 
-        ReDim ScheduleState.MinuteCounts(60)
-        ScheduleState.ParentForm = Nothing
-        ScheduleState.StatusLabel = Nothing
+        ReDim ScheduleState.RowEmployeeIds(60)
+        ScheduleState.ScheduleWindow = Nothing
+        ScheduleState.BudgetValueLabel = Nothing
     End Sub
 
     Private Sub mfgEmpSched_LeaveCell(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mfgEmpSched.LeaveCell
@@ -1070,40 +1069,40 @@ Public Class SchedulerForm
     End Sub
 
     Private Sub mfgEmpSched_EnterCell(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mfgEmpSched.EnterCell
-        ScheduleState.EndTicks = mfgEmpSched.Row
-        ScheduleState.StartTicks = mfgEmpSched.Col
+        ScheduleState.CurrentRow = mfgEmpSched.Row
+        ScheduleState.CurrentCol = mfgEmpSched.Col
 
-        If ScheduleState.EndTicks + ScheduleState.StartTicks = 0 Then
+        If ScheduleState.CurrentRow + ScheduleState.CurrentCol = 0 Then
             mfgEmpSched.Row = 2
             mfgEmpSched.Col = 2
         End If
 
-        ' RowNumber addresses ShiftTable and CountTable as ten slots per grid row. Example: row 3,
+        ' CurrentCell addresses ShiftTable and CountTable as ten slots per grid row. Example: row 3,
         ' column 4 gives 24.
-        ScheduleState.RowNumber = (10 * (ScheduleState.EndTicks - 1)) + ScheduleState.StartTicks
+        ScheduleState.CurrentCell = (10 * (ScheduleState.CurrentRow - 1)) + ScheduleState.CurrentCol
         backupText = ""
 
-        ScheduleState.ToolBarLocation = New System.Drawing.Point(mfgEmpSched.CellLeft / 15, mfgEmpSched.CellTop / 15)
+        ScheduleState.CellLocation = New System.Drawing.Point(mfgEmpSched.CellLeft / 15, mfgEmpSched.CellTop / 15)
 
         'Reposition rtb1 to cell
-        rtb1.Location = New Point(ScheduleState.ToolBarLocation.X + mfgEmpSched.Location.X, ScheduleState.ToolBarLocation.Y + mfgEmpSched.Location.Y)
+        rtb1.Location = New Point(ScheduleState.CellLocation.X + mfgEmpSched.Location.X, ScheduleState.CellLocation.Y + mfgEmpSched.Location.Y)
 
         'let's set the size of the rtb1
-        rtb1.Size = New System.Drawing.Size(mfgEmpSched.CellWidth / 15, ScheduleState.GridSize.Height)
+        rtb1.Size = New System.Drawing.Size(mfgEmpSched.CellWidth / 15, ScheduleState.CellSize.Height)
 
         ' Column 9 and beyond hold totals, not shifts.
-        If ScheduleState.StartTicks > 8 Then
+        If ScheduleState.CurrentCol > 8 Then
             rtb1.ReadOnly = True
         Else
             rtb1.ReadOnly = False
         End If
 
         rtb1.Text = mfgEmpSched.Clip
-        ScheduleState.SelectedName = rtb1.Text
+        ScheduleState.EnteredText = rtb1.Text
         selectingStart = True
 
         ' Shows the employee's availability for that day. Day-off cells are shown in red.
-        ShiftValue.Text = ScheduleState.ShiftTable(0, ScheduleState.RowNumber)
+        ShiftValue.Text = ScheduleState.ShiftTable(0, ScheduleState.CurrentCell)
         If ShiftValue.Text = "Day Off" Then
             rtb1.BackColor = Color.Red
         Else
@@ -1134,32 +1133,32 @@ Public Class SchedulerForm
         Dim overtime As Single
 
         'Adjust the total hours from the existing value to the new one
-        ScheduleState.OvertimeHours += newHours - ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks)
+        ScheduleState.WeekHours += newHours - ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow)
 
-        ScheduleState.HourGrid(ScheduleState.StartTicks - 1, ScheduleState.EndTicks) = newHours
-        mfgEmpSched.set_TextMatrix(ScheduleState.EndTicks, 9, ScheduleState.HourGrid(0, ScheduleState.EndTicks).ToString)
-        ScheduleState.HourGrid(9, ScheduleState.EndTicks) = ScheduleState.HourGrid(0, ScheduleState.EndTicks) * ScheduleState.HourGrid(8, ScheduleState.EndTicks)
+        ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) = newHours
+        mfgEmpSched.set_TextMatrix(ScheduleState.CurrentRow, 9, ScheduleState.HourGrid(0, ScheduleState.CurrentRow).ToString)
+        ScheduleState.HourGrid(9, ScheduleState.CurrentRow) = ScheduleState.HourGrid(0, ScheduleState.CurrentRow) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow)
 
-        If ScheduleState.HourGrid(0, ScheduleState.EndTicks) > 40 Then
-            overtime = ((ScheduleState.HourGrid(0, ScheduleState.EndTicks) - 40 - ScheduleState.HourGrid(10, ScheduleState.EndTicks)) * ScheduleState.HourGrid(8, ScheduleState.EndTicks)) * 0.5F
-            ScheduleState.HourGrid(10, ScheduleState.EndTicks) = ScheduleState.HourGrid(0, ScheduleState.EndTicks) - 40
-            ScheduleState.HourGrid(9, ScheduleState.EndTicks) = ScheduleState.HourGrid(9, ScheduleState.EndTicks) + (ScheduleState.HourGrid(10, ScheduleState.EndTicks) * ScheduleState.HourGrid(8, ScheduleState.EndTicks)) * 0.5F
+        If ScheduleState.HourGrid(0, ScheduleState.CurrentRow) > 40 Then
+            overtime = ((ScheduleState.HourGrid(0, ScheduleState.CurrentRow) - 40 - ScheduleState.HourGrid(10, ScheduleState.CurrentRow)) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow)) * 0.5F
+            ScheduleState.HourGrid(10, ScheduleState.CurrentRow) = ScheduleState.HourGrid(0, ScheduleState.CurrentRow) - 40
+            ScheduleState.HourGrid(9, ScheduleState.CurrentRow) = ScheduleState.HourGrid(9, ScheduleState.CurrentRow) + (ScheduleState.HourGrid(10, ScheduleState.CurrentRow) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow)) * 0.5F
             ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) + overtime
-        ElseIf ScheduleState.HourGrid(10, ScheduleState.EndTicks) > 0 Then
-            overtime = (ScheduleState.HourGrid(10, ScheduleState.EndTicks) * ScheduleState.HourGrid(8, ScheduleState.EndTicks)) * 0.5F
+        ElseIf ScheduleState.HourGrid(10, ScheduleState.CurrentRow) > 0 Then
+            overtime = (ScheduleState.HourGrid(10, ScheduleState.CurrentRow) * ScheduleState.HourGrid(8, ScheduleState.CurrentRow)) * 0.5F
             ScheduleState.HourGrid(0, 0) = ScheduleState.HourGrid(0, 0) - overtime
-            ScheduleState.HourGrid(10, ScheduleState.EndTicks) = 0
+            ScheduleState.HourGrid(10, ScheduleState.CurrentRow) = 0
         End If
 
         PayValue.Text = Format(ScheduleState.HourGrid(0, 0), "$#,###.00")
 
-        mfgEmpSched.set_TextArray(19, ScheduleState.OvertimeHours.ToString)
+        mfgEmpSched.set_TextArray(19, ScheduleState.WeekHours.ToString)
 
     End Sub
 
     Private Sub rtb1_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles rtb1.Move
         ' Keeps the clock and its label framed around the text box as it moves.
-        If Label1.Visible = True And ScheduleState.StartTicks <> 9 Then
+        If Label1.Visible = True And ScheduleState.CurrentCol <> 9 Then
             ClockPictureBox.Location = New Point((rtb1.Location.X - 20), (rtb1.Location.Y - 50))
             Label1.Location = New Point(ClockPictureBox.Location.X + ((ClockPictureBox.Width) / 2) - 22, ClockPictureBox.Location.Y + 34)
             Label1.BringToFront()
