@@ -140,7 +140,7 @@ Public Class DepartmentForm
                 Next loopIndex
                 deptCount = deptCount - 1
                 DeleteButton.Enabled = False
-                ScheduleState.IsSaved = True
+                ScheduleState.EmployeesChanged = True
                 ' Runs after the count drops so the shared arrays shrink to the remaining
                 ' departments.
                 Call RefreshDepartments()
@@ -216,7 +216,7 @@ Public Class DepartmentForm
         If DeleteButton.Enabled Then DeleteButton.Enabled = False
     End Sub
     Private Sub ApplyButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ApplyButton.Click
-        ScheduleState.IsSaved = True
+        ScheduleState.EmployeesChanged = True
         Call RefreshDepartments()
         ApplyButton.Enabled = False
     End Sub
@@ -274,7 +274,7 @@ Public Class DepartmentForm
         End If
     End Sub
     Private Sub OkButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OkButton.Click
-        ScheduleState.IsSaved = True
+        ScheduleState.EmployeesChanged = True
         Call RefreshDepartments()
         MyBase.Close()
     End Sub

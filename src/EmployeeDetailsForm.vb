@@ -143,7 +143,7 @@ Public Class EmployeeDetailsForm
         Dim avail As String
         Dim lStr As ListBox = DirectCast(ScheduleState.EmployeeListWindow.ActiveControl, ListBox)
         avail = ""
-        ScheduleState.IsSaved = True
+        ScheduleState.EmployeesChanged = True
         If FirstNameTextBox.Text = "" Or LNametxt.Text = "" Then
             MsgBox("First and Last Name are required.", MsgBoxStyle.Exclamation)
             okay = False

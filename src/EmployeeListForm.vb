@@ -198,7 +198,7 @@ Public Class EmployeeListForm
             ' selempdel no longer matches the list, so Edit and Delete wait for a new selection.
             EditEmp.Enabled = False
             DelEmp.Enabled = False
-            ScheduleState.IsSaved = True
+            ScheduleState.EmployeesChanged = True
             ScheduleStartup.ParseEmployeeRecords()
             populatecombobox()
             EmployeeCountLabel.Text = "Employees: " & EmployeeList.Items.Count.ToString
@@ -206,7 +206,7 @@ Public Class EmployeeListForm
             If AddEmp.Enabled = False Then AddEmp.Enabled = True
             Call ScheduleUtils.DeleteScheduleEntries(empno, lname)
 
-            ScheduleState.IsLocked = True
+            ScheduleState.SchedulesChanged = True
         End If
     End Sub
 

@@ -20,7 +20,7 @@ Public Class LunchLengthForm
         Me.nuddiff.DecimalPlaces = 2
 
         'if lunch should be added, then check the cbx
-        If ScheduleState.HasChanges = True Then
+        If ScheduleState.AutoLunch = True Then
             Me.cbxAddLunch.CheckState = CheckState.Checked
         Else
             Me.cbxAddLunch.CheckState = CheckState.Unchecked
@@ -28,23 +28,23 @@ Public Class LunchLengthForm
 
         'depending on the lunch before, after, midshift settings...
         'setup the selection
-        If 0 = ScheduleState.EndHour Then '7-4-03 this is a short in the shallow copy
+        If 0 = ScheduleState.LunchOffset Then '7-4-03 this is a short in the shallow copy
             Me.rabmidshift.Checked = True
-        ElseIf 0 > ScheduleState.EndHour Then
+        ElseIf 0 > ScheduleState.LunchOffset Then
             Me.BeforeRadio.Checked = True
             ' The offset's size must lie within 15 to 90, or setting Value throws
             ' ArgumentOutOfRangeException.
-            Me.nudmba.Value = CType(Math.Abs(ScheduleState.EndHour), Decimal)
+            Me.nudmba.Value = CType(Math.Abs(ScheduleState.LunchOffset), Decimal)
         Else
             Me.rabafter.Checked = True
-            Me.nudmba.Value = CType(ScheduleState.EndHour, Decimal)
+            Me.nudmba.Value = CType(ScheduleState.LunchOffset, Decimal)
         End If
 
         'set up the length difference difference (lunch after shift length) two characters long only
-        Me.nuddiff.Value = CType(ScheduleState.SumHours, Decimal)
+        Me.nuddiff.Value = CType(ScheduleState.LunchAfterHours, Decimal)
 
         'setup the length of lunch in mulitples of 15 min within a 30-60 min interval
-        Me.LunchLengthUpDown.Value = CType(ScheduleState.StartHour, Decimal)
+        Me.LunchLengthUpDown.Value = CType(ScheduleState.LunchMinutes, Decimal)
     End Sub
 
 	Private Sub BeforeRadio_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BeforeRadio.CheckedChanged
@@ -71,40 +71,40 @@ Public Class LunchLengthForm
 	End Sub
 
 	Private Sub btnOkay_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOkay.Click
-        ScheduleState.IsModified = True
+        ScheduleState.SettingsChanged = True
         '9/18/05 change to move comparisons of 0 to empsched
-        ScheduleState.HasChanges = Me.cbxAddLunch.CheckState <> CheckState.Unchecked
-        If ScheduleState.HasChanges Then
-            ' ShiftHours(3) mirrors the auto-lunch flag as 1 or 0.
-            ScheduleState.ShiftHours(3) = 1
+        ScheduleState.AutoLunch = Me.cbxAddLunch.CheckState <> CheckState.Unchecked
+        If ScheduleState.AutoLunch Then
+            ' SettingValues(3) mirrors the auto-lunch flag as 1 or 0.
+            ScheduleState.SettingValues(3) = 1
         Else
-            ScheduleState.ShiftHours(3) = 0
+            ScheduleState.SettingValues(3) = 0
         End If
 
 		'difference of length of shifts
-        ScheduleState.SumHours = Convert.ToSingle(Me.nuddiff.Value)
+        ScheduleState.LunchAfterHours = Convert.ToSingle(Me.nuddiff.Value)
 		'length of lunch
-        ScheduleState.StartHour = Convert.ToInt16(Me.LunchLengthUpDown.Value) 'set the length of lunch
+        ScheduleState.LunchMinutes = Convert.ToInt16(Me.LunchLengthUpDown.Value) 'set the length of lunch
 
 		'relation to shift
-        If Me.rabmidshift.Checked Or (Not ScheduleState.HasChanges) Then 'if midshift, this makes sense or if false, set whatever
+        If Me.rabmidshift.Checked Or (Not ScheduleState.AutoLunch) Then 'if midshift, this makes sense or if false, set whatever
             ' With auto lunch off, the offset is reset to 0, so the form reopens showing midshift.
-            ScheduleState.EndHour = 0 'this sets the relation if midshift within empsched001A
+            ScheduleState.LunchOffset = 0 'this sets the relation if midshift within empsched001A
 		ElseIf Me.rabafter.Checked Then
-            ScheduleState.EndHour = Convert.ToInt16(Me.nudmba.Value) 'this set the relation if after midshift
+            ScheduleState.LunchOffset = Convert.ToInt16(Me.nudmba.Value) 'this set the relation if after midshift
 		Else
             ' Before midshift is stored as a negative offset, so 30 minutes before gives -30, and
-            ' ShiftHours(4) then becomes -2.
-            ScheduleState.EndHour = Convert.ToInt16(Decimal.Subtract(0, Me.nudmba.Value)) 'this sets if before modshift
+            ' SettingValues(4) then becomes -2.
+            ScheduleState.LunchOffset = Convert.ToInt16(Decimal.Subtract(0, Me.nudmba.Value)) 'this sets if before modshift
 		End If
 
         'changes with pWorksheet 7-9-03
-        ScheduleState.ShiftHours(4) = CType(ScheduleState.EndHour / 15.0F, Short)
+        ScheduleState.SettingValues(4) = CType(ScheduleState.LunchOffset / 15.0F, Short)
         ' The threshold is counted in quarter hours above five hours, the smallest nuddiff value:
         ' 7 hours gives 28 - 20 = 8, and 5.25 hours gives 1.
-        ScheduleState.ShiftHours(5) = CType(CInt(ScheduleState.SumHours * 4) - 20, Short) 'corrects
+        ScheduleState.SettingValues(5) = CType(CInt(ScheduleState.LunchAfterHours * 4) - 20, Short) 'corrects
         ' Lunch length in 15-minute units: 30 to 60 minutes gives 2 to 4.
-        ScheduleState.ShiftHours(6) = CType(ScheduleState.StartHour / 15, Short)
+        ScheduleState.SettingValues(6) = CType(ScheduleState.LunchMinutes / 15, Short)
         Me.Close()
     End Sub
 

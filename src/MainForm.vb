@@ -180,7 +180,7 @@ Public Class MainForm
     ''' its hours and cost out of the row, day and week totals. Returns nothing.
     ''' </summary>
     Private Function CutCopyPaste() As Object
-        ScheduleState.IsBusy = True
+        ScheduleState.GridChanged = True
         ScheduleState.ScheduleGrid.Focus()
         ' Focus is moved to the grid first. If the grid did not take it, nothing happens.
         If ScheduleState.ScheduleWindow.ActiveControl.GetType.ToString = "AxMSFlexGridLib.AxMSFlexGrid" Then
@@ -273,13 +273,13 @@ Public Class MainForm
                 StartSchedule()
 
             Case 1
-                ' PageNumber records the command that printed: 0 menu, 1 preview button, 2 print
+                ' PrintSource records the command that printed: 0 menu, 1 preview button, 2 print
                 ' button.
-                ScheduleState.PageNumber = 2
+                ScheduleState.PrintSource = 2
                 PrintSchedule()
             Case 2
 
-                ScheduleState.PageNumber = 1
+                ScheduleState.PrintSource = 1
                 PrintSchedule()
             Case 3
 
@@ -384,7 +384,7 @@ Public Class MainForm
 
                 IToolBox.ShowDialog(Me)
             End If
-            If ScheduleState.ShowSplash Then
+            If ScheduleState.ScheduleChosen Then
                 Dim SChild As New SchedulerForm
                 ' A zero saved size opens the child maximized. Otherwise it reuses the saved
                 ' location and size.
@@ -411,7 +411,7 @@ Public Class MainForm
 
     Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
 
-        ScheduleState.PageNumber = 0
+        ScheduleState.PrintSource = 0
         PrintSchedule()
 
     End Sub
@@ -421,11 +421,11 @@ Public Class MainForm
 
         FSaveDialog.Filter = "bin files (*.bin)|*.bin"
         FSaveDialog.FilterIndex = 1
-        ScheduleState.SavePath = CurDir.ToString() & "\Templates"
-        If Not Directory.Exists(ScheduleState.SavePath) Then
-            Directory.CreateDirectory(ScheduleState.SavePath)
+        ScheduleState.TemplatesFolder = CurDir.ToString() & "\Templates"
+        If Not Directory.Exists(ScheduleState.TemplatesFolder) Then
+            Directory.CreateDirectory(ScheduleState.TemplatesFolder)
         End If
-        FSaveDialog.InitialDirectory = ScheduleState.SavePath
+        FSaveDialog.InitialDirectory = ScheduleState.TemplatesFolder
 
         If FSaveDialog.ShowDialog = DialogResult.OK Then
             TemplateFileName = FSaveDialog.FileName
@@ -564,17 +564,17 @@ Public Class MainForm
         For Each cf As Form In MdiChildren
             cf.Close()
         Next
-        ' Closing is cancelled unless IsFirstRun is set. Employees are saved and child windows
+        ' Closing is cancelled unless CanClose is set. Employees are saved and child windows
         ' closed on every attempt, cancelled or not.
-        If ScheduleState.IsFirstRun Then
-            If ScheduleState.IsLocked Then
+        If ScheduleState.CanClose Then
+            If ScheduleState.SchedulesChanged Then
                 AutoSaveDate()
             End If
         Else
             e.Cancel = True
             Exit Sub
         End If
-        If ScheduleState.IsModified Then
+        If ScheduleState.SettingsChanged Then
             SaveSettings()
 
         End If
@@ -582,7 +582,7 @@ Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Keys are written in ShiftHours order 1 to 7, and Output mode overwrites the file. The check
+    ''' Keys are written in SettingValues order 1 to 7, and Output mode overwrites the file. The check
     ''' uses CurDir and FileOpen a bare name, so both follow the current directory at call time.
     ''' </summary>
     Private Sub SaveSettings()
@@ -593,13 +593,13 @@ Public Class MainForm
         End If
         FileOpen(3, "Rbyte.ini", OpenMode.Output)
         PrintLine(3, "[Settings]")
-        PrintLine(3, "FirstDayWeek = " & ScheduleState.ShiftHours(1))
-        PrintLine(3, "ScheduleLandscapeOrientation = " & ScheduleState.ShiftHours(2))
-        PrintLine(3, "AutoLunch = " & ScheduleState.ShiftHours(3))
-        PrintLine(3, "LunchOffSet = " & ScheduleState.ShiftHours(4))
-        PrintLine(3, "ShiftLength = " & ScheduleState.ShiftHours(5))
-        PrintLine(3, "LunchLength = " & ScheduleState.ShiftHours(6))
-        PrintLine(3, "PurgeSchedule = " & ScheduleState.ShiftHours(7))
+        PrintLine(3, "FirstDayWeek = " & ScheduleState.SettingValues(1))
+        PrintLine(3, "ScheduleLandscapeOrientation = " & ScheduleState.SettingValues(2))
+        PrintLine(3, "AutoLunch = " & ScheduleState.SettingValues(3))
+        PrintLine(3, "LunchOffSet = " & ScheduleState.SettingValues(4))
+        PrintLine(3, "ShiftLength = " & ScheduleState.SettingValues(5))
+        PrintLine(3, "LunchLength = " & ScheduleState.SettingValues(6))
+        PrintLine(3, "PurgeSchedule = " & ScheduleState.SettingValues(7))
         FileClose(3)
     End Sub
 
@@ -636,9 +636,9 @@ Public Class MainForm
                 Next
             End If
         Next
-        ' From here relative paths resolve against BackupPath. The old-schedules file is opened by
+        ' From here relative paths resolve against StartFolder. The old-schedules file is opened by
         ' name only, and Schedules.bak is written there.
-        ChDir(ScheduleState.BackupPath)
+        ChDir(ScheduleState.StartFolder)
         If ScheduleState.OldSchedulesFile.Exists Then
             fs2 = New FileStream(ScheduleState.OldSchedulesFile.Name.ToString, FileMode.Open)
             w2 = New BinaryReader(fs2)
@@ -735,7 +735,7 @@ Public Class MainForm
         Dim Shifts As New ShiftsForm
         Shifts.ShowDialog(Me)
         If ScheduleState.ShiftsChanged Then
-            ScheduleState.IsSaved = True
+            ScheduleState.EmployeesChanged = True
             LoadShiftMenu()
         End If
     End Sub
@@ -756,12 +756,12 @@ Public Class MainForm
     End Sub
 
     Private Sub MenuItem21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem21.Click
-        ' Runs only while IsBusy is set. The grid is refilled for the week date in cell 12 and the
-        ' flag cleared. IsLocked has the schedules written at exit.
-        If ScheduleState.IsBusy Then
+        ' Runs only while GridChanged is set. The grid is refilled for the week date in cell 12 and the
+        ' flag cleared. SchedulesChanged has the schedules written at exit.
+        If ScheduleState.GridChanged Then
             ScheduleUtils.FillScheduleGrid(CDate(ScheduleState.ScheduleGrid.get_TextArray(12)), ScheduleState.ScheduleGrid.Rows)
-            ScheduleState.IsBusy = False
-            ScheduleState.IsLocked = True
+            ScheduleState.GridChanged = False
+            ScheduleState.SchedulesChanged = True
         End If
     End Sub
 
@@ -775,13 +775,13 @@ Public Class MainForm
         Dim TLen, ArrLen As Integer
         Dim lgl As New ArrayList
 
-        ChDir(ScheduleState.BackupPath)
-        ScheduleState.SavePath = CurDir.ToString() & "\Templates"
-        If Not System.IO.Directory.Exists(ScheduleState.SavePath) Then
-            Directory.CreateDirectory(ScheduleState.SavePath)
+        ChDir(ScheduleState.StartFolder)
+        ScheduleState.TemplatesFolder = CurDir.ToString() & "\Templates"
+        If Not System.IO.Directory.Exists(ScheduleState.TemplatesFolder) Then
+            Directory.CreateDirectory(ScheduleState.TemplatesFolder)
         End If
         TemplateDialog.Filter = "bin files (*.bin)|*bin"
-        TemplateDialog.InitialDirectory = ScheduleState.SavePath
+        TemplateDialog.InitialDirectory = ScheduleState.TemplatesFolder
         TemplateDialog.RestoreDirectory = True
 
         If TemplateDialog.ShowDialog() = DialogResult.OK Then
@@ -799,7 +799,7 @@ Public Class MainForm
             CoverageTemplateFile.Close()
 
             ArrLen = lgl.Count
-            ScheduleState.IsBusy = True
+            ScheduleState.GridChanged = True
             z = 0
             ' TS(z) holds the day code of grid column z + 2 for the week now shown.
             Do
@@ -906,8 +906,8 @@ Public Class MainForm
             Loop
 
 
-            ' IsBusy set here is what lets the Save item run.
-            ScheduleState.IsBusy = True
+            ' GridChanged set here is what lets the Save item run.
+            ScheduleState.GridChanged = True
         End If
         ScheduleUtils.ComputeTotals()
         ScheduleState.ScheduleGrid.Focus()

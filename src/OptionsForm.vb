@@ -23,8 +23,8 @@ Public Class OptionsForm
     Dim fInit As Boolean
 
     ''' <summary>
-    ''' The list ends up Sunday to Saturday, so index n matches DayOfWeek value n. ShiftHours(1)
-    ''' holds that index plus 1 and must be 1 to 7. ShiftHours(7) must be 0 to 3, for 12, 9, 6 or 3
+    ''' The list ends up Sunday to Saturday, so index n matches DayOfWeek value n. SettingValues(1)
+    ''' holds that index plus 1 and must be 1 to 7. SettingValues(7) must be 0 to 3, for 12, 9, 6 or 3
     ''' months. An out-of-range value makes setting SelectedIndex throw.
     ''' </summary>
     Private Sub OptionsForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -50,11 +50,11 @@ Public Class OptionsForm
         Loop Until wkStart > 6
 
         'set first day of week list box selection to user preference
-        Me.DayListBox.SelectedIndex = (ScheduleState.ShiftHours(1) - 1)
+        Me.DayListBox.SelectedIndex = (ScheduleState.SettingValues(1) - 1)
         'set default schedule orientation
-        If ScheduleState.ShiftHours(2) = 1 Then Me.rbLandscape.Checked = True Else Me.PortraitRadio.Checked = True
+        If ScheduleState.SettingValues(2) = 1 Then Me.rbLandscape.Checked = True Else Me.PortraitRadio.Checked = True
         'set purge after combo box selection to user preference
-        Me.PurgeComboBox.SelectedIndex = ScheduleState.ShiftHours(7)
+        Me.PurgeComboBox.SelectedIndex = ScheduleState.SettingValues(7)
 
         'allow changing the first day of week only when no schedule is open
         If ScheduleState.ScheduleWindow Is Nothing And ScheduleState.ShiftsDialog Is Nothing Then
@@ -64,16 +64,16 @@ Public Class OptionsForm
     End Sub
 
     ''' <summary>
-    ''' Sets IsModified even when no value changed.
+    ''' Sets SettingsChanged even when no value changed.
     ''' </summary>
     Private Sub writeOptionSettings()
 
         'mark the settings as modified
-        ScheduleState.IsModified = True
+        ScheduleState.SettingsChanged = True
 
         'if the user is changing first day of week, then change moveable dates
-        If ScheduleState.ShiftHours(1) <> DayListBox.SelectedIndex + 1 Then
-            ' Must stay ahead of the assignment to ShiftHours(1) below, since the test compares
+        If ScheduleState.SettingValues(1) <> DayListBox.SelectedIndex + 1 Then
+            ' Must stay ahead of the assignment to SettingValues(1) below, since the test compares
             ' against the old stored day.
             ScheduleState.SelectedRow = 20000
         End If
@@ -81,16 +81,16 @@ Public Class OptionsForm
 
         'set user first day of week variable to value in list box
         'plus 1 because list box is zero relative
-        ScheduleState.ShiftHours(1) = DayListBox.SelectedIndex + 1
+        ScheduleState.SettingValues(1) = DayListBox.SelectedIndex + 1
         'set days to purge variable
-        ScheduleState.ShiftHours(7) = PurgeComboBox.SelectedIndex
+        ScheduleState.SettingValues(7) = PurgeComboBox.SelectedIndex
         'if user selected portrait
         If Me.PortraitRadio.Checked Then
             'set global to spreadsheet orientation
-            ScheduleState.ShiftHours(2) = 0
+            ScheduleState.SettingValues(2) = 0
         Else
             'set global to spreadsheet orientation
-            ScheduleState.ShiftHours(2) = 1
+            ScheduleState.SettingValues(2) = 1
         End If
 
     End Sub

@@ -20,17 +20,17 @@ Public Class PrintDayForm
         ' Converts the VisualBasic first-day value to the MonthCalendar Day enum, which starts at
         ' Monday = 0. Monday 2 becomes 0, Saturday 7 becomes 5, Sunday 1 becomes 6 and the
         ' system setting 0 becomes Default, 7.
-        If ShiftHours(1) = 1 Then
+        If SettingValues(1) = 1 Then
             FirDay = 6
-        ElseIf ShiftHours(1) = 0 Then
+        ElseIf SettingValues(1) = 0 Then
             FirDay = 7
         Else
-            FirDay = CShort(ShiftHours(1)) - 2
+            FirDay = CShort(SettingValues(1)) - 2
         End If
 
         ' Days to the last day of the fifth week, counting the current one. On weekday 3 this is
         ' 32.
-        ThisDiff = (35 - Weekday(Now, CShort(ShiftHours(1))))
+        ThisDiff = (35 - Weekday(Now, CShort(SettingValues(1))))
         mc1.FirstDayOfWeek = CType(FirDay, Day)
 
         DArray(0) = Now.Date
@@ -58,7 +58,7 @@ Public Class PrintDayForm
         ' A whole OLE Automation day number, the form that DayHourCounts(row, 0, 0) holds.
         pddt = CInt(mc1.SelectionStart.ToOADate)
 
-        If IsBusy = True Then
+        If GridChanged = True Then
 
             If Not ScheduleState.ScheduleWindow Is Nothing Then
 
@@ -74,7 +74,7 @@ Public Class PrintDayForm
                     If MsgB3 = MsgBoxResult.Yes Then
                         ' Yes runs the third entry of the first menu before the list is built.
                         DirectCast(MenuItems(0), System.Windows.Forms.Menu).MenuItems(2).PerformClick()
-                        IsLocked = True
+                        SchedulesChanged = True
                     End If
 
                 End If

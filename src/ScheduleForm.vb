@@ -19,8 +19,8 @@ Public Class ScheduleForm
 
     Private Sub Form2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ScheduleState.FirstDayOfWeek = ShiftHours(1)
-        frsDay = ShiftHours(1)
+        ScheduleState.FirstDayOfWeek = SettingValues(1)
+        frsDay = SettingValues(1)
         Dim Ans As Long
 
         ' Slot 0 of DepartmentNames is not listed, because the designer already puts "All" at combo
@@ -62,9 +62,9 @@ Public Class ScheduleForm
     End Sub
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ShowSplash = True
+        ScheduleChosen = True
         ScheduleTitle = CStr(ComboBox1.SelectedItem)
-        WeekNumber = CShort(ComboBox1.SelectedIndex)
+        DepartmentIndex = CShort(ComboBox1.SelectedIndex)
         Me.Close()
     End Sub
 
@@ -74,14 +74,14 @@ Public Class ScheduleForm
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
-        ShowSplash = False
+        ScheduleChosen = False
         Me.Close()
     End Sub
 
     Private Sub ListBox1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox1.DoubleClick
-        ShowSplash = True
+        ScheduleChosen = True
         ScheduleTitle = CStr(ComboBox1.SelectedItem)
-        WeekNumber = CShort(ComboBox1.SelectedIndex)
+        DepartmentIndex = CShort(ComboBox1.SelectedIndex)
         Me.Close()
 
     End Sub

@@ -282,7 +282,7 @@ Public Function PrintWeekSchedule(ByVal ft As System.Array) As Object
 
     Dim pd As SchedulePrintDocument = New SchedulePrintDocument(ary)
     AddHandler pd.PrintPage, AddressOf SchedWeekPrintRpt2a
-    If ScheduleState.ShiftHours(2) = 1 Then
+    If ScheduleState.SettingValues(2) = 1 Then
         pd.DefaultPageSettings.Landscape = True
     Else
         pd.DefaultPageSettings.Landscape = False
@@ -291,9 +291,9 @@ Public Function PrintWeekSchedule(ByVal ft As System.Array) As Object
     pd.DocumentName = "Belsarel Week Schedule"
 
     Dim printDialog1 As PrintDialog
-    ' PageNumber picks the output path. 0 shows the print dialog and previews only on OK, 1
+    ' PrintSource picks the output path. 0 shows the print dialog and previews only on OK, 1
     ' previews directly, and any other value prints straight to the printer.
-    If ScheduleState.PageNumber = 0 Then
+    If ScheduleState.PrintSource = 0 Then
         printDialog1 = New PrintDialog
         printDialog1.AllowPrintToFile = False
         printDialog1.Document = pd
@@ -304,7 +304,7 @@ Public Function PrintWeekSchedule(ByVal ft As System.Array) As Object
             pv.Document = pd
             pv.ShowDialog()
         End If
-    ElseIf ScheduleState.PageNumber = 1 Then
+    ElseIf ScheduleState.PrintSource = 1 Then
 
         Dim pv As PrintPreviewDialog = New PrintPreviewDialog
         pv.Document = pd

@@ -21,12 +21,12 @@ Module ScheduleStartup
 
     <STAThread()> _
     Public Sub Main()
-        ScheduleState.BackupPath = CurDir().ToString
+        ScheduleState.StartFolder = CurDir().ToString
         ' LoadSettings loops to this upper bound, so the array must be sized before it runs.
-        ReDim ScheduleState.ShiftHours(7)
+        ReDim ScheduleState.SettingValues(7)
         LoadSettings()
         LoadEmployees()
-        ScheduleState.IsSaved = False
+        ScheduleState.EmployeesChanged = False
         Dim CustomFrom As New MainForm
         CustomFrom.ShowDialog()
     End Sub
@@ -35,54 +35,54 @@ Module ScheduleStartup
         Try
             FileOpen(2, "Rbyte.ini", OpenMode.Input)
             If LineInput(2) = "[Settings]" Then
-                For i = 1 To ScheduleState.ShiftHours.GetUpperBound(0)
+                For i = 1 To ScheduleState.SettingValues.GetUpperBound(0)
                     Line1 = LineInput(2)
                     ' The fourth setting may be negative, so its last two characters are read,
                     ' e.g. "-3".
                     If i = 4 Then
                         If IsNumeric(Right(Line1, 2)) Then
-                            ScheduleState.ShiftHours(i) = CInt(Right(Line1, 2))
+                            ScheduleState.SettingValues(i) = CInt(Right(Line1, 2))
                         Else
-                            ScheduleState.ShiftHours(i) = CInt(Right(Line1, 1))
+                            ScheduleState.SettingValues(i) = CInt(Right(Line1, 1))
                         End If
                     Else
-                        ScheduleState.ShiftHours(i) = CInt(Right(Line1, 1))
+                        ScheduleState.SettingValues(i) = CInt(Right(Line1, 1))
                     End If
                 Next i
             End If
             FileClose(2)
 
             ' Out-of-range settings fall back to defaults. With the defaults 0, 8 and 4 the values
-            ' below become EndHour 0, SumHours 7 and StartHour 60.
-            If ScheduleState.ShiftHours(1) > 7 Or ScheduleState.ShiftHours(1) < 1 Then 'first day of week
-                ScheduleState.ShiftHours(1) = 2
+            ' below become LunchOffset 0, LunchAfterHours 7 and LunchMinutes 60.
+            If ScheduleState.SettingValues(1) > 7 Or ScheduleState.SettingValues(1) < 1 Then 'first day of week
+                ScheduleState.SettingValues(1) = 2
             End If
-            If ScheduleState.ShiftHours(2) > 1 Or ScheduleState.ShiftHours(2) < 0 Then
-                ScheduleState.ShiftHours(2) = 1
+            If ScheduleState.SettingValues(2) > 1 Or ScheduleState.SettingValues(2) < 0 Then
+                ScheduleState.SettingValues(2) = 1
             End If
-            If ScheduleState.ShiftHours(3) = 1 Then
-                ScheduleState.HasChanges = True
+            If ScheduleState.SettingValues(3) = 1 Then
+                ScheduleState.AutoLunch = True
             Else
-                ScheduleState.HasChanges = False
+                ScheduleState.AutoLunch = False
             End If
 
-            If ScheduleState.ShiftHours(4) < -7 Or ScheduleState.ShiftHours(4) > 7 Then
-                ScheduleState.ShiftHours(4) = 0
+            If ScheduleState.SettingValues(4) < -7 Or ScheduleState.SettingValues(4) > 7 Then
+                ScheduleState.SettingValues(4) = 0
             End If
-            If ScheduleState.ShiftHours(5) < 0 Or ScheduleState.ShiftHours(5) > 8 Then
-                ScheduleState.ShiftHours(5) = 8
+            If ScheduleState.SettingValues(5) < 0 Or ScheduleState.SettingValues(5) > 8 Then
+                ScheduleState.SettingValues(5) = 8
             End If
-            If ScheduleState.ShiftHours(6) < 2 Or ScheduleState.ShiftHours(6) > 4 Then
-                ScheduleState.ShiftHours(6) = 4
+            If ScheduleState.SettingValues(6) < 2 Or ScheduleState.SettingValues(6) > 4 Then
+                ScheduleState.SettingValues(6) = 4
             End If
-            If ScheduleState.ShiftHours(7) < 0 Or ScheduleState.ShiftHours(7) > 3 Then
-                ScheduleState.ShiftHours(7) = 0
+            If ScheduleState.SettingValues(7) < 0 Or ScheduleState.SettingValues(7) > 3 Then
+                ScheduleState.SettingValues(7) = 0
             End If
 
-            ScheduleState.EndHour = CShort(ScheduleState.ShiftHours(4) * 15)
+            ScheduleState.LunchOffset = CShort(ScheduleState.SettingValues(4) * 15)
             ' Example: setting 5 = 8 gives 8 × 0.25 + 5 = 7.
-            ScheduleState.SumHours = (CSng(ScheduleState.ShiftHours(5)) * 0.25 + 5)
-            ScheduleState.StartHour = CShort(ScheduleState.ShiftHours(6)) * 15
+            ScheduleState.LunchAfterHours = (CSng(ScheduleState.SettingValues(5)) * 0.25 + 5)
+            ScheduleState.LunchMinutes = CShort(ScheduleState.SettingValues(6)) * 15
 
         Catch
             If File.Exists(CurDir().ToString & "\Rbyte.ini") Then
@@ -91,18 +91,18 @@ Module ScheduleStartup
                 FileClose(2)
                 File.Delete(CurDir().ToString & "\Rbyte.ini")
             End If
-            ScheduleState.ShiftHours(1) = 2 'first day of week
-            ScheduleState.ShiftHours(2) = 1
-            ScheduleState.ShiftHours(3) = 1
-            ScheduleState.HasChanges = True
-            ScheduleState.ShiftHours(4) = 0
-            ScheduleState.ShiftHours(5) = 8
-            ScheduleState.ShiftHours(6) = 4
-            ScheduleState.ShiftHours(7) = 0
-            ScheduleState.EndHour = 0
-            ScheduleState.SumHours = 7
-            ScheduleState.StartHour = 60
-            ScheduleState.IsModified = True
+            ScheduleState.SettingValues(1) = 2 'first day of week
+            ScheduleState.SettingValues(2) = 1
+            ScheduleState.SettingValues(3) = 1
+            ScheduleState.AutoLunch = True
+            ScheduleState.SettingValues(4) = 0
+            ScheduleState.SettingValues(5) = 8
+            ScheduleState.SettingValues(6) = 4
+            ScheduleState.SettingValues(7) = 0
+            ScheduleState.LunchOffset = 0
+            ScheduleState.LunchAfterHours = 7
+            ScheduleState.LunchMinutes = 60
+            ScheduleState.SettingsChanged = True
         End Try
 
     End Sub
@@ -265,7 +265,7 @@ Module ScheduleStartup
         ' This runs only when the oldest held date (TotalShifts) is at or before the cut-off.
         If ScheduleState.TotalShifts <= checkInt And File.Exists(CurDir().ToString & "\Muppet.Dat") Then
 
-            ScheduleState.IsLocked = True
+            ScheduleState.SchedulesChanged = True
             ScheduleState.TotalShifts = checkInt + 1
 
             strArchives = CurDir.ToString & "\archives.dat"
@@ -376,8 +376,8 @@ Module ScheduleStartup
     End Sub
 
     Public Sub SaveEmployees()
-        ' Writes only when IsSaved is set, and clears it. Main clears it before the form opens.
-        If ScheduleState.IsSaved Then
+        ' Writes only when EmployeesChanged is set, and clears it. Main clears it before the form opens.
+        If ScheduleState.EmployeesChanged Then
             Dim cs As CryptoStream
             Dim strSaveString As String
             Dim fs As FileStream
@@ -390,7 +390,7 @@ Module ScheduleStartup
 
             lngTimeDate = New Short(2) {}
 
-            ScheduleState.IsSaved = False
+            ScheduleState.EmployeesChanged = False
             ScheduleState.EmployeeFileText = ""
 
             For i = 1 To ScheduleState.EmployeeCount
@@ -460,7 +460,7 @@ Module ScheduleStartup
             fsOld = New FileStream("OldSchedules.dat", FileMode.Create)
             objBw = New BinaryWriter(fsOld)
             ScheduleState.TotalShifts = objBr.ReadInt32
-            ScheduleState.DayTotal = CInt(Int(DateAdd("d", 1 - Weekday(Now, CType(ScheduleState.ShiftHours(1), FirstDayOfWeek)), Now).ToOADate))
+            ScheduleState.DayTotal = CInt(Int(DateAdd("d", 1 - Weekday(Now, CType(ScheduleState.SettingValues(1), FirstDayOfWeek)), Now).ToOADate))
             ScheduleState.WeekTotal = ScheduleState.DayTotal + 35
             If fsSched.Position = fsSched.Length Then
                 fsSched.Close()
@@ -573,7 +573,7 @@ Module ScheduleStartup
                 ScheduleState.TotalShifts = ScheduleState.DayTotal
                 Exit Sub
             End If
-            ScheduleState.IsLocked = True
+            ScheduleState.SchedulesChanged = True
         End Try
         ScheduleState.SchedulesFileName = "Schedules.dat"
         ScheduleState.SelectedRow = CInt(Int(Now.ToOADate))

@@ -24,8 +24,8 @@ Module ScheduleState
     End Structure
 
 #Region "Files"
-    Public BackupPath As String
-    Public SavePath As String
+    Public StartFolder As String
+    Public TemplatesFolder As String
     Public DeletedDepartment As String
     Public SchedulesFileName As String = "Schedules.dat"
     Public EmployeesFile As New FileInfo("Employees.dat")
@@ -56,12 +56,12 @@ Module ScheduleState
 #End Region
 
 #Region "Settings"
-    Public ShiftHours() As Short
+    Public SettingValues() As Short
     Public FirstDayOfWeek As FirstDayOfWeek
-    Public HasChanges As Boolean
-    Public EndHour As Short
-    Public SumHours As Single
-    Public StartHour As Short
+    Public AutoLunch As Boolean
+    Public LunchOffset As Short
+    Public LunchAfterHours As Single
+    Public LunchMinutes As Short
 #End Region
 
 #Region "Schedules"
@@ -76,7 +76,7 @@ Module ScheduleState
     Public ActiveYear As Integer
     Public ScheduleDate As Date
     Public ScheduleTitle As String
-    Public WeekNumber As Short
+    Public DepartmentIndex As Short
     Public HourGrid(10, 60) As Single
     Public RowEmployeeIds(60) As Integer
     Public RowSalaries() As Single
@@ -91,7 +91,7 @@ Module ScheduleState
     Public SalaryTotal As Single
     Public EnteredHours As Single
     Public EnteredText As String
-    Public PageNumber As Short
+    Public PrintSource As Short
 #End Region
 
 #Region "Windows"
@@ -114,14 +114,14 @@ Module ScheduleState
 #End Region
 
 #Region "Flags"
-    Public IsFirstRun As Boolean = True
-    Public IsSaved As Boolean
-    Public IsModified As Boolean
-    Public IsLocked As Boolean
-    Public IsBusy As Boolean
+    Public CanClose As Boolean = True
+    Public EmployeesChanged As Boolean
+    Public SettingsChanged As Boolean
+    Public SchedulesChanged As Boolean
+    Public GridChanged As Boolean
     Public IsLoaded As Boolean
     Public ClockMode As Boolean
-    Public ShowSplash As Boolean
+    Public ScheduleChosen As Boolean
     Public ShiftsChanged As Boolean
 #End Region
 

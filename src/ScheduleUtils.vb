@@ -67,7 +67,7 @@ Module ScheduleUtils
         ' The active control must be a ListBox, because CType throws for any other control.
         eventSetter1 = CType(ScheduleState.EmployeeListWindow.ActiveControl, System.Windows.Forms.ListBox)
         selectedIndex = ScheduleState.SelectedRecord
-        ScheduleState.IsSaved = True
+        ScheduleState.EmployeesChanged = True
         ScheduleState.RecordFields = Split(ScheduleState.EmployeeLines(selectedIndex), ",", -1)
         ScheduleState.EmployeeRecords(selectedIndex).LastName = ScheduleState.RecordFields(0)
         ScheduleState.EmployeeRecords(selectedIndex).FirstName = ScheduleState.RecordFields(1)
@@ -328,7 +328,7 @@ Module ScheduleUtils
         Next
         delEveSW.Flush()
         delEveSW.Close()
-        ScheduleState.IsLocked = True
+        ScheduleState.SchedulesChanged = True
     End Function
 
 

@@ -84,7 +84,7 @@ Public Class SchedulerForm
         ' index. Columns: 0 row hours, 1 to 7 days, 8 pay rate, 9 row pay, 10 hours over 40.
         ' HourGrid(0, 0) is total payroll.
         ReDim Preserve ScheduleState.HourGrid(10, ScheduleState.RowCount + 1)
-        ScheduleState.IsBusy = False
+        ScheduleState.GridChanged = False
 
         ScheduleState.ScheduleWindow = Me
 
@@ -125,13 +125,13 @@ Public Class SchedulerForm
         End If
 
         'Budget for the week
-        If ScheduleState.WeekNumber = 0 Then
+        If ScheduleState.DepartmentIndex = 0 Then
             fractions(0) = 0
             For loopIndex = 1 To ScheduleState.DepartmentBudgets.GetUpperBound(0)
                 fractions(0) = fractions(0) + ScheduleState.DepartmentBudgets(loopIndex)
             Next
         Else
-            fractions(0) = ScheduleState.DepartmentBudgets(ScheduleState.WeekNumber)
+            fractions(0) = ScheduleState.DepartmentBudgets(ScheduleState.DepartmentIndex)
         End If
 
         BudgetValue.Text = Format(fractions(0), "$#,##0.00")
@@ -604,9 +604,9 @@ Public Class SchedulerForm
                 Next hourIndex
 
                 ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = hours(1).ToString & "+" & CStr(hours(2))
-                ' The break starts 30 minutes per scheduled hour, plus EndHour, after the shift
-                ' start. Example: an 8 hour shift gives 240 + EndHour minutes.
-                leadMinutes = (30.0 * (wholeHours(2) + fractions(2))) + ScheduleState.EndHour
+                ' The break starts 30 minutes per scheduled hour, plus LunchOffset, after the shift
+                ' start. Example: an 8 hour shift gives 240 + LunchOffset minutes.
+                leadMinutes = (30.0 * (wholeHours(2) + fractions(2))) + ScheduleState.LunchOffset
                 ' Only a change in hours moves the totals. Pay moves by the difference times the
                 ' row's rate.
                 If hours(2) <> ScheduleState.HourGrid(ScheduleState.CurrentCol - 1, ScheduleState.CurrentRow) Then
@@ -615,11 +615,11 @@ Public Class SchedulerForm
                     total_pay(hours(2))
                 End If
 
-                ' A break of StartHour minutes is only added when HasChanges is set and the shift
-                ' is longer than SumHours. The break lengthens the end time. Example: 9:00 start,
+                ' A break of LunchMinutes minutes is only added when AutoLunch is set and the shift
+                ' is longer than LunchAfterHours. The break lengthens the end time. Example: 9:00 start,
                 ' 8 hours and a 30 minute break end at 5:30 PM.
-                If ScheduleState.HasChanges And hours(2) > ScheduleState.SumHours Then
-                    breakMinutes = ScheduleState.StartHour
+                If ScheduleState.AutoLunch And hours(2) > ScheduleState.LunchAfterHours Then
+                    breakMinutes = ScheduleState.LunchMinutes
                 Else
                     breakMinutes = 0
                 End If
@@ -635,7 +635,7 @@ Public Class SchedulerForm
                     timeArray(4) = #8:37:00 AM#
                 Else
                     timeArray(3) = DateAdd(DateInterval.Minute, leadMinutes, timeArray(1))
-                    timeArray(4) = DateAdd(DateInterval.Minute, ScheduleState.StartHour, timeArray(3))
+                    timeArray(4) = DateAdd(DateInterval.Minute, ScheduleState.LunchMinutes, timeArray(3))
                 End If
 
                 cellText = Format(timeArray(1), TimeFormat) & "-"
@@ -677,7 +677,7 @@ Public Class SchedulerForm
                 ScheduleState.CountTable(ScheduleState.CurrentCell, 4) = 0
             Else
                 ScheduleState.CountTable(ScheduleState.CurrentCell, 3) = CInt(Hour(timeArray(3)) * 4 + (Minute(timeArray(3)) / 15))
-                ScheduleState.CountTable(ScheduleState.CurrentCell, 4) = CInt(ScheduleState.StartHour / 15)
+                ScheduleState.CountTable(ScheduleState.CurrentCell, 4) = CInt(ScheduleState.LunchMinutes / 15)
             End If
 
             For loopPos = 1 To 4
@@ -689,10 +689,10 @@ Public Class SchedulerForm
 
         textChanged = False
 
-        ' IsBusy marks unsaved changes when the cell text differs from its text on entry. Closing
+        ' GridChanged marks unsaved changes when the cell text differs from its text on entry. Closing
         ' asks to save only then.
-        If ScheduleState.IsBusy = False And String.Compare(ScheduleState.EnteredText, cellText) <> 0 Then
-            ScheduleState.IsBusy = True
+        If ScheduleState.GridChanged = False And String.Compare(ScheduleState.EnteredText, cellText) <> 0 Then
+            ScheduleState.GridChanged = True
         End If
 
         'Check whether the current schedule overlaps with the schedule in front of it
@@ -1010,19 +1010,19 @@ Public Class SchedulerForm
     End Sub
 
     Private Sub frmScheduler_Closing(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        If ScheduleState.IsBusy And mfgEmpSched.Rows > 2 Then
+        If ScheduleState.GridChanged And mfgEmpSched.Rows > 2 Then
             Select Case MsgBox("Do you want to save changes to the Schedule?", MsgBoxStyle.YesNoCancel)
                 Case MsgBoxResult.Cancel
                     eventArgs.Cancel = True
-                    ScheduleState.IsFirstRun = False
+                    ScheduleState.CanClose = False
                     Exit Sub
                 Case MsgBoxResult.Yes
                     ' Saves from the week's first date across all grid rows.
                     ScheduleUtils.FillScheduleGrid(CDate(mfgEmpSched.get_TextArray(12)), mfgEmpSched.Rows)
-                    ScheduleState.IsFirstRun = True
-                    ScheduleState.IsLocked = True
+                    ScheduleState.CanClose = True
+                    ScheduleState.SchedulesChanged = True
                 Case Else
-                    ScheduleState.IsFirstRun = True
+                    ScheduleState.CanClose = True
             End Select
         End If
 

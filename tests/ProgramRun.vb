@@ -170,7 +170,7 @@ Public Class ProgramRun
     ''' main window closed.
     ''' </summary>
     Private Sub EndAfterFailure()
-        ScheduleState.IsFirstRun = True
+        ScheduleState.CanClose = True
         For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
             If f.GetType() Is BoxType Then
                 f.DialogResult = DialogResult.No
