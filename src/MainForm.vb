@@ -606,7 +606,7 @@ Public Class MainForm
     ''' <summary>
     ''' Schedules file is Int32 values: TotalShifts, then each group with a nonzero header, then its
     ''' records with key above 100, each followed by 2 or 4 values on the template lunch rule. The
-    ''' old-schedules file is then appended unchanged. MonthIndex and YearIndex in ScheduleState
+    ''' old-schedules file is then appended unchanged. DaySlot and EmployeeSlot in ScheduleState
     ''' serve as loop variables and are left changed.
     ''' </summary>
     Private Sub AutoSaveDate()
@@ -617,19 +617,19 @@ Public Class MainForm
         Dim h, j As Short
         Dim fs2 As FileStream
         Dim w2 As BinaryReader
-        For ScheduleState.MonthIndex = 1 To ScheduleState.DayHourCounts.GetUpperBound(0)
-            If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, 0, 0) <> 0 Then
-                w.Write(ScheduleState.DayHourCounts(ScheduleState.MonthIndex, 0, 0))
-                For ScheduleState.YearIndex = 1 To ScheduleState.DayHourCounts.GetUpperBound(1)
-                    If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) > 100 Then
-                        w.Write(ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0))
-                        If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 4) = 0 Then
+        For ScheduleState.DaySlot = 1 To ScheduleState.DayHourCounts.GetUpperBound(0)
+            If ScheduleState.DayHourCounts(ScheduleState.DaySlot, 0, 0) <> 0 Then
+                w.Write(ScheduleState.DayHourCounts(ScheduleState.DaySlot, 0, 0))
+                For ScheduleState.EmployeeSlot = 1 To ScheduleState.DayHourCounts.GetUpperBound(1)
+                    If ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 0) > 100 Then
+                        w.Write(ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 0))
+                        If ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 4) = 0 Then
                             j = 2
                         Else
                             j = 4
                         End If
                         For h = 1 To j
-                            w.Write(ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, h))
+                            w.Write(ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, h))
                         Next h
 
                     End If

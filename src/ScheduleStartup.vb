@@ -455,7 +455,7 @@ Module ScheduleStartup
             fsSched = New FileStream(ScheduleState.SchedulesFileName, FileMode.Open)
             objBr = New BinaryReader(fsSched)
             blnLastOpen = True
-            ScheduleState.MonthIndex = 0
+            ScheduleState.DaySlot = 0
             lowDate = 80000
             fsOld = New FileStream("OldSchedules.dat", FileMode.Create)
             objBw = New BinaryWriter(fsOld)
@@ -482,10 +482,10 @@ Module ScheduleStartup
                     ' set in LoadEmployees: 40 dates, EmployeeCount+5 (at most 60) employees, 4
                     ' values.
                     Case ScheduleState.DayTotal To ScheduleState.WeekTotal
-                        ScheduleState.YearIndex = 0
-                        ScheduleState.DayIndex = 0
-                        ScheduleState.MonthIndex += 1
-                        ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, ScheduleState.DayIndex) = intVal
+                        ScheduleState.EmployeeSlot = 0
+                        ScheduleState.ValueSlot = 0
+                        ScheduleState.DaySlot += 1
+                        ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, ScheduleState.ValueSlot) = intVal
                         intVal = objBr.ReadInt32
                     ' Earlier dates, with the values after them, are copied to OldSchedules.dat.
                     ' lowDate keeps the earliest one, and 80000 means none was seen.
@@ -524,16 +524,16 @@ Module ScheduleStartup
                                 Exit For
                             End If
                         Next
-                        ScheduleState.DayIndex = 0
+                        ScheduleState.ValueSlot = 0
                         If blnEmpFound Then
-                            ScheduleState.YearIndex += 1
-                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, ScheduleState.DayIndex) = intVal
+                            ScheduleState.EmployeeSlot += 1
+                            ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, ScheduleState.ValueSlot) = intVal
                         End If
                         intVal = objBr.ReadInt32
                     Case Else
                         If blnEmpFound Then
-                            ScheduleState.DayIndex += 1
-                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, ScheduleState.DayIndex) = intVal
+                            ScheduleState.ValueSlot += 1
+                            ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, ScheduleState.ValueSlot) = intVal
                         End If
                         intVal = objBr.ReadInt32
                 End Select
@@ -542,7 +542,7 @@ Module ScheduleStartup
             ' The loop reads one value ahead. If the file ended inside a window record, the last
             ' value read is still unstored, so it goes into the next day slot.
             If blnLastOpen And intVal < 100 Then
-                ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, ScheduleState.DayIndex + 1) = intVal
+                ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, ScheduleState.ValueSlot + 1) = intVal
             End If
             If Not lowDate = ScheduleState.TotalShifts And Not lowDate = 80000 Then
                 ScheduleState.TotalShifts = lowDate

@@ -69,9 +69,9 @@ Module ScheduleState
     Public TotalShifts As Integer
     Public DayTotal As Integer
     Public WeekTotal As Integer
-    Public MonthIndex As Integer
-    Public YearIndex As Integer
-    Public DayIndex As Integer
+    Public DaySlot As Integer
+    Public EmployeeSlot As Integer
+    Public ValueSlot As Integer
     Public SelectedRow As Integer
     Public ActiveYear As Integer
     Public ScheduleDate As Date

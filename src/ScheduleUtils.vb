@@ -134,29 +134,29 @@ Module ScheduleUtils
         done = False
         bret = False
         Do
-            ScheduleState.MonthIndex = 1
+            ScheduleState.DaySlot = 1
 
             ' The scan stops only on a match or on a zero day number, so the table must keep a
             ' zero slot after its last used one.
-            While bret = False And ScheduleState.DayHourCounts(ScheduleState.MonthIndex, 0, 0) <> 0
+            While bret = False And ScheduleState.DayHourCounts(ScheduleState.DaySlot, 0, 0) <> 0
 
-                If dateNumber = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, 0, 0) Then
+                If dateNumber = ScheduleState.DayHourCounts(ScheduleState.DaySlot, 0, 0) Then
                     bret = True
                 End If
-                ScheduleState.MonthIndex = ScheduleState.MonthIndex + 1
+                ScheduleState.DaySlot = ScheduleState.DaySlot + 1
             End While
             If bret = True Then
                 ' The loop advanced once past the match, so this steps back to it.
-                ScheduleState.MonthIndex = ScheduleState.MonthIndex - 1
+                ScheduleState.DaySlot = ScheduleState.DaySlot - 1
                 bret = False
                 For SCN = 2 To rowCounter - 1
-                    ScheduleState.YearIndex = 1
+                    ScheduleState.EmployeeSlot = 1
 
-                    While dateMatch = False And ScheduleState.YearIndex <= ScheduleState.EmployeeCount
+                    While dateMatch = False And ScheduleState.EmployeeSlot <= ScheduleState.EmployeeCount
 
-                        If ScheduleState.RowEmployeeIds(SCN) = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) Then dateMatch = True
+                        If ScheduleState.RowEmployeeIds(SCN) = ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 0) Then dateMatch = True
 
-                        ScheduleState.YearIndex = ScheduleState.YearIndex + 1
+                        ScheduleState.EmployeeSlot = ScheduleState.EmployeeSlot + 1
                     End While
 
                     ' Each grid row owns a block of ten CountTable rows, and the day picks one of
@@ -165,44 +165,44 @@ Module ScheduleUtils
 
                     If dateMatch = True Then
                         dateMatch = False
-                        ScheduleState.YearIndex = ScheduleState.YearIndex - 1
+                        ScheduleState.EmployeeSlot = ScheduleState.EmployeeSlot - 1
                         sumRow = 0
                         For I3 = 1 To 4
-                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, I3) = ScheduleState.CountTable(cellIndex, I3)
+                            ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, I3) = ScheduleState.CountTable(cellIndex, I3)
                             sumRow = sumRow + ScheduleState.CountTable(cellIndex, I3)
                         Next
                         ' When all four counts are zero, clearing the id frees the slot.
-                        If sumRow = 0 Then ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = 0
+                        If sumRow = 0 Then ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 0) = 0
 
                     ElseIf dateMatch = False And Not (ScheduleState.HourGrid(I2, SCN) = 0.0!) Then
                         ' A row that has hours but no entry takes the first slot whose id is zero.
-                        ScheduleState.YearIndex = 1
-                        Do While ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) <> 0
-                            ScheduleState.YearIndex = ScheduleState.YearIndex + 1
+                        ScheduleState.EmployeeSlot = 1
+                        Do While ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 0) <> 0
+                            ScheduleState.EmployeeSlot = ScheduleState.EmployeeSlot + 1
                         Loop
-                        ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.RowEmployeeIds(SCN)
+                        ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 0) = ScheduleState.RowEmployeeIds(SCN)
                         For I3 = 1 To 4
-                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, I3) = ScheduleState.CountTable(cellIndex, I3)
+                            ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, I3) = ScheduleState.CountTable(cellIndex, I3)
                         Next
                     End If
 
                 Next
             Else
-                ' Here MonthIndex is the zero slot the scan stopped on, so the new day goes into
+                ' Here DaySlot is the zero slot the scan stopped on, so the new day goes into
                 ' the first free slot. Its entries fill from 1 upward.
-                ScheduleState.DayHourCounts(ScheduleState.MonthIndex, 0, 0) = dateNumber
+                ScheduleState.DayHourCounts(ScheduleState.DaySlot, 0, 0) = dateNumber
 
-                ScheduleState.YearIndex = 1
+                ScheduleState.EmployeeSlot = 1
                 For SCN = 2 To rowCounter - 1
                     If ScheduleState.HourGrid(I2, SCN) <> 0.0! Then
 
-                        ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.RowEmployeeIds(SCN)
+                        ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 0) = ScheduleState.RowEmployeeIds(SCN)
                         cellIndex = 10 * SCN + I2 - 9
                         For I3 = 1 To 4
 
-                            ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, I3) = ScheduleState.CountTable(cellIndex, I3)
+                            ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, I3) = ScheduleState.CountTable(cellIndex, I3)
                         Next
-                        ScheduleState.YearIndex = ScheduleState.YearIndex + 1
+                        ScheduleState.EmployeeSlot = ScheduleState.EmployeeSlot + 1
                     End If
                 Next
             End If

@@ -176,7 +176,7 @@ Public Class SchedulerForm
     End Sub
 
     Private Sub schedlist()
-        ScheduleState.MonthIndex = 0
+        ScheduleState.DaySlot = 0
         Dim dayFound As Boolean = False
         Dim empFound As Boolean = False
         Dim timeText(4) As String
@@ -195,22 +195,22 @@ Public Class SchedulerForm
         dateCell = 12
 
         For dayNumber = 1 To 7
-            ScheduleState.MonthIndex = 1
+            ScheduleState.DaySlot = 1
             dateValue = CInt(CDate(mfgEmpSched.get_TextArray(dateCell)).ToOADate)
 
             ' Stored days are scanned up to slot 40 and matched on the OLE date number. Slot 0 of
             ' each day holds the date.
-            Do Until dayFound Or ScheduleState.MonthIndex = 40
-                If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, 0, 0) = dateValue Then
+            Do Until dayFound Or ScheduleState.DaySlot = 40
+                If ScheduleState.DayHourCounts(ScheduleState.DaySlot, 0, 0) = dateValue Then
                     dayFound = True
 
                     'Match the employee ids of the grid against the stored day
                     For gridRow = 2 To mfgEmpSched.Rows - 1
-                        ScheduleState.YearIndex = 1
+                        ScheduleState.EmployeeSlot = 1
                         ' Employee slots 1 to EmployeeCount hold the employee id in slot 0.
                         ' RowEmployeeIds holds the id of each grid row.
-                        Do Until empFound Or ScheduleState.YearIndex > ScheduleState.EmployeeCount
-                            If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 0) = ScheduleState.RowEmployeeIds(gridRow) Then
+                        Do Until empFound Or ScheduleState.EmployeeSlot > ScheduleState.EmployeeCount
+                            If ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 0) = ScheduleState.RowEmployeeIds(gridRow) Then
                                 empFound = True
                                 Array.Clear(timeArr, 0, 5)
 
@@ -219,10 +219,10 @@ Public Class SchedulerForm
                                 ' dateCell 12 gives 12, the same as 10 * (2 - 1) + 2.
                                 ScheduleState.CurrentCell = (10 * (gridRow - 2)) + dateCell
 
-                                If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 4) = 0 Then
-                                    ScheduleState.DayIndex = 2
+                                If ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 4) = 0 Then
+                                    ScheduleState.ValueSlot = 2
                                 Else
-                                    ScheduleState.DayIndex = 4
+                                    ScheduleState.ValueSlot = 4
                                 End If
 
                                 Do
@@ -230,48 +230,48 @@ Public Class SchedulerForm
                                     ' gives minutes from midnight. The loop counts down from 4
                                     ' only when a break exists. Otherwise it counts down from 2,
                                     ' and the break slots stay empty.
-                                    minutes = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, ScheduleState.DayIndex) * 15
-                                    timeArr(ScheduleState.DayIndex) = TimeSerial(0, minutes, 0)
-                                    ScheduleState.CountTable(ScheduleState.CurrentCell, ScheduleState.DayIndex) = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, ScheduleState.DayIndex)
-                                    ScheduleState.DayIndex = ScheduleState.DayIndex - 1
-                                Loop Until ScheduleState.DayIndex = 0
+                                    minutes = ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, ScheduleState.ValueSlot) * 15
+                                    timeArr(ScheduleState.ValueSlot) = TimeSerial(0, minutes, 0)
+                                    ScheduleState.CountTable(ScheduleState.CurrentCell, ScheduleState.ValueSlot) = ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, ScheduleState.ValueSlot)
+                                    ScheduleState.ValueSlot = ScheduleState.ValueSlot - 1
+                                Loop Until ScheduleState.ValueSlot = 0
 
                                 timeText(1) = Format(timeArr(1), TimeFormat)
                                 ' The end time includes the break. Example: start 36 quarters
                                 ' (9:00 AM), length 32 and break 2 give 9:00 AM plus 510 minutes,
                                 ' which is 5:30 PM.
-                                addMinutes = (ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 2) + ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 4)) * 15
+                                addMinutes = (ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 2) + ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 4)) * 15
                                 timeText(2) = Format(DateAdd(DateInterval.Minute, addMinutes, timeArr(1)), TimeFormat)
 
-                                If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 4) <> 0 Then
+                                If ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 4) <> 0 Then
                                     timeText(3) = Format(timeArr(3), ShortTimeFormat)
-                                    addMinutes = ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 4) * 15
+                                    addMinutes = ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 4) * 15
                                     timeText(4) = Format(DateAdd(DateInterval.Minute, addMinutes, timeArr(3)), ShortTimeFormat)
                                 End If
 
-                                ScheduleState.HourGrid(dayNumber, gridRow) = ScheduleState.HourGrid(dayNumber, gridRow) + ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 2) / 4
+                                ScheduleState.HourGrid(dayNumber, gridRow) = ScheduleState.HourGrid(dayNumber, gridRow) + ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 2) / 4
                                 hoursText = ScheduleState.HourGrid(dayNumber, gridRow).ToString
 
                                 ' Stored as start hour plus hours, the same "start+hours" form
                                 ' that rtb1_Leave parses.
-                                ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = (ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 1) / 4).ToString & "+" & hoursText
+                                ScheduleState.ShiftTable(1, ScheduleState.CurrentCell) = (ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 1) / 4).ToString & "+" & hoursText
                                 shiftText = timeText(1) & "-" & timeText(2)
 
-                                If ScheduleState.DayHourCounts(ScheduleState.MonthIndex, ScheduleState.YearIndex, 4) <> 0 Then
+                                If ScheduleState.DayHourCounts(ScheduleState.DaySlot, ScheduleState.EmployeeSlot, 4) <> 0 Then
                                     shiftText = shiftText & "  (L" & timeText(3) & "-" & timeText(4) & ")"
                                 End If
 
                                 mfgEmpSched.set_TextMatrix(gridRow, dateCell - 10, shiftText)
                             End If
 
-                            ScheduleState.YearIndex = ScheduleState.YearIndex + 1
+                            ScheduleState.EmployeeSlot = ScheduleState.EmployeeSlot + 1
                         Loop
 
                         empFound = False
                     Next gridRow
                 End If
 
-                ScheduleState.MonthIndex = ScheduleState.MonthIndex + 1
+                ScheduleState.DaySlot = ScheduleState.DaySlot + 1
             Loop
 
             dateCell = dateCell + 1
