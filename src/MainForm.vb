@@ -469,90 +469,85 @@ Public Class MainForm
     ''' else a slot value. So slot values must stay at or below 100 and keys between 101 and 10000.
     ''' </summary>
     Private Sub SaveTemplate()
-        Dim shc As Integer
+        Dim dayCode As Integer
 
         ScheduleState.ScheduleGrid.Focus()
 
         If ScheduleState.ScheduleWindow.ActiveControl.GetType.ToString = "AxMSFlexGridLib.AxMSFlexGrid" Then
-            Dim Schift As Integer
-            Dim KrossCurr, clduh As Short
-            Dim lTNS As Short = ScheduleState.ScheduleGrid.Rows - 2
-            Dim Sitefn As String
-            Dim MIA As Short
+            Dim entry As Integer
+            Dim day, index As Short
+            Dim lastEntry As Short = ScheduleState.ScheduleGrid.Rows - 2
+            Dim dayName As String
+            Dim slot As Short
             Dim cellIndex As Short
             Dim WriteCount As Short
-            Dim ste As String
             Dim w As BinaryWriter
             Dim fs As FileStream
-            Dim PlacehoTemp(7, lTNS, 4) As Integer
+            Dim dayEntries(7, lastEntry, 4) As Integer
 
-            For KrossCurr = 1 To 7
+            For day = 1 To 7
                 ' Day names come from header cells 2 to 8. Storing day codes lets a template load
                 ' into a week that starts on another day.
-                Sitefn = ScheduleState.ScheduleGrid.get_TextArray(KrossCurr + 1).ToString
+                dayName = ScheduleState.ScheduleGrid.get_TextArray(day + 1).ToString
 
-                Select Case Sitefn
+                Select Case dayName
 
                     Case "Sunday"
-                        shc = 10001
+                        dayCode = 10001
                     Case "Monday"
-                        shc = 10002
+                        dayCode = 10002
                     Case "Tuesday"
-                        shc = 10003
+                        dayCode = 10003
                     Case "Wednesday"
-                        shc = 10004
+                        dayCode = 10004
                     Case "Thursday"
-                        shc = 10005
+                        dayCode = 10005
                     Case "Friday"
-                        shc = 10006
+                        dayCode = 10006
                     Case "Saturday"
-                        shc = 10007
+                        dayCode = 10007
                 End Select
-                PlacehoTemp(KrossCurr, 0, 0) = shc
-                Schift = 1
-                For clduh = 2 To ScheduleState.ScheduleGrid.Rows - 1
-                    If ScheduleState.HourGrid(KrossCurr, clduh) <> 0 Then
-                        PlacehoTemp(KrossCurr, Schift, 0) = ScheduleState.RowEmployeeIds(clduh)
+                dayEntries(day, 0, 0) = dayCode
+                entry = 1
+                For index = 2 To ScheduleState.ScheduleGrid.Rows - 1
+                    If ScheduleState.HourGrid(day, index) <> 0 Then
+                        dayEntries(day, entry, 0) = ScheduleState.RowEmployeeIds(index)
                         ' CountTable index is 10 * row + day - 9, e.g. row 2, day 1 gives 12. It
-                        ' matches gg9 in UseTemplateItem_Click. A local index leaves
+                        ' matches cell in UseTemplateItem_Click. A local index leaves
                         ' CurrentCell on the current cell.
-                        cellIndex = 10 * clduh + KrossCurr - 9
-                        MIA = 1
-                        Do While MIA <= 4
-                            PlacehoTemp(KrossCurr, Schift, MIA) = ScheduleState.CountTable(cellIndex, MIA)
-                            MIA += 1
+                        cellIndex = 10 * index + day - 9
+                        slot = 1
+                        Do While slot <= 4
+                            dayEntries(day, entry, slot) = ScheduleState.CountTable(cellIndex, slot)
+                            slot += 1
                         Loop
 
-                        Schift += 1
+                        entry += 1
                     End If
                 Next
-            Next KrossCurr
+            Next day
             fs = New FileStream(TemplateFileName, FileMode.Create)
             w = New BinaryWriter(fs)
-            ste = ""
-            For KrossCurr = 1 To 7
-                w.Write(PlacehoTemp(KrossCurr, 0, 0))
-                ste &= PlacehoTemp(KrossCurr, 0, 0).ToString & " | "
-                Schift = 1
-                ' A zero key ends a day's list; Schift > lTNS stops after the array's last slot.
-                Do Until Schift > lTNS OrElse PlacehoTemp(KrossCurr, Schift, 0) = 0
-                    w.Write(PlacehoTemp(KrossCurr, Schift, 0))
-                    ste &= PlacehoTemp(KrossCurr, Schift, 0).ToString & " | "
-                    If PlacehoTemp(KrossCurr, Schift, 4) = 0 Then
+            For day = 1 To 7
+                w.Write(dayEntries(day, 0, 0))
+                entry = 1
+                ' A zero key ends a day's list; entry > lastEntry stops after the array's last slot.
+                Do Until entry > lastEntry OrElse dayEntries(day, entry, 0) = 0
+                    w.Write(dayEntries(day, entry, 0))
+                    If dayEntries(day, entry, 4) = 0 Then
                         WriteCount = 2
                     Else
                         WriteCount = 4
                     End If
-                    For clduh = 1 To WriteCount
-                        w.Write(PlacehoTemp(KrossCurr, Schift, clduh))
-                        ste &= PlacehoTemp(KrossCurr, Schift, clduh).ToString & " | "
+                    For index = 1 To WriteCount
+                        w.Write(dayEntries(day, entry, index))
                     Next
-                    Schift += 1
+                    entry += 1
                 Loop
             Next
             w.Close()
             fs.Close()
-            PlacehoTemp = Nothing
+            dayEntries = Nothing
         End If
     End Sub
 
@@ -766,14 +761,14 @@ Public Class MainForm
     End Sub
 
     Private Sub UseTemplateItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UseTemplateItem.Click
-        Dim TS(6) As Integer
-        Dim z As Short = 0
-        Dim gg9 As Integer
-        Dim ai, TLen2, ar As Short
-        Dim wLen, DayName As String
+        Dim dayCodes(6) As Integer
+        Dim position As Short = 0
+        Dim cell As Integer
+        Dim dayIndex, column, row As Short
+        Dim cellText, DayName As String
         Dim TemplateDialog As New OpenFileDialog()
-        Dim TLen, ArrLen As Integer
-        Dim lgl As New ArrayList
+        Dim value, valueCount As Integer
+        Dim values As New ArrayList
 
         ChDir(ScheduleState.StartFolder)
         ScheduleState.TemplatesFolder = CurDir.ToString() & "\Templates"
@@ -785,123 +780,123 @@ Public Class MainForm
         TemplateDialog.RestoreDirectory = True
 
         If TemplateDialog.ShowDialog() = DialogResult.OK Then
-            Dim cc6 As Short
-            Dim CoverageTemplate As BinaryReader
-            Dim CoverageTemplateFile As New FileStream(TemplateDialog.FileName, FileMode.Open)
-            CoverageTemplate = New BinaryReader(CoverageTemplateFile)
+            Dim slot As Short
+            Dim templateReader As BinaryReader
+            Dim templateFile As New FileStream(TemplateDialog.FileName, FileMode.Open)
+            templateReader = New BinaryReader(templateFile)
 
             ' A file whose length is not a multiple of 4 throws on the last read.
-            Do Until CoverageTemplateFile.Position = CoverageTemplateFile.Length
-                lgl.Add(CoverageTemplate.ReadInt32().ToString)
+            Do Until templateFile.Position = templateFile.Length
+                values.Add(templateReader.ReadInt32().ToString)
             Loop
 
-            CoverageTemplate.Close()
-            CoverageTemplateFile.Close()
+            templateReader.Close()
+            templateFile.Close()
 
-            ArrLen = lgl.Count
+            valueCount = values.Count
             ScheduleState.GridChanged = True
-            z = 0
-            ' TS(z) holds the day code of grid column z + 2 for the week now shown.
+            position = 0
+            ' dayCodes(position) holds the day code of grid column position + 2 for the week now shown.
             Do
-                DayName = ScheduleState.ScheduleGrid.get_TextArray(z + 2)
+                DayName = ScheduleState.ScheduleGrid.get_TextArray(position + 2)
                 Select Case DayName
 
                     Case "Sunday"
-                        TS(z) = 10001
+                        dayCodes(position) = 10001
 
                     Case "Monday"
-                        TS(z) = 10002
+                        dayCodes(position) = 10002
 
                     Case "Tuesday"
-                        TS(z) = 10003
+                        dayCodes(position) = 10003
 
                     Case "Wednesday"
-                        TS(z) = 10004
+                        dayCodes(position) = 10004
 
                     Case "Thursday"
-                        TS(z) = 10005
+                        dayCodes(position) = 10005
 
                     Case "Friday"
-                        TS(z) = 10006
+                        dayCodes(position) = 10006
 
                     Case "Saturday"
-                        TS(z) = 10007
+                        dayCodes(position) = 10007
 
                 End Select
-                z += 1
-            Loop Until z = 7
-            z = 0
-            Do Until z = ArrLen
-                TLen = CInt(lgl(z))
-                If TLen > 10000 Then 'Date (title) downloaded
-                    ai = 0
-                    ' ai is the position of the day code in TS, so TLen2 is the grid column.
+                position += 1
+            Loop Until position = 7
+            position = 0
+            Do Until position = valueCount
+                value = CInt(values(position))
+                If value > 10000 Then 'Date (title) downloaded
+                    dayIndex = 0
+                    ' dayIndex is the position of the day code in dayCodes, so column is the grid column.
                     ' Values land in whatever column that day has this week.
-                    Do Until TLen = TS(ai) Or ai = 7
-                        ai += 1
+                    Do Until value = dayCodes(dayIndex) Or dayIndex = 7
+                        dayIndex += 1
                     Loop
-                    TLen2 = ai + 2
-                    z += 1
+                    column = dayIndex + 2
+                    position += 1
 
-                ElseIf TLen > 100 Then 'Employee data downloaded
-                    ar = 2
+                ElseIf value > 100 Then 'Employee data downloaded
+                    row = 2
                     ' Looks up the key in RowEmployeeIds rows 2 to RowCount. If no row has it,
                     ' values are skipped up to the next key. Reaching the last value ends the load
                     ' after recomputing totals.
-                    Do Until TLen = ScheduleState.RowEmployeeIds(ar) Or ar = ScheduleState.RowCount
-                        ar += 1
+                    Do Until value = ScheduleState.RowEmployeeIds(row) Or row = ScheduleState.RowCount
+                        row += 1
                     Loop
-                    If TLen <> ScheduleState.RowEmployeeIds(ar) Then
+                    If value <> ScheduleState.RowEmployeeIds(row) Then
                         Do 'while employee number is not the right one
-                            z += 1
-                            TLen = CInt(lgl(z))
-                        Loop Until TLen > 100 Or z = ArrLen - 1
-                        If z = ArrLen - 1 Then
+                            position += 1
+                            value = CInt(values(position))
+                        Loop Until value > 100 Or position = valueCount - 1
+                        If position = valueCount - 1 Then
                             ScheduleUtils.ComputeTotals()
                             ScheduleState.ScheduleGrid.Focus()
                             Exit Sub
                         End If
 
                     Else
-                        z += 1
+                        position += 1
                     End If
 
                 Else
-                    ' Same as 10 * row + day - 9 in SaveTemplate, since the day there is TLen2 -
+                    ' Same as 10 * row + day - 9 in SaveTemplate, since the day there is column -
                     ' 1. Example: row 2, column 2 gives 12.
-                    gg9 = 10 * (ar - 1) + TLen2
-                    ScheduleState.CountTable(gg9, 1) = TLen
-                    z += 1
-                    cc6 = 2
-                    TLen = CInt(lgl(z))
+                    cell = 10 * (row - 1) + column
+                    ScheduleState.CountTable(cell, 1) = value
+                    position += 1
+                    slot = 2
+                    value = CInt(values(position))
 
                     ' Reads up to three more slot values, stopping at the next key so the outer
                     ' loop handles it. A record of start and length alone clears the old lunch.
-                    Do Until TLen > 100 Or cc6 = 5
-                        ScheduleState.CountTable(gg9, cc6) = TLen
-                        cc6 += 1
-                        z += 1
-                        If z >= ArrLen Then
+                    Do Until value > 100 Or slot = 5
+                        ScheduleState.CountTable(cell, slot) = value
+                        slot += 1
+                        position += 1
+                        If position >= valueCount Then
                             Exit Do
                         End If
 
-                        TLen = CInt(lgl(z))
+                        value = CInt(values(position))
 
                     Loop
-                    If cc6 = 3 Then
-                        ScheduleState.CountTable(gg9, 3) = 0
-                        ScheduleState.CountTable(gg9, 4) = 0
+                    If slot = 3 Then
+                        ScheduleState.CountTable(cell, 3) = 0
+                        ScheduleState.CountTable(cell, 4) = 0
                     End If
                     ' Slot values are quarter hours. Example: start 32, length 34, lunch 48 for 2
                     ' shows "8.0+8.5" and "8:00 A-5:00 P  (L12:00-12:30)". The end time adds the
                     ' lunch length.
-                    ScheduleState.HourGrid(TLen2 - 1, ar) = ScheduleState.CountTable(gg9, 2) / 4
-                    ScheduleState.ShiftTable(1, gg9) = Format(ScheduleState.CountTable(gg9, 1) / 4, "0.0") & "+" & Format(ScheduleState.CountTable(gg9, 2) / 4, "0.0")
-                    wLen = Format(TimeSerial(0, ScheduleState.CountTable(gg9, 1) * 15, 0), "h:mm t") & "-" & Format(TimeSerial(0, (ScheduleState.CountTable(gg9, 1) + ScheduleState.CountTable(gg9, 2) + ScheduleState.CountTable(gg9, 4)) * 15, 0), "h:mm t")
-                    If ScheduleState.CountTable(gg9, 4) <> 0 Then
-                        wLen = wLen & "  (L" & Format(TimeSerial(0, ScheduleState.CountTable(gg9, 3) * 15, 0), "h:mm") & "-" & Format(TimeSerial(0, (ScheduleState.CountTable(gg9, 3) + ScheduleState.CountTable(gg9, 4)) * 15, 0), "h:mm") & ")"
+                    ScheduleState.HourGrid(column - 1, row) = ScheduleState.CountTable(cell, 2) / 4
+                    ScheduleState.ShiftTable(1, cell) = Format(ScheduleState.CountTable(cell, 1) / 4, "0.0") & "+" & Format(ScheduleState.CountTable(cell, 2) / 4, "0.0")
+                    cellText = Format(TimeSerial(0, ScheduleState.CountTable(cell, 1) * 15, 0), "h:mm t") & "-" & Format(TimeSerial(0, (ScheduleState.CountTable(cell, 1) + ScheduleState.CountTable(cell, 2) + ScheduleState.CountTable(cell, 4)) * 15, 0), "h:mm t")
+                    If ScheduleState.CountTable(cell, 4) <> 0 Then
+                        cellText = cellText & "  (L" & Format(TimeSerial(0, ScheduleState.CountTable(cell, 3) * 15, 0), "h:mm") & "-" & Format(TimeSerial(0, (ScheduleState.CountTable(cell, 3) + ScheduleState.CountTable(cell, 4)) * 15, 0), "h:mm") & ")"
                     End If
-                    ScheduleState.ScheduleGrid.set_TextMatrix(ar, TLen2, wLen)
+                    ScheduleState.ScheduleGrid.set_TextMatrix(row, column, cellText)
                 End If
             Loop
 
