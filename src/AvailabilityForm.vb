@@ -12,10 +12,9 @@ Public Class AvailabilityForm
 
     End Sub
 
-    Dim BrushWhite As New Pen(Color.Black, 1)
-    Dim BrushBlue As New Pen(Color.Blue, 4)
+    Dim FacePen As New Pen(Color.Black, 1)
     Dim n As Short
-    Dim degrees As Short
+    Dim clockHour As Short
     Dim num As Short
     Dim MinSwap As Short
     Dim FX As Integer
@@ -28,9 +27,9 @@ Public Class AvailabilityForm
     Dim Minutes As Single
     Dim radians As Double
     Dim angle As Double
-    Dim Heard2 As String
-    Dim Heard1 As String
-    Dim Hour As String
+    Dim minutePad As String
+    Dim swapText As String
+    Dim amPm As String
     Dim myFont As New Font("Arial", 10, FontStyle.Regular)
     Dim FontSize As Short = 3
     Dim rTime As String
@@ -48,7 +47,7 @@ Public Class AvailabilityForm
     Private Sub ClockPicture_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles ClockPicture.Paint
         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
         'Make the clock's face
-        e.Graphics.DrawEllipse(BrushWhite, 10, 10, 100, 100)
+        e.Graphics.DrawEllipse(FacePen, 10, 10, 100, 100)
         'Draw the Marks around the face in 12 positions 
         For n = 1 To 12
             ' There are 30 degrees per mark. Sin gives X and minus Cos gives Y, so 12 sits at the
@@ -68,7 +67,7 @@ Public Class AvailabilityForm
             If n = 7 Then
                 CirclePoint = ptInner
             End If
-            e.Graphics.DrawLine(BrushWhite, ptInner, ptOuter)
+            e.Graphics.DrawLine(FacePen, ptInner, ptOuter)
         Next
     End Sub
 
@@ -87,31 +86,31 @@ Public Class AvailabilityForm
             ' Dividing by pi/6 turns the angle into hours. The quadrant checks below shift it onto
             ' the 1 to 12 dial.
             angle = 6 * Math.Atan(FX / FY) / Math.PI
-            degrees = Int(angle)
-            If FY > 0 And FX > 0 And degrees = 0 Then degrees = 12
-            If FY < 0 And FX > 0 Then degrees = degrees + 6
-            If FY < 0 And FX < 0 Then degrees = degrees + 6
-            If FY > 0 And FX < 0 Then degrees = degrees + 12
+            clockHour = Int(angle)
+            If FY > 0 And FX > 0 And clockHour = 0 Then clockHour = 12
+            If FY < 0 And FX > 0 Then clockHour = clockHour + 6
+            If FY < 0 And FX < 0 Then clockHour = clockHour + 6
+            If FY > 0 And FX < 0 Then clockHour = clockHour + 12
             Minutes = CSng((angle - Int(angle)) * 100)
             ' The fractional hour is snapped to 0 or 30. For example, a fraction of 0.6 gives 60,
             ' Int(60/50) = 1, and the result is 30.
             Minutes = Int(Minutes / 50) * 30
-            If degrees > 0 Then
+            If clockHour > 0 Then
                 ' This pads a zero minute to "00".
-                If Minutes = 0 Then Heard2 = "0" Else Heard2 = ""
+                If Minutes = 0 Then minutePad = "0" Else minutePad = ""
                 If FD > 50 Then
-                    Hour = " PM"
-                    If degrees = 12 And Minutes = 0 Then
+                    amPm = " PM"
+                    If clockHour = 12 And Minutes = 0 Then
                         Label1.Text = "Noon"
                     Else
-                        Label1.Text = degrees.ToString & ":" & Minutes.ToString & Heard2 & Hour
+                        Label1.Text = clockHour.ToString & ":" & Minutes.ToString & minutePad & amPm
                     End If
                 Else
-                    Hour = " AM"
-                    If degrees = 12 And Minutes = 0 Then
+                    amPm = " AM"
+                    If clockHour = 12 And Minutes = 0 Then
                         Label1.Text = "Midnight"
                     Else
-                        Label1.Text = degrees.ToString & ":" & Minutes.ToString & Heard2 & Hour
+                        Label1.Text = clockHour.ToString & ":" & Minutes.ToString & minutePad & amPm
                     End If
                 End If
             End If
@@ -120,10 +119,10 @@ Public Class AvailabilityForm
     Private Sub ClockPicture_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ClockPicture.MouseDown
         ' Four quarter hours per hour, plus 2 for the half hour. PM adds 48 except at noon, and 12
         ' AM drops to 0. For example, 3:30 PM gives 4*3+2+48 = 62, and 62*15 = 930 minutes.
-        num = 4 * degrees
+        num = 4 * clockHour
         If Minutes > 0 Then num = num + 2
-        If Hour = " PM" And degrees <> 12 Then num = num + 48
-        If Hour = " AM" And degrees = 12 Then num = num - 48
+        If amPm = " PM" And clockHour <> 12 Then num = num + 48
+        If amPm = " AM" And clockHour = 12 Then num = num - 48
         If e.Button = MouseButtons.Left Then
             TimeSelected(j) = Label1.Text
             MinSelected(j) = num
@@ -144,9 +143,9 @@ Public Class AvailabilityForm
             MinSwap = MinSelected(j)
             MinSelected(j) = MinSelected(j + 1)
             MinSelected(j + 1) = MinSwap
-            Heard1 = TimeSelected(j)
+            swapText = TimeSelected(j)
             TimeSelected(j) = TimeSelected(j + 1)
-            TimeSelected(j + 1) = Heard1
+            TimeSelected(j + 1) = swapText
         End If
         ctl.Text = TimeSelected(j) & " to " & TimeSelected(j + 1)
     End Sub
