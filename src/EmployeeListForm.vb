@@ -13,7 +13,7 @@ Public Class EmployeeListForm
     'temp var to tell if this is being used to reassign
     'the departments of a of employees that 
     'were in a department deleted by the user
-    Dim emplistoriginally As Boolean = False
+    Dim reassignMode As Boolean = False
     Dim btempdel As Boolean = False
 
     Public Sub New()
@@ -43,10 +43,10 @@ Public Class EmployeeListForm
     Private Sub femplist_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The mode comes from the owner's caption, so this form must be shown with an owner.
         If Owner.Text = "Departments" Then
-            emplistoriginally = True
+            reassignMode = True
         End If
         ScheduleState.EmployeeListWindow = Me
-        If emplistoriginally = True Then
+        If reassignMode = True Then
             ' change styling
             FormBorderStyle = Windows.Forms.FormBorderStyle.None
             AddEmp.Visible = False
@@ -79,7 +79,7 @@ Public Class EmployeeListForm
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        If emplistoriginally = True Then
+        If reassignMode = True Then
             Dim listboxselectedrowscollection As ListBox.SelectedIndexCollection = EmployeeList.SelectedIndices
             ' assign each one of the employees to a different department 
             For o = 0 To CShort(listboxselectedrowscollection.Count - 1)
@@ -211,7 +211,7 @@ Public Class EmployeeListForm
     End Sub
 
     Private Sub EmployeeList_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmployeeList.SelectedIndexChanged
-        If emplistoriginally = False AndAlso EmployeeList.SelectedIndex <> -1 Then
+        If reassignMode = False AndAlso EmployeeList.SelectedIndex <> -1 Then
             If EditEmp.Enabled = False Then
                 EditEmp.Enabled = True
                 DelEmp.Enabled = True
@@ -228,7 +228,7 @@ Public Class EmployeeListForm
         End If
     End Sub
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
-        If emplistoriginally = True Then
+        If reassignMode = True Then
             ' populate the listbox with the right items
             EmployeeList.Items.Clear()
             populateselectedempnoalltype()

@@ -90,7 +90,7 @@ Public Class PrintDayForm
         Dim startRaw As Boolean = False
         Dim Ansb As Boolean = False
         Dim workstation As String
-        Dim CountRaw, CountDepart, pCount, cCount As Short
+        Dim CountRaw, employeeSlot, pCount, cCount As Short
         Dim people As New ArrayList
         Dim strArrayY() As String
 
@@ -104,33 +104,33 @@ Public Class PrintDayForm
             Dim Splits, SplitsRes As Short
             If DayHourCounts(CountRaw, 0, 0) = pddt Then
                 startRaw = True
-                For CountDepart = 1 To DayHourCounts.GetUpperBound(1)
+                For employeeSlot = 1 To DayHourCounts.GetUpperBound(1)
 
-                    ' Field 0 of a department holds the employee key, and zero means nobody is
+                    ' Field 0 of an employee slot holds the employee key, and zero means nobody is
                     ' scheduled there.
-                    If DayHourCounts(CountRaw, CountDepart, 0) <> 0 Then
+                    If DayHourCounts(CountRaw, employeeSlot, 0) <> 0 Then
                         cCount = 1
                         Ansb = False
                         Do Until Ansb Or cCount = SCells
-                            If DayHourCounts(CountRaw, CountDepart, 0) = CDbl(EmployeeRecords(cCount).EmployeeId) Then
+                            If DayHourCounts(CountRaw, employeeSlot, 0) = CDbl(EmployeeRecords(cCount).EmployeeId) Then
                                 Ansb = True
                                 workstation = EmployeeRecords(cCount).LastName & "," & Mid(EmployeeRecords(cCount).FirstName, 1, 1)
 
                                 ' Times are kept in 15-minute units. Start 32 gives 480 minutes,
                                 ' 8:00 with a one-letter AM/PM mark, and fields 2 + 4 of 32 + 2
                                 ' end it at unit 66, 4:30.
-                                SplitsRes = DayHourCounts(CountRaw, CountDepart, 1) * 15
+                                SplitsRes = DayHourCounts(CountRaw, employeeSlot, 1) * 15
                                 workstation = workstation & "+" & Format(TimeSerial(0, SplitsRes, 0), "h:mmt")
-                                Splits = (DayHourCounts(CountRaw, CountDepart, 2) + DayHourCounts(CountRaw, CountDepart, 4)) * 15
+                                Splits = (DayHourCounts(CountRaw, employeeSlot, 2) + DayHourCounts(CountRaw, employeeSlot, 4)) * 15
                                 SplitsRes = SplitsRes + Splits
                                 workstation = workstation & "-" & Format(TimeSerial(0, SplitsRes, 0), "h:mmt")
 
                                 ' The lunch part is added only when its length in field 4 is not
                                 ' zero, e.g. "(L12:00-12:30)".
-                                If DayHourCounts(CountRaw, CountDepart, 4) <> 0 Then
-                                    Splits = DayHourCounts(CountRaw, CountDepart, 3) * 15
+                                If DayHourCounts(CountRaw, employeeSlot, 4) <> 0 Then
+                                    Splits = DayHourCounts(CountRaw, employeeSlot, 3) * 15
                                     workstation = workstation & "+(L" & Format(TimeSerial(0, Splits, 0), "h:mm")
-                                    Splits = Splits + (DayHourCounts(CountRaw, CountDepart, 4) * 15)
+                                    Splits = Splits + (DayHourCounts(CountRaw, employeeSlot, 4) * 15)
                                     workstation = workstation & "-" & Format(TimeSerial(0, Splits, 0), "h:mm") & ")"
                                 End If
 
@@ -139,10 +139,10 @@ Public Class PrintDayForm
                         Loop
 
                         If workstation <> "" Then people.Add(workstation)
-                        ' Cleared so that a department with no matching record adds nothing.
+                        ' Cleared so that a slot with no matching record adds nothing.
                         workstation = ""
                     End If
-                Next CountDepart
+                Next employeeSlot
             End If
             CountRaw += 1
         Loop
@@ -154,9 +154,9 @@ Public Class PrintDayForm
         If pCount <> 0 Then
             ' ReDim gives pCount + 1 slots. The spare one stays Nothing and sorts to index 0.
             ReDim strArrayY(pCount)
-            For CountDepart = 0 To pCount - 1
-                strArrayY(CountDepart) = CType(people(CountDepart), String)
-            Next CountDepart
+            For employeeSlot = 0 To pCount - 1
+                strArrayY(employeeSlot) = CType(people(employeeSlot), String)
+            Next employeeSlot
             ' The lines sort by their leading record text.
             Array.Sort(strArrayY)
 

@@ -45,7 +45,7 @@ Public Function PrintDailyList(ByVal OA_sd As Integer, ByVal A As System.Array) 
 
     Dim pd As SchedulePrintDocument = New SchedulePrintDocument(ary)
 
-    AddHandler pd.PrintPage, AddressOf SchedPrint1a
+    AddHandler pd.PrintPage, AddressOf PrintDailyListPage
     Dim pv As PrintPreviewDialog = New PrintPreviewDialog
     pv.Document = pd
 
@@ -63,7 +63,7 @@ End Function
 ''' HasMorePages is never set here, so the whole list is laid out on a single page, column after
 ''' column.
 ''' </summary>
-Private Sub SchedPrint1a(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+Private Sub PrintDailyListPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
     Dim doc As SchedulePrintDocument = CType(sender, SchedulePrintDocument)
 
@@ -162,7 +162,7 @@ Public Function PrintGridPreview(ByVal e As System.Array, ByVal f As System.Arra
     tW += CType(iSched * 5, Single)
 
     Dim SR As SchedulePrintDocument = New SchedulePrintDocument(ary)
-    AddHandler SR.PrintPage, AddressOf SchedWeekPrintReport1
+    AddHandler SR.PrintPage, AddressOf PrintGridPage
 
     If PrinterSettings.InstalledPrinters.Count > 0 Then
         pSet = SR.DefaultPageSettings
@@ -183,7 +183,7 @@ Public Function PrintGridPreview(ByVal e As System.Array, ByVal f As System.Arra
 
 End Function
 
-Private Sub SchedWeekPrintReport1(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+Private Sub PrintGridPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
 
     Dim doc As SchedulePrintDocument = CType(sender, SchedulePrintDocument)
@@ -260,7 +260,7 @@ Public Function PreviewAllDepartments(ByVal ft As System.Array) As Object
     Array.Copy(ft, 18, ary, 0, iSched)
 
     Dim pd As SchedulePrintDocument = New SchedulePrintDocument(ary)
-    AddHandler pd.PrintPage, AddressOf SchedWeekPrintRpt2_0
+    AddHandler pd.PrintPage, AddressOf PrintAllDepartmentsPage
     pd.DefaultPageSettings.Landscape = False
 
     Dim pv As PrintPreviewDialog = New PrintPreviewDialog
@@ -281,7 +281,7 @@ Public Function PrintWeekSchedule(ByVal ft As System.Array) As Object
     Array.Copy(ft, 20, ary, 0, iSched)
 
     Dim pd As SchedulePrintDocument = New SchedulePrintDocument(ary)
-    AddHandler pd.PrintPage, AddressOf SchedWeekPrintRpt2a
+    AddHandler pd.PrintPage, AddressOf PrintWeekPage
     If ScheduleState.SettingValues(2) = 1 Then
         pd.DefaultPageSettings.Landscape = True
     Else
@@ -323,7 +323,7 @@ Public Function PrintWeekSchedule(ByVal ft As System.Array) As Object
 
 End Function
 
-Private Sub SchedWeekPrintRpt2a(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+Private Sub PrintWeekPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
     Dim doc As SchedulePrintDocument = CType(sender, SchedulePrintDocument)
     Dim leftMargin As Single
@@ -442,10 +442,10 @@ Private Sub SchedWeekPrintRpt2a(ByVal sender As Object, ByVal e As System.Drawin
 End Sub
 
 ''' <summary>
-''' Same grid as SchedWeekPrintRpt2a, always with the portrait font. It uses headers 1 to 7 and 10
+''' Same grid as PrintWeekPage, always with the portrait font. It uses headers 1 to 7 and 10
 ''' to 16 for the days, with 17 and 8 for the last column.
 ''' </summary>
-Private Sub SchedWeekPrintRpt2_0(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+Private Sub PrintAllDepartmentsPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
     Dim doc As SchedulePrintDocument = CType(sender, SchedulePrintDocument)
     Dim leftMargin As Single
@@ -562,7 +562,7 @@ Public Function PrintBarChart(ByVal A As Array, ByVal G As Array, ByVal gr As Si
     Title = L
 
     Dim pd As SchedulePrintDocument = New SchedulePrintDocument(ThH)
-    AddHandler pd.PrintPage, AddressOf SchedPrintMain1
+    AddHandler pd.PrintPage, AddressOf PrintBarChartPage
     If PrinterSettings.InstalledPrinters.Count > 0 Then
         pd.Print()
     Else
@@ -573,7 +573,7 @@ Public Function PrintBarChart(ByVal A As Array, ByVal G As Array, ByVal gr As Si
 
 End Function
 
-Private Sub SchedPrintMain1(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+Private Sub PrintBarChartPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 
     Dim doc As SchedulePrintDocument = CType(sender, SchedulePrintDocument)
     Dim j As Int16

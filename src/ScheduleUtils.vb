@@ -275,10 +275,10 @@ Module ScheduleUtils
 
     End Function
     ''' <summary>
-    ''' Appends to the log every entry for eventRbyteat on days whose day number exceeds
+    ''' Appends to the log every entry for employeeId on days whose day number exceeds
     ''' SelectedRow, then clears those entries. The log file is created if it is absent.
     ''' </summary>
-    Public Function DeleteScheduleEntries(ByVal eventRbyteat As Integer, ByVal name1 As String)
+    Public Function DeleteScheduleEntries(ByVal employeeId As Integer, ByVal name1 As String)
 
         Dim I As Short
         Dim I2, I3 As Short
@@ -301,7 +301,7 @@ Module ScheduleUtils
         For I = 0 To plcrCycle
             If ScheduleState.DayHourCounts(I, 0, 0) > ScheduleState.SelectedRow Then
                 For I2 = 0 To plcrDay
-                    If ScheduleState.DayHourCounts(I, I2, 0) = eventRbyteat Then
+                    If ScheduleState.DayHourCounts(I, I2, 0) = employeeId Then
                         Dim svStr As String
                         svStr = (Format(Date.FromOADate(ScheduleState.DayHourCounts(I, 0, 0)), "Short Date")) & " "
                         ' The counts are zeroed here and kept in hldPlace for building the text.
