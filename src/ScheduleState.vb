@@ -26,7 +26,6 @@ Module ScheduleState
 #Region "Files"
     Public StartFolder As String
     Public TemplatesFolder As String
-    Public DeletedDepartment As String
     Public SchedulesFileName As String = "Schedules.dat"
     Public EmployeesFile As New FileInfo("Employees.dat")
     Public OldSchedulesFile As New FileInfo("OldSchedules.dat")
@@ -49,9 +48,11 @@ Module ScheduleState
     Public ListedRecords() As Short
     Public EditedAvailability As String
     Public SalaryText As String
+    ' (0) is the employee list's department filter, (1) the department of the employee last saved.
     Public DepartmentFilter(1) As String
     Public DepartmentNames(9) As String
     Public DepartmentBudgets(9) As Single
+    Public DeletedDepartment As String
     Public ShiftData(2, 9) As String
 #End Region
 
